@@ -1,15 +1,15 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Namespace prilerix
+Namespace sqrot
 Module AskSingleX
     '------------------------------------------------------------------------
     'AskSingle
     '------------------------------------------------------------------------
     Public Sub AskSingle(ByVal FormCaption As String, ByVal PromptStr As String, ByRef ValueToEdit As Single, ByRef OkayFlag As Boolean, ByVal MinVal As Single, ByVal MaxVal As Single, ByVal OptionMask As Short)
-        Dim X2 As prilerix.frmAskSingle
+        Dim X2 As frmAskSingle
         Try
-            X2 = New prilerix.frmAskSingle
+            X2 = New frmAskSingle
             X2.FormCaption = FormCaption
             X2.PromptStr = PromptStr
             X2.MinVal = MinVal

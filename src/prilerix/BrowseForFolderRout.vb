@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module BrowseForFolderRout
    ''' <summary>
    ''' Returns the chosen folder, or an empty string with SelectedFlag False when the form is

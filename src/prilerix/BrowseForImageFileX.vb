@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module BrowseForImageFileX
    Public Sub BrowseForImageFile(ByRef ImagePathname As String, ByRef SelectedFlag As Boolean, ByVal OptionMask As Short)
 

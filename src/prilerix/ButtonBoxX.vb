@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module ButtonBoxX
    Public Const DEFAULT_RTF_BUTTON_BOX_WIDTH = 200  'default is replaced with actual new max width on creation
    Public RtfButtonBoxWidth As Integer = DEFAULT_RTF_BUTTON_BOX_WIDTH     'keeps width of widest triple entry

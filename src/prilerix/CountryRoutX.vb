@@ -4,7 +4,7 @@ Option Explicit On
 Imports dao
 Imports VB = Microsoft.VisualBasic
 
-Namespace prilerix
+Namespace sqrot
 Module CountryRoutX
 	
 	' holds name and other data for country

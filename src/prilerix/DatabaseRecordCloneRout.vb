@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module DatabaseRecordCloneRout
     Public Const CLONE_NAME = "<clone>"
 

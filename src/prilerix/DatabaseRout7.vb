@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module DatabaseRout7
     ''' <summary>
     ''' Slot 0 of the returned array is always left empty, and names start at index 1. With no user

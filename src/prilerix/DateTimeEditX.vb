@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module DateTimeEditX
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.IO
 Imports DevExpress.XtraEditors
 
-Namespace prilerix
+Namespace sqrot
 Module HtmlRout2
     '
     Public Sub HtmlCreateBlankFile(ByVal BlankPathname As String, _

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports DevExpress.XtraEditors
 Imports Microsoft.VisualBasic
 
-Namespace prilerix
+Namespace sqrot
 ''' <summary>
 ''' The entity converters share one table kept in these module-level fields. It is filled on the
 ''' first call to either HtmlEntitiesRemove or HtmlEntitiesAdd and kept for the life of the process.

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On 
-Namespace prilerix
+Namespace sqrot
 Module LastChanceRout
 	''' <summary>
 	''' Returns True only after Yes and then OK; both prompts default to the negative button.

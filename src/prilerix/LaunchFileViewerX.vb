@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Text
 Imports DevExpress.XtraEditors
 
-Namespace prilerix
+Namespace sqrot
 Module LaunchFileViewerX
 
 	''' <summary>

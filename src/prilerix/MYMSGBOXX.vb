@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module MYMSGBOXX
 
     Dim MyMsgBoxDefaultOutputFolder As String = String.Empty
@@ -65,7 +65,7 @@ Module MYMSGBOXX
     ''' and bit 2 allows a modal fallback. The result comes back in MyIans only when the window runs
     ''' modally.
     ''' </summary>
-    Public Sub MyMsgBox(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyMsgBox(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
 
         Dim ShowFlag As Boolean
         Dim myfrmMyMsgBox As frmMyMsgBox
@@ -156,7 +156,7 @@ Module MYMSGBOXX
     ''' <summary>
     ''' This is the same as MyMsgBox except that RegistryHeader is also passed to the window.
     ''' </summary>
-    Public Sub MyMsgBoxWithRegistry(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyMsgBoxWithRegistry(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
 
         Dim ShowFlag As Boolean
         Dim myfrmMyMsgBox As frmMyMsgBox
@@ -242,7 +242,7 @@ Module MYMSGBOXX
     ''' Nothing. The window is attached to the owner as an MDI child or an owned form, depending on
     ''' OptionMaskThree.
     ''' </summary>
-    Public Sub MyMsgBoxOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyMsgBoxOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
 
         Dim Mdi As Boolean
         Dim W As Integer
@@ -392,7 +392,7 @@ Module MYMSGBOXX
     ''' <summary>
     ''' This is the same as MyMsgBoxOwner except that RegistryHeader is also passed to the window.
     ''' </summary>
-    Public Sub MyMsgBoxWithRegistryOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyMsgBoxWithRegistryOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByRef MyIans As MyMsgboxResponseEnum, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
 
         Dim Mdi As Boolean
         Dim W As Integer
@@ -601,26 +601,26 @@ Module MYMSGBOXX
     ''' This wraps MyMsgBox and throws away the response. All three option masks default to 0, which
     ''' clears bit 1, so by default the window is modal.
     ''' </summary>
-    Public Sub MyTextViewer(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, Optional ByVal OptionMaskOne As Short = 0, Optional ByVal OptionMaskTwo As Short = 0, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyTextViewer(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, Optional ByVal OptionMaskOne As Short = 0, Optional ByVal OptionMaskTwo As Short = 0, Optional ByVal OptionMaskThree As Short = 0)
         Dim MyResponse As MyMsgboxResponseEnum
 
         MyMsgBox(Width, Height, Mmb2IconId, TitleStr, HeaderStr, MsgStr, PromptStr, MyResponse, OptionMaskOne, OptionMaskTwo, OptionMaskThree)
     End Sub
 
 
-    Public Sub MyTextViewerOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyTextViewerOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
         Dim MyResponse As MyMsgboxResponseEnum
 
         MyMsgBoxOwner(OwnerForm, Width, Height, Mmb2IconId, TitleStr, HeaderStr, MsgStr, PromptStr, MyResponse, OptionMaskOne, OptionMaskTwo, OptionMaskThree)
     End Sub
 
-    Public Sub MyTextViewerWithRegistryOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyTextViewerWithRegistryOwner(ByVal OwnerForm As System.Windows.Forms.Form, ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
         Dim MyResponse As MyMsgboxResponseEnum
 
         MyMsgBoxWithRegistryOwner(OwnerForm, Width, Height, Mmb2IconId, TitleStr, HeaderStr, MsgStr, PromptStr, MyResponse, RegistryHeader, OptionMaskOne, OptionMaskTwo, OptionMaskThree)
     End Sub
 
-    Public Sub MyTextViewerWithRegistry(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As prilerix.MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
+    Public Sub MyTextViewerWithRegistry(ByVal Width As Integer, ByVal Height As Integer, ByVal Mmb2IconId As MyMsgBox2X.MMB2, ByVal TitleStr As String, ByVal HeaderStr As String, ByVal MsgStr As String, ByVal PromptStr As String, ByVal RegistryHeader As String, ByVal OptionMaskOne As Short, ByVal OptionMaskTwo As Short, Optional ByVal OptionMaskThree As Short = 0)
         Dim MyResponse As MyMsgboxResponseEnum
 
         MyMsgBoxWithRegistry(Width, Height, Mmb2IconId, TitleStr, HeaderStr, MsgStr, PromptStr, MyResponse, RegistryHeader, OptionMaskOne, OptionMaskTwo, OptionMaskThree)

@@ -1,6 +1,6 @@
 Imports DAO
 
-Namespace prilerix
+Namespace sqrot
 Module SystemMetricsX
 Public Enum SM As Integer 'System Metric
     XVSCROLL                 '   0 Vertical scroll arrow width

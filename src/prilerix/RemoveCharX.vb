@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 Imports System.Text.RegularExpressions
 
-Namespace prilerix
+Namespace sqrot
 Module RemoveCharX
     '=====================================================
     '    REMOVE TRAILING COMMA

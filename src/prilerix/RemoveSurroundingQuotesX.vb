@@ -1,6 +1,6 @@
 Option Strict On
 Option Explicit On
-Namespace prilerix
+Namespace sqrot
 Module RemoveSurroundingQuotesX
     '=====================================================
     '    REMOVE SURROUNDING SINGLE QUOTES

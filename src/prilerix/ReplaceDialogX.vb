@@ -1,6 +1,6 @@
 Option Strict On
 Option Explicit On
-Namespace prilerix
+Namespace sqrot
 Module ReplaceDialogX
     Public Sub ReplaceDialog(ByRef FormLeft As Int32,
                              ByRef FormTop As Int32,

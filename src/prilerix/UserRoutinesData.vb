@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Module UserRoutinesData
 
     'for user-sepecific info (userID, demoID, etc.)

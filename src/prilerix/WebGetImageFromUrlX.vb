@@ -4,7 +4,7 @@ Option Strict On
 Imports System.Drawing
 Imports System.IO
 Imports System.Net
-Namespace prilerix
+Namespace sqrot
 Module WebGetImageFromUrlX
 
     Public Function WebGetImageFromUrl(ByVal Url As String,

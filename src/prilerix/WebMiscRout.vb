@@ -7,7 +7,7 @@ Imports System.IO.Path
 Imports System.Net
 Imports System.Net.NetworkInformation
 
-Namespace prilerix
+Namespace sqrot
 Public Module WebMiscRout
 
     Private Enum EnumFailure

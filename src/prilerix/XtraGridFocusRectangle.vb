@@ -10,7 +10,7 @@ Imports System.Reflection
 #End Region
 
 
-Namespace prilerix
+Namespace sqrot
 Public Module XtraGridFocusRectangle
 
     ''' <summary>

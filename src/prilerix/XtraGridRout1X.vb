@@ -2,7 +2,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Card
-Namespace prilerix
+Namespace sqrot
 Partial Module XtraGridRout1X
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 ''' <summary>
 ''' Shared helpers over DataTables keyed by a primary key that holds an integer id. Every method
 ''' except RowGetByUniqueId catches its own exceptions and reports them through ExceptionMessage, so

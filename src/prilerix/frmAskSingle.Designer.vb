@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmAskSingle
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()

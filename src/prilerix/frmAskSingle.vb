@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Namespace prilerix
+Namespace sqrot
 Friend Class frmAskSingle
 	Inherits System.Windows.Forms.Form
 

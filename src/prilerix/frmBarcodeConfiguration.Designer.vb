@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmBarcodeConfiguration
     Inherits System.Windows.Forms.Form

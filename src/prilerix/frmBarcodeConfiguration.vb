@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 ''' <summary>
 ''' Editor for one barcode label sheet layout. Positions and sizes are typed as whole numbers at 100
 ''' units to an inch; fonts and colours are kept in fields and previewed on the sample labels.

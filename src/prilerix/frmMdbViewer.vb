@@ -8,7 +8,7 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Card
 Imports DevExpress.XtraGrid.Views.Grid
 
-Namespace prilerix
+Namespace sqrot
 Friend Class frmMdbViewer
     Public FormCaption As String = String.Empty
     Public DatabasePathname As String = String.Empty

@@ -1,25 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Namespace prilerix
+Namespace sqrot
 Partial Friend Class frmMyMsgBox
     Inherits System.Windows.Forms.Form
 
-    Public OutputFolder As String
-    Dim GoToIpFlag As Boolean
-    Dim LineNumbersVisibleFlag As Boolean
-    Dim LineWidth As Integer
-    Dim SkipCloseConfirmationFlag As Boolean
-
-    Const MAX_N_LINE_NUMBER As Integer = 100
-    Const PREFIX_LBL_LINE_NUMBER As String = "lblLineNumber"
-
-    Private lblLineNumber() As Windows.Forms.Label
-
-    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
-    Public WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
-    Public WithEvents lblNRow As System.Windows.Forms.Label
-    Friend WithEvents lblHiddenLineNumberWidth As System.Windows.Forms.Label
 
     Private Enum IM
         REFRESH

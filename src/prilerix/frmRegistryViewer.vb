@@ -1,7 +1,7 @@
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraGrid.Views.Base
 
-Namespace prilerix
+Namespace sqrot
 Public Class frmRegistryViewer
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Namespace prilerix
+Namespace sqrot
 Public Class frmScannerDisabled
 
     Private ThisFormFtt As Boolean = True

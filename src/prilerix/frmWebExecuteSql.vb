@@ -2,7 +2,7 @@ Option Compare Binary
 Option Explicit On
 Option Strict On
 
-Namespace prilerix
+Namespace sqrot
 Public Class frmWebExecuteSql
 
     ''' <summary>

@@ -4,7 +4,7 @@ Option Strict On
 Imports System.Text
 Imports DevExpress.XtraGrid.Views.Base
 
-Namespace prilerix
+Namespace sqrot
 ''' <summary>
 ''' Modal dialog that reads the current settings of GridControl into its controls and writes each
 ''' change straight back to the grid, so there is no OK or Cancel step.

@@ -2,7 +2,7 @@
 
 #End Region
 
-Namespace prilerix
+Namespace sqrot
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmXtraGridExport
     Inherits System.Windows.Forms.Form

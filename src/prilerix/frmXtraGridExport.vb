@@ -4,12 +4,12 @@ Option Explicit On
 Option Infer Off
 Option Strict On
 
-Imports prilerix.XtraGridExportX
+Imports sqrot.XtraGridExportX
 
 #End Region
 
 
-Namespace prilerix
+Namespace sqrot
 ''' <summary>
 ''' Modal export dialog; the caller reads ExportType and OutputPathname after it closes.
 ''' </summary>
@@ -143,7 +143,7 @@ Public Class frmXtraGridExport
             Me.ThisFormFtt = True
             Me.ExportType = XgExportType.None
             Me.Text = Me.FormCaption
-            BlueOrBlackX.BlueOrBlackInitAll(Me)
+            BlueOrBlackX.BlueOrBlackInitAll(Me, 0)
 
             ' The path must be in the box before a format is checked, because checking one
             ' rewrites its extension.

@@ -155,7 +155,7 @@ Friend Class clsTextList
  Private LocalDataPathname As String = String.Empty
  Private DirtyFlag As Boolean = False
  Private MaxTextList As Integer = 0
- Private TextList() As String
+ Friend TextList() As String
 
  Public Sub New()
 

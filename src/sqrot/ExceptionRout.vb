@@ -18,7 +18,7 @@ Module ExceptionRout
 	Private MeErrorCount As Integer = 0
 	Private MeLogFilePathname As String = ""
 
-	Public Sub ExceptionMessage(ByVal ex As Exception, Optional ByVal ExtraStr As String = "")
+	Public Function ExceptionMessage(ByVal ex As Exception, Optional ByVal ExtraStr As String = "") As String
 		' Standard exception handler
 		' Use with Try/Catch blocks
 
@@ -91,7 +91,8 @@ Module ExceptionRout
 
 		' Cleared only at the end, so the nested path covers the whole call.
 		StaticMultipleExceptionFlag = False
-	End Sub
+		Return ErrorString
+	End Function
 
 	Public Sub ExceptionLogFileInitialize(Optional ByVal Pathname As String = "")
 		Dim GotFileFlag As Boolean

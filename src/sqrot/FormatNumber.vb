@@ -1,5 +1,5 @@
 Namespace sqrot
-Module FormatNumber
+Module FormatNumberX
 
     Function FormatThreeCommas(ByVal IVal As Long) As String
         Dim TempStr As String

@@ -16,8 +16,8 @@ Friend Class clsToolbarColors
         Try
             ' The default constants are passed to RegistryReadColor along with each key name. Any
             ' failure is reported, and the remaining colours are left as they were.
-            ToolbarRoutX.ColorToolbarBackground() = RegistryX.RegistryReadColor(REG_COLOR_BACKGROUND, ToolbarRoutX.DEFAULT_COLOR_TOOLBAR_BACKGROUND)
-            ToolbarRoutX.ColorToolbarForeground() = RegistryX.RegistryReadColor(REG_COLOR_FOREGROUND, ToolbarRoutX.DEFAULT_COLOR_TOOLBAR_FOREGROUND)
+            ToolbarRoutX.ColorToolbarBackground = RegistryX.RegistryReadColor(REG_COLOR_BACKGROUND, ToolbarRoutX.DEFAULT_COLOR_TOOLBAR_BACKGROUND)
+            ToolbarRoutX.ColorToolbarForeground = RegistryX.RegistryReadColor(REG_COLOR_FOREGROUND, ToolbarRoutX.DEFAULT_COLOR_TOOLBAR_FOREGROUND)
 
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex, "")

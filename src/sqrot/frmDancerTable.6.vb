@@ -45,22 +45,6 @@ Partial Friend Class frmDancerTable
         dimension
     End Enum
 
-    Private Structure ImportRecord
-        Dim GotCoupleFlag As Boolean
-        Dim FirstName1 As String
-        Dim LastName1 As String
-        Dim Role1 As Integer
-        Dim OkWithSingle1 As Boolean
-        Dim PrefRole1 As Integer
-        Dim Vaccinated1 As Boolean
-
-        Dim FirstName2 As String
-        Dim LastName2 As String
-        Dim Role2 As Integer
-        Dim OkWithSingle2 As Boolean
-        Dim PrefRole2 As Integer
-        Dim Vaccinated2 As Boolean
-    End Structure
 
 #End Region
 

@@ -68,7 +68,7 @@ Public Class frmGlobalNew
             ShortNameX = RemoveAngleBrackets(txtShortName.Text).Trim
             Dim OkWithSingleFlagX As Boolean = CheckBoxIsChecked(chkOkWithSingle)
             Dim PartnerGlobalIdX As Int32 = ValInt32(txtPartnerGID.Text)
-            Dim UserIdX As Int32 = CurrentUserId()
+            Dim UserIdX As Int32 = CurrentUserId
             Dim Tlm As Date = Now()
             Dim TagX As String = txtTag.Text.Trim
             Dim GroupMaskX As Int32 = 0
@@ -264,7 +264,7 @@ Public Class frmGlobalNew
             CollectionSelectItemFrm1.ShowInTaskbar = False
             CollectionSelectItemFrm1.ShowDialog()
 
-            Dim SelectedFlagX As Boolean = CollectionSelectItemFrm1.SelectedFlag()
+            Dim SelectedFlagX As Boolean = CollectionSelectItemFrm1.SelectedFlag
             If SelectedFlagX Then
                 Selection = CollectionSelectItemFrm1.SelectedItem
             End If

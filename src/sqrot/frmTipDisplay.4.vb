@@ -5,7 +5,6 @@ Namespace sqrot
 Partial Friend Class frmTipDisplay
     Inherits System.Windows.Forms.Form
 
-    Const CONTENT_DELTA As Int32 = 10
 
     '************************************************************************************************************************
     '*  Procedure:  PopulateNameGrid

@@ -5,7 +5,6 @@ Partial Friend Class frmTipDisplay
     Inherits System.Windows.Forms.Form
 
     Private Const HTML_BLANK_FILENAME As String = "sqrot_blank.html"
-    Private Const CONTENT_DELTA As Integer = 10
     Public WithEvents lblWeighted As System.Windows.Forms.Label
     Public WithEvents panelWeighted As System.Windows.Forms.Panel
 

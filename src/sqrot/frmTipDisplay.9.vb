@@ -8,8 +8,6 @@ Namespace sqrot
 Partial Friend Class frmTipDisplay
     Inherits System.Windows.Forms.Form
 
-    Const PAGE_RATE_MIN As Int32 = 1000
-    Const PAGE_OVERLAP_MAX As Int32 = 2000
 
     ''' <summary>
     ''' Splits the active browser's content into overlapping pages and starts cycling through them;
