@@ -203,8 +203,8 @@ Partial Friend Class frmDancerTable
             SetPictureRout.MenuSetIcon(mnuFileClose, 32)
             SetPictureRout.MenuSetIcon(mnuClearContents, 54)
 
-            SetPictureRout.MenuSetIcon(mnuAaceAddCoupleByNumber, 120)
-            SetPictureRout.MenuSetIcon(mnuAaceAddSeveralCouplesByNumber, 120)
+            SetPictureRout.MenuSetIcon(mnuSeltedorAddCoupleByNumber, 120)
+            SetPictureRout.MenuSetIcon(mnuSeltedorAddSeveralCouplesByNumber, 120)
             SetPictureRout.MenuSetIcon(mnuBarcodeForSelectedDancer, 100)
 
             SetPictureRout.MenuSetIcon(mnuGlobalDatabaseUpdateFromWeb, 107)

@@ -284,7 +284,7 @@ Partial Friend Class frmDancerTable
         End Try
     End Sub
 
-    Private Sub GridView1_SelectionChanged(ByVal sender As Object, ByVal e As DevExpress.Data.SelectionChangedEventArgs)
+    Private Sub GridView1_SelectionChanged(ByVal sender As Object, ByVal e As DevExpress.Data.SelectionChangedEventArgs) Handles GridView1.SelectionChanged
         ' Navigation state is updated before the toolbar so the toolbar reflects the new
         ' selection.
         AfterNavigate()
@@ -295,7 +295,7 @@ Partial Friend Class frmDancerTable
         XtraGridCustomize(GridControl1, MeGridInfo, "Dancer Table", OutputFolder)
     End Sub
 
-    Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles GridControl1.DoubleClick
         ' A double click not accepted by XtraGridDoubleClickOkay opens no editor.
         If XtraGridDoubleClickOkay(GridControl1) Then
             MeEditExisting()
@@ -306,11 +306,11 @@ Partial Friend Class frmDancerTable
         MeEditFlags()
     End Sub
 
-    Private Sub mnuGridCustomize_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuGridCustomize_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGridCustomize.Click
         MeGridCustomize()
     End Sub
 
-    Private Sub mnuHelpDancerTableFields_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuHelpDancerTableFields_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHelpDancerTableFields.Click
         HelpDatabase.ShowUniqueId(HelpDatabaseX.EnumHelpDataBaseUniqueId.DANCER_TABLE_ENTRY, 0)
     End Sub
 
@@ -548,11 +548,11 @@ Partial Friend Class frmDancerTable
         End Try
     End Sub
 
-    Private Sub mnuAddSeveralCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuAddSeveralCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSeveralCouples.Click
         MeAddSeveralCouples(False)
     End Sub
 
-    Private Sub mnuAddCoupleByNumber_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuAddCoupleByNumber_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddCoupleByNumber.Click
         MeAddCoupleByNumber(False)
     End Sub
 

@@ -491,7 +491,7 @@ Partial Friend Class frmDancerTable
         Public PrefRole2 As Integer
         Public Vaccinated2 As Boolean
     End Structure
-    Private Sub mnuImportFromCsvOrTsv_Click(sender As Object, e As EventArgs)
+    Private Sub mnuImportFromCsvOrTsv_Click(sender As Object, e As EventArgs) Handles mnuImportFromCsvOrTsv.Click
         Dim OtherFlag As Boolean
         Try
             '******************************
@@ -519,16 +519,16 @@ Partial Friend Class frmDancerTable
     ''' <summary>
     ''' Both menu pairs route to the same routine.
     ''' </summary>
-    Private Sub mnuSetFlags_Click(sender As Object, e As EventArgs)
+    Private Sub mnuSetFlags_Click(sender As Object, e As EventArgs) Handles mnuSetFlags.Click
         MeSetOrClearFlags(True)
     End Sub
-    Private Sub mnuClearFlags_Click(sender As Object, e As EventArgs)
+    Private Sub mnuClearFlags_Click(sender As Object, e As EventArgs) Handles mnuClearFlags.Click
         MeSetOrClearFlags(False)
     End Sub
-    Private Sub mnuSetFlags2_Click(sender As Object, e As EventArgs)
+    Private Sub mnuSetFlags2_Click(sender As Object, e As EventArgs) Handles mnuSetFlags2.Click
         MeSetOrClearFlags(True)
     End Sub
-    Private Sub mnuClearFlags2_Click(sender As Object, e As EventArgs)
+    Private Sub mnuClearFlags2_Click(sender As Object, e As EventArgs) Handles mnuClearFlags2.Click
         MeSetOrClearFlags(False)
     End Sub
     ''' <summary>

@@ -74,7 +74,7 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "MeEditTag"
-  Private Sub mnuEditTag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub mnuEditTag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditTag.Click
     MeEditTag()
   End Sub
 
@@ -137,14 +137,14 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "mnuEditTag2_Click"
-  Private Sub mnuEditTag2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub mnuEditTag2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditTag2.Click
     MeEditTag()
   End Sub
 #End Region
 
 #Region "GridView1_CustomDrawCell"
 
-  Private Sub GridView1_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs)
+  Private Sub GridView1_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles GridView1.CustomDrawCell
     Try
 
 
@@ -294,13 +294,13 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "mnuHelpDancerTable_Click"
-  Private Sub mnuHelpDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub mnuHelpDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpDancerTable.Click
     HelpDatabase.ShowUniqueId(7, 0)
   End Sub
 #End Region
 
 #Region "mnuExportToCsvFile_Click"
-  Private Sub mnuExportToCsvFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub mnuExportToCsvFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportToCsvFile.Click
     Dim CancelledFlag As Boolean = False
     Try
 
@@ -330,7 +330,7 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "mnuExportToTextFile_Click"
-  Private Sub mnuExportToTextFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub mnuExportToTextFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportToTextFile.Click
     MeExportToTextFile()
   End Sub
 
@@ -490,20 +490,20 @@ Partial Friend Class frmDancerTable
   End Sub
 #End Region
 
-#Region "mnuAaceAddCoupleByNumber_Click"
-  Private Sub mnuAaceAddCoupleByNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+#Region "mnuSeltedorAddCoupleByNumber_Click"
+  Private Sub mnuSeltedorAddCoupleByNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSeltedorAddCoupleByNumber.Click
     MeAddCoupleByNumber(True)
   End Sub
 #End Region
 
-#Region "mnuAaceAddSeveralCouplesByNumber_Click"
-  Private Sub mnuAaceAddSeveralCouplesByNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+#Region "mnuSeltedorAddSeveralCouplesByNumber_Click"
+  Private Sub mnuSeltedorAddSeveralCouplesByNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSeltedorAddSeveralCouplesByNumber.Click
     MeAddSeveralCouples(True)
   End Sub
 #End Region
 
 #Region "TimerFtt_Tick"
-  Private Sub TimerFtt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub TimerFtt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerFtt.Tick
     ' Stopped first so each start of the timer runs MeActivate once.
     TimerFtt.Stop()
     MeActivate()
@@ -512,13 +512,13 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "mnuViewGridCondensed_Click"
-  Private Sub mnuViewGridCondensed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub mnuViewGridCondensed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewGridCondensed.Click
     SetDisplay(2)
   End Sub
 #End Region
 
 #Region "mnuViewGridStandard_Click"
-  Private Sub mnuViewGridStandard_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub mnuViewGridStandard_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewGridStandard.Click
     SetDisplay(1)
   End Sub
 #End Region

@@ -66,7 +66,7 @@ Partial Friend Class frmDancerTable
 
 #Region "Class Sub-routines"
 
-    Private Sub mnuToolsSetAllCoupleNamesToTheirDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuToolsSetAllCoupleNamesToTheirDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsSetAllCoupleNamesToTheirDefault.Click
         Dim s As String
 
         Try
@@ -194,11 +194,11 @@ Partial Friend Class frmDancerTable
 
     End Sub
 
-    Private Sub mnuGlobalAddDancersFromGlobalDatabaseToDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuGlobalAddDancersFromGlobalDatabaseToDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGlobalAddDancersFromGlobalDatabaseToDancerTable.Click
         MeGlobalDatabaseAddFrom()
     End Sub
 
-    Private Sub mnuAddSelectedDancersToRotationAsAbsent2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAddSelectedDancersToRotationAsAbsent2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddToRotationAsAbsent2.Click
         MeAddAsAbsent()
     End Sub
 
@@ -218,15 +218,15 @@ Partial Friend Class frmDancerTable
 
     End Sub
 
-    Private Sub cmdAddAsAbsentTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddAsAbsentTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAsAbsentTop.Click
         MeAddAsAbsent()
     End Sub
 
-    Private Sub cmdAddAsReadyBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddAsReadyBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAsReadyBottom.Click
         MeAddToRotation()
     End Sub
 
-    Private Sub cmdAddAsAbsentBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddAsAbsentBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAsAbsentBottom.Click
         MeAddAsAbsent()
     End Sub
 
@@ -462,23 +462,23 @@ Partial Friend Class frmDancerTable
 
     End Function
 
-    Private Sub mnuToolsSelectFromRotations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuToolsSelectFromRotations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsSelectFromRotations.Click
         MeSelectFromRotations()
     End Sub
 
-    Private Sub mnuEditAddDancerByGlobalID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditAddDancerByGlobalID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditAddDancerByGlobalID.Click
         MeAddByGlobalId()
     End Sub
 
-    Private Sub mnuEditAddDancersByListOfGlobalIDs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditAddDancersByListOfGlobalIDs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditAddDancersByListOfGlobalIDs.Click
         MeAddDancersByListOfGlobalIDs()
     End Sub
 
-    Private Sub mnuEditAddDancerByGlobalID2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditAddDancerByGlobalID2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditAddDancerByGlobalID2.Click
         MeAddByGlobalId()
     End Sub
 
-    Private Sub mnuEditAddDancersByListOfGlobalIDs2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditAddDancersByListOfGlobalIDs2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditAddDancersByListOfGlobalIDs2.Click
         MeAddDancersByListOfGlobalIDs()
     End Sub
 

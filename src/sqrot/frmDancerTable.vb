@@ -90,8 +90,8 @@ Partial Friend Class frmDancerTable
     Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuExportToCsvFile As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExportToTextFile As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuAaceAddCoupleByNumber As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuAaceAddSeveralCouplesByNumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSeltedorAddCoupleByNumber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSeltedorAddSeveralCouplesByNumber As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TimerFtt As System.Windows.Forms.Timer
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
     Friend WithEvents mnuDisplay As System.Windows.Forms.ToolStripMenuItem

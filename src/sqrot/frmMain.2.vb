@@ -221,7 +221,7 @@ ExitSub:
 
             MenuSetIcon(mnuDatabase, 70)
             MenuSetIcon(mnuGlobalDatabase, 136)
-            MenuSetIcon(mnuCardSetsAtCallator, 117)
+            MenuSetIcon(mnuCardSetsAtCedernet, 117)
             MenuSetIcon(mnuFlagTable, 70)
 
             MenuSetIcon(mnuRotation, 33)

@@ -29,9 +29,7 @@ Partial Class frmMain
     Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuDatabase As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuDashY As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuCardSetsAtCallator As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuAace218CRPOI As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuAace2018CRPTE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCardSetsAtCedernet As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuUpdateHelpDatabaseFromWeb As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuToolsWebAdministratorPage As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblCurrentDatabase2 As System.Windows.Forms.Label

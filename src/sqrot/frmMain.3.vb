@@ -189,14 +189,14 @@ ExitProc:
 
 #End Region
 
-#Region "mnuHelpElbeno_Click"
+#Region "mnuHelpJackson_Click"
 
     '------------------------------------------------------------------------
     ' Show manual
     '------------------------------------------------------------------------
-    Private Sub mnuHelpElbeno_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles mnuHelpElbeno.Click
+    Private Sub mnuHelpJackson_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles mnuHelpJackson.Click
 
-        Call Me.MeShowDocFile(AmpersandX.RemoveAmpersand(mnuHelpElbeno.Text), "sqrot_manual_v21.pdf")
+        Call Me.MeShowDocFile(AmpersandX.RemoveAmpersand(mnuHelpJackson.Text), "sqrot_manual_v21.pdf")
 
     End Sub
 

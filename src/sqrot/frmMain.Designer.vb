@@ -8,7 +8,7 @@ Partial Friend Class frmMain
     Public WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuFaqDatabase As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuDashHelpA As System.Windows.Forms.ToolStripSeparator
-    Public WithEvents mnuHelpElbeno As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpJackson As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuDashHelpAA As System.Windows.Forms.ToolStripSeparator
     Public WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem

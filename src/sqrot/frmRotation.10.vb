@@ -16,7 +16,7 @@ Partial Class frmRotation
 	''' Sends every dancer's status in batches of 50. The timer is stopped and not restarted in this
 	''' method; OkWithSingleUpdateOneDancer starts it again.
 	''' </summary>
-	Private Sub TimerRemoteAccessUpload_Tick(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub TimerRemoteAccessUpload_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerRemoteAccessUpload.Tick
 		' send the status of all dancers to the web server
 
 		Static BusyFlag As Boolean = False
@@ -149,7 +149,7 @@ Partial Class frmRotation
 	''' <summary>
 	''' The response is "Count;entry;entry...", and each entry is "DancerId,Code[,Extra]".
 	''' </summary>
-	Private Sub TimerRemoteAccessDownload_Tick(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub TimerRemoteAccessDownload_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerRemoteAccessDownload.Tick
 		' get the status changes made on the web server and apply them
 
 		Static BusyFlag As Boolean = False
@@ -724,20 +724,20 @@ NextI:
 
 	End Sub
 
-	Private Sub mnuQrCodeShow_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub mnuQrCodeShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuQrCodeShow.Click
 		QrShow()
 	End Sub
 
-	Private Sub mnuQrCodeHide_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub mnuQrCodeHide_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuQrCodeHide.Click
 		QrHide()
 	End Sub
 
 
-	Private Sub PopupQrCodeShow_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub PopupQrCodeShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PopupQrCodeShow.Click
 		QrShow()
 	End Sub
 
-	Private Sub PopupQrCodeHide_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub PopupQrCodeHide_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PopupQrCodeHide.Click
 		QrHide()
 	End Sub
 
@@ -764,7 +764,7 @@ NextI:
 
 	End Sub
 
-	Private Sub GridView1_CustomRowFilter(ByVal sender As Object, ByVal e As RowFilterEventArgs)
+	Private Sub GridView1_CustomRowFilter(ByVal sender As Object, ByVal e As RowFilterEventArgs) Handles GridView1.CustomRowFilter
 		Dim WeakDancerId As Integer
 		Dim StatusVal As Integer
 
@@ -796,7 +796,7 @@ NextI:
 
 	End Sub
 
-	Private Sub chkNormalHideAbsentDancers_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub chkNormalHideAbsentDancers_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkNormalHideAbsentDancers.CheckedChanged
 
 		' Skipped while loading, so setting the box during load does not trigger a reload.
 		' LoadData(3) reruns the row filter.
@@ -807,15 +807,15 @@ NextI:
 
 	End Sub
 
-	Private Sub mnuToolsOptimizeNames_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub mnuToolsOptimizeNames_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuToolsOptimizeNames.Click
 		MeOptimizeNames()
 	End Sub
 
-	Private Sub mnuToolsUnOptimizeNames_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub mnuToolsUnOptimizeNames_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuToolsUnOptimizeNames.Click
 		MeUnOptimizeNames()
 	End Sub
 
-	Private Sub mnuToolsPrintBarcode_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub mnuToolsPrintBarcode_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuToolsPrintBarcode.Click
 		OperatorShowBarcode()
 	End Sub
 

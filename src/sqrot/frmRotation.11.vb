@@ -12,7 +12,7 @@ Partial Friend Class frmRotation
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub SetAllCoupleNamesToTheirDefaultToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SetAllCoupleNamesToTheirDefaultToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuToolsSetAllCoupleNamesToTheirDefault.Click
 
         Dim r, n, ChangeCount As Integer
         Dim Txt As String
@@ -145,7 +145,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuToolsGenerateTipDebug_Click(sender As Object, e As EventArgs)
+    Private Sub mnuToolsGenerateTipDebug_Click(sender As Object, e As EventArgs) Handles mnuToolsGenerateTipDebug.Click
 
         Dim n As Integer
         Dim FlagStr As String
@@ -186,31 +186,31 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuAddASquareToATip_Click(sender As Object, e As EventArgs)
+    Private Sub mnuAddASquareToATip_Click(sender As Object, e As EventArgs) Handles mnuAddASquareToATip.Click
         MeSquareAdd()
     End Sub
 
-    Private Sub mnuToolsSplitAll_Click(sender As Object, e As EventArgs)
+    Private Sub mnuToolsSplitAll_Click(sender As Object, e As EventArgs) Handles mnuToolsSplitAll.Click
         MeSplitAllCouples()
     End Sub
 
-    Private Sub mnuToolsJoinAll_Click(sender As Object, e As EventArgs)
+    Private Sub mnuToolsJoinAll_Click(sender As Object, e As EventArgs) Handles mnuToolsJoinAll.Click
         MeJoinAllCouples()
     End Sub
 
-    Private Sub mnuScannerReadyAbsent_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScannerReadyAbsent_Click(sender As Object, e As EventArgs) Handles mnuScannerReadyAbsent.Click
         ScannerDefaultAction(1)
     End Sub
 
-    Private Sub mnuScannerReadySitoutAbsent_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScannerReadySitoutAbsent_Click(sender As Object, e As EventArgs) Handles mnuScannerReadySitoutAbsent.Click
         ScannerDefaultAction(2)
     End Sub
 
-    Private Sub mnuScannerDefaultAction_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub mnuScannerDefaultAction_MouseEnter(sender As Object, e As EventArgs) Handles mnuScannerDefaultAction.MouseEnter
         ScannerDefaultAction(ScannerActionInd)
     End Sub
 
-    Private Sub mnuStandardSelectFields_Click(sender As Object, e As EventArgs)
+    Private Sub mnuStandardSelectFields_Click(sender As Object, e As EventArgs) Handles mnuStandardSelectFields.Click
         StandardSelectFields()
     End Sub
 
@@ -289,18 +289,18 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuScanCodeLF_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScanCodeLF_Click(sender As Object, e As EventArgs) Handles mnuScanCodeCtrlJ.Click
         ScannerTerminationCode(3)
     End Sub
 
-    Private Sub popupScanner_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub popupScanner_Opening(sender As Object, e As CancelEventArgs) Handles popupScanner.Opening
         ' Reset items are usable only while the scanner is on.
         mnuScannerReset.Enabled = ScannerOnFlag
         popupScannerReset.Visible = ScannerOnFlag
         DashPopScannerReset.Visible = ScannerOnFlag
     End Sub
 
-    Private Sub popupScannerReset_Click(sender As Object, e As EventArgs)
+    Private Sub popupScannerReset_Click(sender As Object, e As EventArgs) Handles popupScannerReset.Click
         ScannerReset(True)
     End Sub
 
@@ -319,7 +319,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuUnHideHiddenDancers_Click(sender As Object, e As EventArgs)
+    Private Sub mnuUnHideHiddenDancers_Click(sender As Object, e As EventArgs) Handles mnuUnHideHiddenDancers.Click
         MeUnhideHiddenDancers()
     End Sub
 
@@ -361,7 +361,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub chkCondensedGroupByCouple_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkCondensedGroupByCouple_CheckedChanged(sender As Object, e As EventArgs) Handles chkCondensedGroupByCouple.CheckedChanged
 
         ' This ignores CheckedChanged raised while the form is loading and setting the box in
         ' code, which would otherwise reload the grid early.
@@ -509,32 +509,32 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuGenerateAllSinglesTip_Click(sender As Object, e As EventArgs)
+    Private Sub mnuGenerateAllSinglesTip_Click(sender As Object, e As EventArgs) Handles mnuGenerateAllSinglesTip.Click
         MeGenerateNextTip(4)
     End Sub
 
-    Private Sub ShowPaidToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ShowPaidToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowPaidToolStripMenuItem.Click
         ' The toggle is saved right away, so the setting persists with the rotation.
         CurRotationRec.ShowPaidFlag = Not CurRotationRec.ShowPaidFlag
         RotationRecWrite(CurRotationRec)
     End Sub
 
-    Private Sub ShowVaccinatedToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ShowVaccinatedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowVaccinatedToolStripMenuItem.Click
         CurRotationRec.ShowVaccinatedFlag = Not CurRotationRec.ShowVaccinatedFlag
         RotationRecWrite(CurRotationRec)
     End Sub
 
-    Private Sub DancerInfoFlagsToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub DancerInfoFlagsToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs) Handles DancerInfoFlagsToolStripMenuItem.DropDownOpening
         ' Check marks are synced from the rotation record each time the menu opens.
         MenuCheckItem(ShowPaidToolStripMenuItem, CurRotationRec.ShowPaidFlag)
         MenuCheckItem(ShowVaccinatedToolStripMenuItem, CurRotationRec.ShowVaccinatedFlag)
     End Sub
 
-    Private Sub mnuHelpLastScan2_Click(sender As Object, e As EventArgs)
+    Private Sub mnuHelpLastScan2_Click(sender As Object, e As EventArgs) Handles mnuHelpLastScan2.Click
         HelpDatabase.ShowUniqueId(HelpDatabaseX.CustomMsgId.HELP_LAST_SCAN, 0)
     End Sub
 
-    Private Sub mnuScannerPreferences_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScannerPreferences_Click(sender As Object, e As EventArgs) Handles mnuScannerPreferences.Click
         ScannerPreferences()
     End Sub
 
@@ -546,11 +546,11 @@ Partial Friend Class frmRotation
         SQROTX.RefreshScannerPopup()
     End Sub
 
-    Private Sub mnuPopupScannerPreferences_Click(sender As Object, e As EventArgs)
+    Private Sub mnuPopupScannerPreferences_Click(sender As Object, e As EventArgs) Handles mnuPopupScannerPreferences.Click
         ScannerPreferences()
     End Sub
 
-    Private Sub mnuToolsUploadSelectedDancersToGlobalDb_Click(sender As Object, e As EventArgs)
+    Private Sub mnuToolsUploadSelectedDancersToGlobalDb_Click(sender As Object, e As EventArgs) Handles mnuToolsUploadSelectedDancersToGlobalDb.Click
         UploadFromRotationToGlobalDatabase()
     End Sub
 

@@ -136,10 +136,10 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub mnuHelpMultiLevelDance_Click(sender As Object, e As EventArgs)
+    Private Sub mnuHelpMultiLevelDance_Click(sender As Object, e As EventArgs) Handles mnuHelpMultiLevelDance.Click
         HelpDatabase.ShowUniqueId(1008, 0)
     End Sub
-    Private Sub mnuPopupTipNumberFont_Click(sender As Object, e As EventArgs)
+    Private Sub mnuPopupTipNumberFont_Click(sender As Object, e As EventArgs) Handles mnuPopupTipNumberFont.Click
         TipNumberFontChange()
     End Sub
 
@@ -161,20 +161,20 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub mnuDisplayNextTipFont_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDisplayNextTipFont_Click(sender As Object, e As EventArgs) Handles mnuDisplayNextTipFont.Click
         TipNumberFontChange()
     End Sub
-    Private Sub mnuEditAnyNoPreference_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEditAnyNoPreference_Click(sender As Object, e As EventArgs) Handles mnuEditAnyNoPreference.Click
         OperatorUpdateRole(3, 3)
     End Sub
-    Private Sub mnuEditAnyPreferBoy_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEditAnyPreferBoy_Click(sender As Object, e As EventArgs) Handles mnuEditAnyPreferBoy.Click
         OperatorUpdateRole(3, 1)
     End Sub
-    Private Sub mnuEditAnyPreferGirl_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEditAnyPreferGirl_Click(sender As Object, e As EventArgs) Handles mnuEditAnyPreferGirl.Click
         OperatorUpdateRole(3, 2)
     End Sub
 
-    Private Sub mnuEditDescription_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEditDescription_Click(sender As Object, e As EventArgs) Handles mnuEditDescription.Click
         Dim success As Boolean
         RotationRename(Me, CurRotationRec.RotationId, success)
         If success Then AfterEditInfo()
@@ -211,11 +211,11 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub mnuScannerReset_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScannerReset_Click(sender As Object, e As EventArgs) Handles mnuScannerReset.Click
         ScannerReset(True)
     End Sub
 
-    Private Sub TimerShared_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerShared_Tick(sender As Object, e As EventArgs) Handles TimerShared.Tick
         If SlaveExitProgramFlag Then
             Exit Sub
         End If
@@ -568,7 +568,7 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub TimerSlaveOpenTipOpen_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerSlaveOpenTipOpen_Tick(sender As Object, e As EventArgs) Handles TimerSlaveOpenTipOpen.Tick
         TimerSlaveOpenTipOpen.Stop()
         TipOpenWindowShow()
     End Sub
@@ -604,7 +604,7 @@ Partial Friend Class frmRotation
         id(1) = DancerId
         OperatorRemoveTwo(id, 1, False, True, False)
     End Sub
-    Private Sub TimerSlaveOpenTipClose_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerSlaveOpenTipClose_Tick(sender As Object, e As EventArgs) Handles TimerSlaveOpenTipClose.Tick
         TimerSlaveOpenTipClose.Stop()
         If OpenTipLoadedFlag Then
             FormTipOpen.InvokeClose()

@@ -174,7 +174,7 @@ Partial Friend Class frmRotation
         End Try
     End Sub 'AFterStatusUpdates
 
-    Private Sub mnuCondensedStyleMinimal_Click(sender As Object, e As System.EventArgs)
+    Private Sub mnuCondensedStyleMinimal_Click(sender As Object, e As System.EventArgs) Handles mnuCondensedStyleMinimal.Click
 
         Grid2StyleMinimalFlag = Not (Grid2StyleMinimalFlag)
 
@@ -229,7 +229,7 @@ Partial Friend Class frmRotation
         End Try
     End Sub 'ScannerDebugAppend
 
-    Private Sub TimerScannerBuffer_Tick(sender As System.Object, e As System.EventArgs)
+    Private Sub TimerScannerBuffer_Tick(sender As System.Object, e As System.EventArgs) Handles TimerScannerBuffer.Tick
         Static Running As Boolean = False
 
         ' A tick that arrives while an earlier one is still running is dropped, for instance while
@@ -392,7 +392,7 @@ Partial Friend Class frmRotation
 
     End Sub 'TimerScannerBuffer_Tick
 
-    Private Sub cmdTestScannerDebug_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdTestScannerDebug_Click(sender As System.Object, e As System.EventArgs) Handles cmdTestScannerDebug.Click
 
         SetFocusToGrid()
 
@@ -400,7 +400,7 @@ Partial Friend Class frmRotation
 
     End Sub 'cmdTestScannerDebug_Click
 
-    Private Sub cmdTestTraceAppend_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdTestTraceAppend_Click(sender As System.Object, e As System.EventArgs) Handles cmdTestTraceAppend.Click
 
         SetFocusToGrid()
 
@@ -413,7 +413,7 @@ Partial Friend Class frmRotation
     ''' Runs for every key down. Setting CancelFlag True keeps the key from reaching the focused
     ''' control, and the static locals carry the scan across calls.
     ''' </summary>
-    Private Sub KeysHook_KeyDown(CurKey As System.Windows.Forms.Keys, ByRef CancelFlag As Boolean)
+    Private Sub KeysHook_KeyDown(CurKey As System.Windows.Forms.Keys, ByRef CancelFlag As Boolean) Handles KeysHook.KeyDown
         '* barcode prefix state: 1 = wait for slash, 2 = wait for Z, 3 = reading barcode
         Static KeyDebugState As Integer = 1
         Static ScannerBufferString As New StringBuilder()
@@ -713,13 +713,13 @@ Partial Friend Class frmRotation
 
     End Sub 'KeysHook_KeyDown()
 
-    Private Sub cmdScannerReset_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdScannerReset_Click(sender As System.Object, e As System.EventArgs) Handles cmdScannerReset.Click
 
         ScannerReset(True)
 
     End Sub 'cmdScannerReset_Click
 
-    Private Sub mnuPopupViewCurrentTip_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuPopupViewCurrentTip_Click(sender As System.Object, e As System.EventArgs) Handles mnuPopupTipCurrent.Click
 
         '* display tip
         MeDisplayCurrentTip()
@@ -745,25 +745,25 @@ Partial Friend Class frmRotation
         End Try
     End Sub 'RemoteAccessOffAndDelete
 
-    Private Sub mnuRemoteAccessOffAndDelete_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuRemoteAccessOffAndDelete_Click(sender As System.Object, e As System.EventArgs) Handles mnuRemoteAccessOffAndDelete.Click
 
         RemoteAccessOffAndDelete()
 
     End Sub
 
-    Private Sub PopupRemoteAccessOffAndDelete_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub PopupRemoteAccessOffAndDelete_Click(sender As System.Object, e As System.EventArgs) Handles PopupRemoteAccessOffAndDelete.Click
 
         RemoteAccessOffAndDelete()
 
     End Sub
 
-    Private Sub mnuPopupTipUndoLast_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuPopupTipUndoLast_Click(sender As System.Object, e As System.EventArgs) Handles mnuPopupTipUndoLast.Click
 
         TipUndoCurrent(0)
     End Sub 'mnuPopupTipUndoLast_Click
 
 
-    Private Sub mnuLastThenFirst_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuLastThenFirst_Click(sender As System.Object, e As System.EventArgs) Handles mnuLastThenFirst.Click
         Try
             '* ignore event if check mark changed by program as opposed to a user click
             If LoadIpFlag Then Exit Try
@@ -828,7 +828,7 @@ Partial Friend Class frmRotation
     End Function 'RotationPartnerNameFromPartnerId
 
     Private Sub mnuPopupScannerDebuggerOn_Click(sender As System.Object, _
-                                                e As System.EventArgs)
+                                                e As System.EventArgs) Handles mnuPopupScannerDebuggerOn.Click
         If SQROTX.ScannerDebugFlag Then
             Exit Sub
         End If
@@ -838,7 +838,7 @@ Partial Friend Class frmRotation
     End Sub 'mnuPopupScannerDebuggerOn_Click
 
     Private Sub mnuPopupScannerDebuggerOff_Click(sender As System.Object, _
-                                                 e As System.EventArgs)
+                                                 e As System.EventArgs) Handles mnuPopupScannerDebuggerOff.Click
         If Not (SQROTX.ScannerDebugFlag) Then
             Exit Sub
         End If
@@ -848,7 +848,7 @@ Partial Friend Class frmRotation
     End Sub 'mnuPopupScannerDebuggerOff_Click
 
 
-    Private Sub mnuTipGenerateIgnorePreferPreferences_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuTipGenerateIgnorePreferPreferences_Click(sender As System.Object, e As System.EventArgs) Handles mnuTipGenerateIgnorePreferPreferences.Click
         MeGenerateNextTip(6)
     End Sub 'mnuTipGenerateIgnorePreferPreferences_Click
 End Class

@@ -366,7 +366,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuTipCurrent_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub mnuTipCurrent_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles mnuTipCurrent.Click
         Call MeDisplayCurrentTip()
     End Sub
 
@@ -386,11 +386,11 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuTipGenerate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipGenerate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipGenerate.Click
         Call MeGenerateNextTip(0)
     End Sub
 
-    Private Sub mnuTipOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipOpen.Click
         Call MeTipOpen()
     End Sub
 
@@ -464,11 +464,11 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuTipUndoAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipUndoAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipUndoAll.Click
         Call TipUndoAll()
     End Sub
 
-    Private Sub mnuTipUndoLast_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipUndoLast_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipUndoLast.Click
         Call TipUndoCurrent(0)
     End Sub
 

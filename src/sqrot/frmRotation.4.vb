@@ -239,7 +239,7 @@ Partial Friend Class frmRotation
 
 #End Region
     '-------------------------------------------------------------------------------
-    Private Sub mnuDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDancerTable.Click
         MeDancerTable()
     End Sub
     '-------------------------------------------------------------------------------
@@ -281,28 +281,28 @@ Partial Friend Class frmRotation
         End Try
     End Sub
     '-----------------------------------------------------------------------------------------------
-    Private Sub mnuStatusBarSingles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuStatusBarSingles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStatusBarSingles.Click
         CurDynamicRec.StatusBarType = 1
         AfterDisplayChange()
     End Sub
     '-----------------------------------------------------------------------------------------------
-    Private Sub mnuStatusBarCouples_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuStatusBarCouples_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStatusBarCouples.Click
         CurDynamicRec.StatusBarType = 2
         AfterDisplayChange()
     End Sub
     '-----------------------------------------------------------------------------------------------
-    Private Sub GridView1_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs)
+    Private Sub GridView1_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView1.FocusedRowChanged
         'current row changed
         GridView1.Invalidate()
         UpdateButtons()
     End Sub
 
-    Private Sub GridView1_RowCountChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GridView1_RowCountChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridView1.RowCountChanged
         GridView1.Invalidate()
         UpdateButtons()
     End Sub
 
-    Private Sub GridView1_SelectionChanged(ByVal sender As Object, ByVal e As DevExpress.Data.SelectionChangedEventArgs)
+    Private Sub GridView1_SelectionChanged(ByVal sender As Object, ByVal e As DevExpress.Data.SelectionChangedEventArgs) Handles GridView1.SelectionChanged
         GridView1.Invalidate()
         UpdateButtons()
     End Sub
@@ -350,7 +350,7 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub mnuEditDancerInDancerDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditDancerInDancerDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditDancerInDancerDatabase.Click
         OperatorEditInRotationDatabase()
     End Sub
 
@@ -398,7 +398,7 @@ Partial Friend Class frmRotation
 
     End Sub
     '------------------------------------------------------------------------------------------
-    Private Sub mnuImportDancerListFromExistingRotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuImportDancerListFromExistingRotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportDancerListFromExistingRotation.Click
         MeImportDancerListFromExistingRotation()
     End Sub
 

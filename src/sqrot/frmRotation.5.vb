@@ -651,7 +651,7 @@ Partial Class frmRotation
     End Sub
 
 
-    Private Sub mnuStandardColumnsDefault_Click_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuStandardColumnsDefault_Click_Click(sender As System.Object, e As System.EventArgs) Handles mnuStandardColumnsDefault.Click
         ' The columns are reset to the defaults before best fit, so widths are sized for the
         ' default column set and not the previous one.
         XtraGridColumnsX.XtraGridColumnsDefaultAll(Me, GridControl1, MeGridInfo)

@@ -192,7 +192,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub GridView2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GridView2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridView2.DoubleClick
 
         Try
             If (XtraGridDoubleClickOkay(GridControl2) = True) Then
@@ -205,7 +205,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub GridView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridView2.MouseUp
 
         If (e.Button = Windows.Forms.MouseButtons.Right) Then
             Try
@@ -405,7 +405,7 @@ Partial Friend Class frmRotation
         End Try
     End Sub
 
-    Private Sub mnuCondensedFontSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCondensedFontSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCondensedFontSize.Click
         Try
             XtraGridFontsizeX.XtraGridFontsizeSelect(Me, GridControl2)
             Grid2FontAfterChange()
@@ -433,7 +433,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuCondensedNumberOfColumns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCondensedNumberOfColumns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCondensedNumberOfColumns.Click
         Dim ItemModifiedFlag As Boolean
 
         Try
@@ -513,7 +513,7 @@ Partial Friend Class frmRotation
 
     End Function
 
-    Private Sub mnuShowToolbar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuShowToolbar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowToolbar.Click
 
         ShowToolbarFlag = Not ShowToolbarFlag
         mnuShowToolbar.Checked = ShowToolbarFlag
@@ -553,7 +553,7 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuPreferencesThisRotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPreferencesThisRotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreferencesThisRotation.Click
         MePreferencesThisRotation()
     End Sub
 
@@ -664,25 +664,25 @@ Partial Friend Class frmRotation
 
     End Sub
 
-    Private Sub mnuGenerateStarTipA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuGenerateStarTipA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGenerateStarTipA.Click
         MeGenerateNextTip(GenNextTipWrapperX.TIPTYPE.STAR_TIP_A)
     End Sub
 
-    Private Sub mnuGenerateStarTipB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuGenerateStarTipB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGenerateStarTipB.Click
         MeGenerateNextTip(GenNextTipWrapperX.TIPTYPE.STAR_TIP_B)
     End Sub
 
-    Private Sub mnuGenerateStarTipC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuGenerateStarTipC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGenerateStarTipC.Click
         MeGenerateNextTip(GenNextTipWrapperX.TIPTYPE.STAR_TIP_C)
     End Sub
 
-    Private Sub mnuBarcodes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBarcodes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBarcodes.Click
         ' The current rotation id is written to the registry before BarcodesShow runs.
         RegistryX.RegistryWriteInt32("DynamicRotationId", CurRotationRec.RotationId)
         BarcodesShow()
     End Sub
 
-    Private Sub mnuStandardCustomize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuStandardCustomize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStandardCustomize.Click
         MeGridCustomize()
     End Sub
 

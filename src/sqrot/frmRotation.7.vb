@@ -121,7 +121,7 @@ Partial Class frmRotation
 
     '2011-11-18
 
-    Private Sub GridView1_CustomDrawCell(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs)
+    Private Sub GridView1_CustomDrawCell(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles GridView1.CustomDrawCell
         '2011-11-18 new sub...move from Paint to here
         Try
             ' While LoadDataIpFlag is set, cells are left to default painting, because the
@@ -485,7 +485,7 @@ Partial Class frmRotation
     ''' Statistics cover only the first selected dancer, because GetSelectedIds fills from index 1.
     ''' With nothing selected, -1 is passed, which requests all dancers.
     ''' </summary>
-    Private Sub mnuStatisticsGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuStatisticsGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStatisticsGrid.Click
 
         Dim PresentatorId As Integer
         Dim SelectedIdArray() As Integer
@@ -504,7 +504,7 @@ Partial Class frmRotation
 
     End Sub
 
-    Private Sub mnuGenerateNTips_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuGenerateNTips_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGenerateNTips.Click
         MeGenerateNTips()
     End Sub
     ''' <summary>

@@ -381,46 +381,46 @@ ExitProc:
         End Try
     End Sub
 
-    Private Sub GridView2_FocusedColumnChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedColumnChangedEventArgs)
+    Private Sub GridView2_FocusedColumnChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedColumnChangedEventArgs) Handles GridView2.FocusedColumnChanged
         UpdateButtons()
     End Sub
 
-    Private Sub GridView2_FocusedRowChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs)
+    Private Sub GridView2_FocusedRowChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView2.FocusedRowChanged
         UpdateButtons()
     End Sub
 
-    Private Sub GridView2_RowCountChanged(sender As Object, e As EventArgs)
+    Private Sub GridView2_RowCountChanged(sender As Object, e As EventArgs) Handles GridView2.RowCountChanged
         UpdateButtons()
     End Sub
 
-    Private Sub GridView2_SelectionChanged(sender As Object, e As DevExpress.Data.SelectionChangedEventArgs)
+    Private Sub GridView2_SelectionChanged(sender As Object, e As DevExpress.Data.SelectionChangedEventArgs) Handles GridView2.SelectionChanged
         UpdateButtons()
     End Sub
 
-    Private Sub mnuHelpRotation_Click(sender As Object, e As EventArgs)
+    Private Sub mnuHelpRotation_Click(sender As Object, e As EventArgs) Handles mnuHelpRotation.Click
         HelpDatabase.ShowUniqueId(EnumHelpId.HLP_ROTATION, 0)
     End Sub
 
-    Private Sub mnuRemoteAccessHandyPage_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRemoteAccessHandyPage_Click(sender As Object, e As EventArgs) Handles mnuRemoteAccessHandyPage.Click
         ShellRoutX.ShellOpenUrl("https://www.rotation-service.example/rotation")
     End Sub
 
-    Private Sub mnuRemoteAccessRotationList_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRemoteAccessRotationList_Click(sender As Object, e As EventArgs) Handles mnuRemoteAccessRotationList.Click
         ShowRemoteAccessRotationList()
     End Sub
     Private Sub ShowRemoteAccessRotationList()
         ShellRoutX.ShellOpenUrl("https://www.rotation-service.example/rotation/private/rotation_list.php")
     End Sub
 
-    Private Sub mnuHelpRemoteAccess_Click(sender As Object, e As EventArgs)
+    Private Sub mnuHelpRemoteAccess_Click(sender As Object, e As EventArgs) Handles mnuHelpRemoteAccess.Click
         HelpDatabase.ShowUniqueId(EnumHelpId.HLP_REMOTE_ACCESS, 0)
     End Sub
 
-    Private Sub mnuHelpScanner_Click(sender As Object, e As EventArgs)
+    Private Sub mnuHelpScanner_Click(sender As Object, e As EventArgs) Handles mnuHelpScanner.Click
         HelpDatabase.ShowUniqueId(EnumHelpId.HLP_SCANNER, 0)
     End Sub
 
-    Private Sub mnuDeleteRotation_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDeleteRotation_Click(sender As Object, e As EventArgs) Handles mnuDeleteRotation.Click
         Dim Prompt As String
 
         ScannerDropPush()
@@ -442,25 +442,25 @@ ExitProc:
 
     End Sub
 
-    Private Sub mnuScannerDebuggerOn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuScannerDebuggerOn_Click(sender As System.Object, e As System.EventArgs) Handles mnuScannerDebuggerOn.Click
         If ScannerDebugFlag = True Then Exit Sub
 
         ScannerDebugOnOff(True)
     End Sub
 
-    Private Sub mnuScannerDebuggerOff_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuScannerDebuggerOff_Click(sender As System.Object, e As System.EventArgs) Handles mnuScannerDebuggerOff.Click
         If ScannerDebugFlag = False Then Exit Sub
 
         ScannerDebugOnOff(False)
     End Sub
 
-    Private Sub mnuScannerOn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuScannerOn_Click(sender As System.Object, e As System.EventArgs) Handles mnuScannerOn.Click
         If ScannerOnFlag = True Then Exit Sub
 
         ScannerOnOff(True)
     End Sub
 
-    Private Sub mnuScannerOff_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuScannerOff_Click(sender As System.Object, e As System.EventArgs) Handles mnuScannerOff.Click
         If ScannerOnFlag = False Then Exit Sub
 
         ScannerOnOff(False)
@@ -470,43 +470,43 @@ ExitProc:
     ''' Re-selecting the current state does nothing, which avoids a second connection test and
     ''' upload.
     ''' </summary>
-    Private Sub mnuRemoteAccessOn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuRemoteAccessOn_Click(sender As System.Object, e As System.EventArgs) Handles mnuRemoteAccessOn.Click
         If RemoteAccessOnFlag = True Then Exit Sub
 
         RemoteAccessOnOff(True)
     End Sub
 
-    Private Sub mnuRemoteAccessOff_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuRemoteAccessOff_Click(sender As System.Object, e As System.EventArgs) Handles mnuRemoteAccessOff.Click
         If RemoteAccessOnFlag = False Then Exit Sub
 
         RemoteAccessOnOff(False)
     End Sub
 
-    Private Sub PopupScannerOn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub PopupScannerOn_Click(sender As System.Object, e As System.EventArgs) Handles PopupScannerOn.Click
         If ScannerOnFlag = True Then Exit Sub
 
         ScannerOnOff(True)
     End Sub
 
-    Private Sub PopupScannerOff_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub PopupScannerOff_Click(sender As System.Object, e As System.EventArgs) Handles PopupScannerOff.Click
         If ScannerOnFlag = False Then Exit Sub
 
         ScannerOnOff(False)
     End Sub
 
-    Private Sub PopupRemoteAccessOn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub PopupRemoteAccessOn_Click(sender As System.Object, e As System.EventArgs) Handles PopupRemoteAccessOn.Click
         If RemoteAccessOnFlag = True Then Exit Sub
 
         RemoteAccessOnOff(True)
     End Sub
 
-    Private Sub PopupRemoteAccessOff_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub PopupRemoteAccessOff_Click(sender As System.Object, e As System.EventArgs) Handles PopupRemoteAccessOff.Click
         If RemoteAccessOnFlag = False Then Exit Sub
 
         RemoteAccessOnOff(False)
     End Sub
 
-    Private Sub GridView1_GroupLevelStyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.GroupLevelStyleEventArgs)
+    Private Sub GridView1_GroupLevelStyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.GroupLevelStyleEventArgs) Handles GridView1.GroupLevelStyle
         ' The expand and collapse buttons apply only to GridControl1, so they are hidden while it
         ' is not shown.
         If GridControl1.Visible = True Then
@@ -517,11 +517,11 @@ ExitProc:
         End If
     End Sub
 
-    Private Sub cmdGridExpandAll_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdGridExpandAll_Click(sender As Object, e As System.EventArgs) Handles cmdGridExpandAll.Click
         XtraGridGroupsExpandAll(GridControl1)
     End Sub
 
-    Private Sub cmdGridCollapseAll_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdGridCollapseAll_Click(sender As Object, e As System.EventArgs) Handles cmdGridCollapseAll.Click
         XtraGridGroupsCollapseAll(GridControl1)
     End Sub
 
@@ -579,7 +579,7 @@ ExitProc:
         BusyFlag = False
     End Sub
 
-    Private Sub chkNormalGroupByCouple_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkNormalGroupByCouple_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkNormalGroupByCouple.CheckedChanged
         ' This suppresses regrouping while the checkbox is set during loading.
         If LoadIpFlag = True Then Exit Sub
 

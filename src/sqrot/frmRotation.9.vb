@@ -73,13 +73,13 @@ Partial Class frmRotation
 
     End Sub
 
-    Private Sub mnuStandardFontSize_Click(sender As Object, e As EventArgs)
+    Private Sub mnuStandardFontSize_Click(sender As Object, e As EventArgs) Handles mnuStandardFontSize.Click
         ' Column widths are refitted after the font size changes.
         Call XtraGridFontsizeX.XtraGridFontsizeSelect(Me, GridControl1)
         Call XtraGridRout1X.XtraGridApplyBestFitAllColumns(GridControl1)
     End Sub
 
-    Private Sub mnuRemoveAlwaysAbsentDancers_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRemoveAlwaysAbsentDancers_Click(sender As Object, e As EventArgs) Handles mnuRemoveAlwaysAbsentDancers.Click
         '**************************************************************************************************************************
         ' Removes all dancers who have never danced from the rotation
         '**************************************************************************************************************************
@@ -474,7 +474,7 @@ Partial Class frmRotation
         '
     End Sub
 
-    Private Sub TimerNextTip_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerNextTip_Tick(sender As Object, e As EventArgs) Handles TimerNextTip.Tick
         '*****************************************************************************************************************************
         'called to reduce screen draw time when loading new rotation
         '*****************************************************************************************************************************
@@ -485,7 +485,7 @@ Partial Class frmRotation
         End If
     End Sub
 
-    Private Sub TimerControlKey_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerControlKey_Tick(sender As Object, e As EventArgs) Handles TimerControlKey.Tick
         '*****************************************************************************************************************************
         ' Apparently, timer goes off quickly and then the vb.net message loop is clogged while the key is pressed some # of ms.
         ' Using the control key, plus a function key we cannot find, because we cannot disable the control key
@@ -535,7 +535,7 @@ Partial Class frmRotation
         '
     End Sub
 
-    Private Sub mnuScannerEmulatorNew_Click(sender As Object, e As EventArgs)
+    Private Sub mnuScannerEmulatorNew_Click(sender As Object, e As EventArgs) Handles mnuScannerEmulator.Click
         Call SQROTX.ScannerEmulatorOpen()
     End Sub
 
@@ -846,7 +846,7 @@ ExitPoint:
         End Try
     End Sub
 
-    Private Sub mnuQuickUpdate_Click(sender As Object, e As EventArgs)
+    Private Sub mnuQuickUpdate_Click(sender As Object, e As EventArgs) Handles mnuQuickUpdate.Click
         Call MeQuickUpdate()
     End Sub
 

@@ -82,7 +82,7 @@ Public Class frmScannerDebug
         ' Remove caret from box
         Dim res As Int32 = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
     End Sub
-    Private Sub mnuClose_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdHidden.Click
         Me.Close()
     End Sub
 

@@ -41,15 +41,15 @@ Partial Friend Class frmTipDisplay
         FtHs = False
 	End Sub
 	
-    Private Sub mnuSwapCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuSwapCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSwapCouples.Click
         MeSwapTwoCouples()
     End Sub
 
-    Private Sub mnuSwapSquares_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuSwapSquares_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSwapSquares.Click
         MeSwapTwoSquares()
     End Sub
 
-    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         '^^^^^ A Reentrancy Toggle ^^^
         Static TmeRtnTableRunning As Boolean = False
 
@@ -133,7 +133,7 @@ Partial Friend Class frmTipDisplay
         MpRtnTableRunning = False
     End Sub
 
-    Private Sub Me_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Me_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         Try
             ' Both flags stay True until the first Activated finishes its one-time setup.
             ThisFormFtt = True
@@ -214,7 +214,7 @@ Partial Friend Class frmTipDisplay
         End Try
     End Sub
 
-    Private Sub Me_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Me_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Only a close by the user is blocked. A close from code or from Windows still goes
             ' through. A disabled mnuClose marks protected mode here.
@@ -232,7 +232,7 @@ Partial Friend Class frmTipDisplay
         End Try
     End Sub
 
-    Private Sub Me_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Me_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
         ' Resizes that happen before the first activation finishes are ignored.
         If SQROTX.TipDisplayLoadedFlag Then MeResize()
     End Sub
@@ -396,7 +396,7 @@ Partial Friend Class frmTipDisplay
         End Try
     End Sub
 
-    Private Sub Me_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Me_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' Timers are stopped before the settings are written, so no tick runs against a
             ' closing form.
@@ -420,49 +420,49 @@ Partial Friend Class frmTipDisplay
         End Try
     End Sub
 
-    Private Sub mnuNextTipOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuNextTipOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuNextTipOpen.Click
         MeTipNextOpen()
     End Sub
 
-    Private Sub mnuTipChangeNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipChangeNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipChangeNext.Click
         ' On the last tip, ChangeTip ignores the out-of-range number, so nothing happens. The same
         ' holds for Previous on tip 1.
         Call ChangeTip(TipToDisplay + 1)
     End Sub
 
-    Private Sub mnuTipChangePrevious_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipChangePrevious_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipChangePrevious.Click
         Call ChangeTip(TipToDisplay - 1)
     End Sub
 
-    Private Sub mnuTipChangeSpecific_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipChangeSpecific_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipChangeSpecific.Click
         Call DoSpecificTip()
     End Sub
 
-    Private Sub mnuTipChangeFirst_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipChangeFirst_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipChangeFirst.Click
         Call ChangeTip(1)
     End Sub
-    Private Sub mnuTipChangeLast_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuTipChangeLast_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTipChangeLast.Click
         Call ChangeTip(SQROTX.NumberOfTips)
     End Sub
 
-    Private Sub mnuDispByName_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuDispByName_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDispByName.Click
         DoDisplay(2)
     End Sub
 
-    Private Sub mnuDispBySquare_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuDispBySquare_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDispBySquare.Click
         DoDisplay(1)
     End Sub
-    Private Sub mnuClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuClose.Click
         Me.Close()
     End Sub
-    Private Sub mnuCustomize_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuCustomize_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCustomize.Click
         ' ====================================================================
         '       CUSTOMIZE THE TIP
         ' ====================================================================
         HtmlCustomize()
     End Sub
 
-    Private Sub mnuGenerateNextTip_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuGenerateNextTip_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGenerateNextTip.Click
         ' =================================================================
         ' GENERATE THE NEXT TIP FROM THE MENU ITEM
         ' =================================================================
@@ -472,10 +472,10 @@ Partial Friend Class frmTipDisplay
         '------------------------------------
         UpdateMinuteGenerated()
     End Sub
-    Private Sub mnuProtect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuProtect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProtect.Click
         Call DoProtectMode()
     End Sub
-    Private Sub TimerMinuteGenerated_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TimerMinuteGenerated_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerMinuteGenerated.Tick
         Call UpdateMinuteGenerated()
     End Sub
     ''' <summary>

@@ -333,7 +333,7 @@ ExitSub:
 		
 	End Sub
 	
-	Private Sub Toolbar1_ButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ToolStripItemClickedEventArgs)
+	Private Sub Toolbar1_ButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles Toolbar1.ItemClicked
 		' Static guard against re-entry while a button's action is still running.
 		Static Busy As Boolean = False
 		If Busy Then Exit Sub

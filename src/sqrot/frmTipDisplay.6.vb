@@ -161,7 +161,7 @@ Partial Friend Class frmTipDisplay
 
    End Sub
    Private Sub Me_KeyDown(ByVal sender As Object, _
-                          ByVal EventArgs As System.Windows.Forms.KeyEventArgs)
+                          ByVal EventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
       Try
          ' When the WebBrowser has focus, its keys are handled through WebBrowserPreviewKeyDown,
          ' so they are skipped here.

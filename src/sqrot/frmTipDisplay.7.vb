@@ -52,10 +52,10 @@ Partial Friend Class frmTipDisplay
         End Try
         IsPlusFlag = False
     End Sub
-    Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.LostFocus
         TipDisplayHasFocusFlag = False
     End Sub
-    Private Sub Me_GotFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Me_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.GotFocus
         TipDisplayHasFocusFlag = True
     End Sub
 

@@ -723,7 +723,7 @@ Msg, NPOSSIBLE, Answers, DefaultAnswer, MyMsgBox2X.MMB2.CUSTOM, 848, 64)
         End Try
     End Sub
 
-    Private Sub Me_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Me_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         Dim MsgBox2y As Integer
         Dim MsgText As String
 
