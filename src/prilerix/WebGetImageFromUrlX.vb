@@ -23,7 +23,7 @@ Module WebGetImageFromUrlX
             ' With no protocol, bit 8 shows a message and the 1x1 placeholder bitmap is returned.
             If Not HasProtocol(Url, 8) Then GoTo BailOut
 
-            Dim myRequest = CType(WebRequest.Create(Url), HttpWebRequest)
+            Dim myRequest = CType(WebRequest.Create(WebHostMap(Url)), HttpWebRequest)
 
             'dont cache the request
             'use the current windows Logon user credentials when connecting to

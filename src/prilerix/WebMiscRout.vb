@@ -46,7 +46,10 @@ Public Module WebMiscRout
             Do While GotConnection
                 GotConnection = False
 
-                If Not My.Computer.Network.IsAvailable() Then
+                ' With the WebStandIn setting the check is one page request to the stand-in.
+                Dim Url As String = WebHostMap("https://www.google.com")
+                Dim StandInFlag As Boolean = (Url <> "https://www.google.com")
+                If Not StandInFlag AndAlso Not My.Computer.Network.IsAvailable() Then
                     EnumFailureTmp = EnumFailure.NETWORK_NOT_AVAILABLE
                     ' Skips the ping and the web request and goes straight to the report.
                     GoTo L1
@@ -55,11 +58,10 @@ Public Module WebMiscRout
                 Const TimeOutSec As Integer = 20
 
                 'googles public DNS ping is 8.8.8.8 (very reliable)
-                If My.Computer.Network.Ping("8.8.8.8") Then Return True
+                If Not StandInFlag AndAlso My.Computer.Network.Ping("8.8.8.8") Then Return True
 
 
                 'may not work if "deny google" is enabled on the firewall
-                Dim Url As String = "https://www.google.com"
 
                 Dim myRequest As WebRequest = WebRequest.Create(New Uri(Url))
                 With myRequest
@@ -77,7 +79,7 @@ Public Module WebMiscRout
                 myRequest = Nothing
 
                 ' A failed page request still counts as success if the host name answers a ping.
-                If EnumFailureTmp <> EnumFailure.SUCCESS Then
+                If EnumFailureTmp <> EnumFailure.SUCCESS AndAlso Not StandInFlag Then
                     If My.Computer.Network.Ping("www.google.com") Then
                         EnumFailureTmp = EnumFailure.SUCCESS
                     End If
@@ -150,6 +152,7 @@ L1:
             ' Mask 1 Or 8 also accepts "about:" and shows a message when no protocol is found; the
             ' result is then empty.
             If Not HasProtocol(Url, 1 Or 8) Then GoTo BailOut
+            Url = WebHostMap(Url)
 
             Dim myRequest As WebRequest = WebRequest.Create(Url)
             If Username.Length > 0 Then
@@ -244,7 +247,7 @@ BailOut:
             Dim myWebClient As New WebClient()
             myWebClient.Proxy.Credentials = CredentialCache.DefaultCredentials
 
-            GetUrlContentsByteArray = myWebClient.DownloadData(Url)
+            GetUrlContentsByteArray = myWebClient.DownloadData(WebHostMap(Url))
             myWebClient = Nothing
 
             ErrorFlag = False
@@ -259,6 +262,24 @@ BailOut:
 
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' With the registry value WebStandIn set (for example http://127.0.0.1:8765, the stand-in
+    ''' server of stubs/WebServer), gives Url with its scheme, host and port replaced by that value,
+    ''' so every web address the program calls reaches this machine. Empty: Url unchanged.
+    ''' </summary>
+    Public Function WebHostMap(ByVal Url As String) As String
+        Try
+            Dim StandIn As String = RegistryReadString("WebStandIn", "")
+            Dim HostStart As Integer = Url.IndexOf("://") + 3
+            If StandIn.Length = 0 OrElse HostStart < 3 OrElse Not Url.StartsWith("http", StringComparison.OrdinalIgnoreCase) Then Return Url
+            Dim PathStart As Integer = Url.IndexOf("/"c, HostStart)
+            Return StandIn.TrimEnd("/"c) & If(PathStart < 0, "/", Url.Substring(PathStart))
+        Catch ex As Exception
+            ExceptionMessage(ex, "")
+        End Try
+        Return Url
     End Function
 
     Public Function GetHostName(ByVal Url As String) As String

@@ -3,6 +3,19 @@ Imports System.Drawing
 
 Namespace sqrot
 Module ComboBoxRoutX
+    ''' <summary>
+    ''' Item ids of a clsHistory combo box: the history index, 1 being the most recent entry.
+    ''' </summary>
+    Public Enum EnumSortIndex
+        MRU = 1
+    End Enum
+    ''' <summary>
+    ''' OptionMask of ComboBoxSetListIndexByItemData. MODIFY_INTERNAL_TEXT sets no bit, so a miss
+    ''' selects the first item and the combo text changes to it.
+    ''' </summary>
+    Public Enum EnumComboBoxFoundFlag As Short
+        MODIFY_INTERNAL_TEXT = 0
+    End Enum
 
 #Region "AutoIncrement ComboBox"
     'the autocomplete function is controlled by these two properties

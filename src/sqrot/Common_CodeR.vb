@@ -46,6 +46,12 @@ Public Enum HistoryDataType
     ''' Equals HasDescription Or HasData (1 Or 2 = 3).
     ''' </summary>
     HasBothDescriptionAndData = 3
+    ''' <summary>
+    ''' The names clsHistory uses for the same three values.
+    ''' </summary>
+    FilenameAndDescription = HasDescription
+    FilenameAndLocalData = HasData
+    FilenameDescriptionAndLocalData = HasBothDescriptionAndData
 End Enum
 Friend Enum ZoomMode
     ActualSize = 0
@@ -70,6 +76,10 @@ Friend Enum TcDataType
     Memo = 8
     LongBinary = 9
     BigInt = 10
+    ''' <summary>
+    ''' PolySupport2.AddField's name for Text.
+    ''' </summary>
+    [String] = Text
 End Enum
 
 

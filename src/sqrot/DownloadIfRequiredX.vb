@@ -47,7 +47,7 @@ Module DownloadIfRequiredX
             ' single pass.
             NotFound = (OptionMask And &H2) <> 0
             ' When OptionMask & &H2, did not find file in zip file and downloaded version excluded from zip file
-            If (NorleniaMisc.ExistFile(DestinationPathname)) Then
+            If (VdcMisc.ExistFile(DestinationPathname)) Then
                 ' or file was found neither in zip file or in file system and user selected cancel
                 SuccessIndicator = EnumDlir.SUCCESS_FILE_ALREADY_EXISTS
                 GoTo OuttaHere

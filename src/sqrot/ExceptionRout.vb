@@ -194,7 +194,7 @@ Module ExceptionRout2
 				Exit Sub
 			End If
 
-			If Not NorleniaMisc.ExistFile(LogFilePathname) Then
+			If Not VdcMisc.ExistFile(LogFilePathname) Then
 				MyMsgBoxExclamation("Error log not found")
 				Exit Sub
 			End If
@@ -232,9 +232,9 @@ Module ExceptionRout3
 			ExceptionLogGetData(GotLogFileFlag, ErrorCount, LogFilePathname)
 
 			' Only the file's existence is checked, not whether logging was initialized.
-			If Not NorleniaMisc.ExistFile(LogFilePathname) Then
+			If Not VdcMisc.ExistFile(LogFilePathname) Then
 				msg = "Error log not found" & vbCrLf & vbCrLf & "File = " & LogFilePathname
-				MyMsgBox2NoReturn(msg, MsgBoxStyle.OkOnly, "Error Log - " & NorleniaMisc.GetAssemblyName(), MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
+				MyMsgBox2NoReturn(msg, MsgBoxStyle.OkOnly, "Error Log - " & VdcMisc.GetAssemblyName(), MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
 				Exit Sub
 			End If
 

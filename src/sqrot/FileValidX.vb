@@ -17,7 +17,7 @@ Try
         TitleStr = TextStr & " not specified."
         MsgBox(TitleStr, MsgBoxStyle.Exclamation, "Unable to access folder")
     Else
-        If NorleniaMisc.ExistFolder(FolderPathname) Then Return True
+        If VdcMisc.ExistFolder(FolderPathname) Then Return True
         If ProseName.Length > 0 Then
             TextStr = ProseName & " folder"
         Else
@@ -46,7 +46,7 @@ Public Function FileValidated(FilePathname As String, ProseName As String) As Bo
         TextStr = ProseName & " file not specified."
         MsgBox(TextStr, MsgBoxStyle.Exclamation, "File does not exist")
     Else
-        If NorleniaMisc.ExistFile(FilePathname) Then Return True
+        If VdcMisc.ExistFile(FilePathname) Then Return True
         Dim TextStr As String
         TextStr = ProseName & " file does not exist" & vbCrLf & vbCrLf & FilePathname
         MsgBox(TextStr, MsgBoxStyle.Exclamation, "File does not exist")

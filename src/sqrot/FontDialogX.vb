@@ -1,10 +1,14 @@
 Namespace sqrot
 ''' <summary>
 ''' Shared font-picker helpers. In OptionMask, bit 4 limits the list to fixed-pitch fonts, bit 64
-''' limits sizes to 8–24 and bit 128 limits them to 6–20. Errors go to ExceptionMessage, and the
-''' ByRef values are then left as they were.
+''' limits sizes to 8–24 and bit 128 limits them to 6–20. In FontDialogBasic bit 256 (FD.EVENS_ONLY)
+''' rounds the chosen size to an even number. Errors go to ExceptionMessage, and the ByRef values
+''' are then left as they were.
 ''' </summary>
 Module FontDialogX
+    Public Enum FD As Short
+        EVENS_ONLY = 256
+    End Enum
 
     '===============================================================================================================================================================
     Sub FontDialogWithBoldAndItalic(ByRef FontName As String,
@@ -144,6 +148,7 @@ Module FontDialogX
             If FontDialog1.ShowDialog() = DialogResult.OK Then
                 TempFontName = FontDialog1.Font.Name
                 TempFontSize = FontDialog1.Font.Size
+                If (OptionMask And FD.EVENS_ONLY) Then TempFontSize = CSng(2 * Math.Round(TempFontSize / 2))
 
                 ' ModifiedFlag is True only when the name or size differs from what was passed in.
                 ' Picking only a different style leaves it False, and the style is not returned.

@@ -60,7 +60,7 @@ Partial Module GenNextX
                 For X = 1 To NumberOfDancers
                     DancerPtr = X0
                     If ThisTipRec(DancerPtr).InTipFlag Then
-                        If DancerInfoRec(DancerPtr).Status = StatusCode.MustDance Then
+                        If DancerInfoRec(DancerPtr).Status = STATUS_MUST_DANCE Then
                             DanStr = "Yes"
                         Else
                             DanStr = "   "
@@ -81,9 +81,9 @@ Partial Module GenNextX
                         ' PreferredRoleIsNotAny is set only for a dancer whose Role is Any and
                         ' whose PreferredRole is Boy, Girl or Any.
                         PreferredRoleIsNotAny = False
-                        If DancerInfoRec(DancerPtr).Role = RoleType.Any Then
+                        If DancerInfoRec(DancerPtr).Role = ROLE_ANY Then
                             Select Case DancerInfoRec(DancerPtr).PreferredRole
-                                Case RoleType.Boy, RoleType.Girl, RoleType.Any
+                                Case ROLE_BOY, ROLE_GIRL, ROLE_ANY
                                     PreferredRoleIsNotAny = True
                             End Select
                         End If
@@ -136,7 +136,7 @@ Partial Module GenNextX
                 NCanRemove = 0
                 For DancerPtr = 1 To NumberOfDancers
                     If ThisTipRec(DancerPtr).InTipFlag Then
-                        If DancerInfoRec(DancerPtr).Status = StatusCode.CanDance Then
+                        If DancerInfoRec(DancerPtr).Status = STATUS_READY Then
                             EqualValue = (StatVal(DancerPtr) = NextMin)
                             If EqualValue Then
                                 NCanRemove = NCanRemove + 1
@@ -174,9 +174,9 @@ Partial Module GenNextX
                     ' A removal only counts toward a role that still needs dancers taken out.
                     ' Otherwise the other steps below decide.
                     Select Case ThisTipRec(DancerPtr).Role
-                        Case RoleType.Girl
+                        Case ROLE_GIRL
                             DidOneRemoval = (NumToRemoveGirls > 0)
-                        Case RoleType.Boy
+                        Case ROLE_BOY
                             DidOneRemoval = (NumToRemoveBoys > 0)
                         Case Else
                             Dim ErrStr As String = "DetermineSitousForNextTip - Unexpected Dancer Role = " & ThisTipRec(DancerPtr).Role & " for IDancer = " & DancerPtr
@@ -189,9 +189,9 @@ Partial Module GenNextX
                         ' the other role may trade roles with someone who will keep dancing.
                         If (NumToRemoveGirls = 0) Or (NumToRemoveBoys = 0) Then
                             PreferredRoleIsNotAny = False
-                            If DancerInfoRec(DancerPtr).Role = RoleType.Any Then
+                            If DancerInfoRec(DancerPtr).Role = ROLE_ANY Then
                                 Select Case DancerInfoRec(DancerPtr).PreferredRole
-                                    Case RoleType.Boy, RoleType.Girl, RoleType.Any
+                                    Case ROLE_BOY, ROLE_GIRL, ROLE_ANY
                                         PreferredRoleIsNotAny = True
                                 End Select
                             End If
@@ -219,10 +219,10 @@ Partial Module GenNextX
                                     For IDancer = 1 To NumberOfDancers
                                         If IDancer <> DancerPtr Then
                                             If ThisTipRec(IDancer).InTipFlag Then
-                                                If DancerInfoRec(IDancer).Status = StatusCode.CanDance Then
+                                                If DancerInfoRec(IDancer).Status = STATUS_READY Then
                                                     'this dancer is in the tip and can be scheduled to dance
                                                     If (StatVal(IDancer) < NextMin) Then
-                                                        If DancerInfoRec(IDancer).Role = RoleType.Any Then
+                                                        If DancerInfoRec(IDancer).Role = ROLE_ANY Then
                                                             If ThisTipRec(IDancer).Role <> Role Then
                                                                 ThisTipRec(DancerPtr).Role = ThisTipRec(IDancer).Role
                                                                 ThisTipRec(IDancer).Role = Role 'This dancer is a keeper
@@ -243,7 +243,7 @@ Partial Module GenNextX
                     If DidOneRemoval Then
                         ' Desired partners are not considered for this tip type, so the chosen
                         ' dancer is handled alone.
-                        If TipType <> TipTypeCode.Heads_1p2p_Square_Thru_Mach Then
+                        If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                             PartnerId = DancerInfoRec(DancerPtr).DesiredPartnerId
                             If PartnerId > 0 Then
                                 For IDancer = 1 To NumberOfDancers
@@ -417,11 +417,11 @@ Loop19Exit:
                             ' A dancer whose tip role is neither Boy nor Girl is still taken out
                             ' of the tip, but neither counter changes.
                             Select Case ThisTipRec(DancerPtr).Role
-                                Case RoleType.Girl
+                                Case ROLE_GIRL
                                     NothingRemoved = False
                                     NumToRemoveGirls = NumToRemoveGirls - 1
                                     NumReadyGirl = NumReadyGirl - 1
-                                Case RoleType.Boy
+                                Case ROLE_BOY
                                     NothingRemoved = False
                                     NumToRemoveBoys = NumToRemoveBoys - 1
                                     NumReadyBoy = NumReadyBoy - 1
@@ -501,7 +501,7 @@ Loop19Exit:
 
                 For DancerPtr = 1 To NumberOfDancers
                     If ThisTipRec(DancerPtr).InTipFlag Then
-                        If DancerInfoRec(DancerPtr).Status = StatusCode.MustDance Then
+                        If DancerInfoRec(DancerPtr).Status = STATUS_MUST_DANCE Then
                             DanStr = "Yes"
                         Else
                             DanStr = "   "
@@ -520,9 +520,9 @@ Loop19Exit:
                         End If
 
                         PreferredRoleIsNotAny = False
-                        If DancerInfoRec(DancerPtr).Role = RoleType.Any Then
+                        If DancerInfoRec(DancerPtr).Role = ROLE_ANY Then
                             Select Case DancerInfoRec(DancerPtr).PreferredRole
-                                Case RoleType.Boy, RoleType.Girl, RoleType.Any
+                                Case ROLE_BOY, ROLE_GIRL, ROLE_ANY
                                     PreferredRoleIsNotAny = True
                             End Select
                         End If
@@ -549,9 +549,9 @@ Loop19Exit:
             For DancerPtr = 1 To NumberOfDancers
                 If ThisTipRec(DancerPtr).InTipFlag Then
                     Select Case ThisTipRec(DancerPtr).Role
-                        Case RoleType.Boy
+                        Case ROLE_BOY
                             NRB = NRB + 1
-                        Case RoleType.Girl
+                        Case ROLE_GIRL
                             NRG = NRG + 1
                     End Select
                 End If

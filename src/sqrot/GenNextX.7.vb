@@ -30,7 +30,7 @@ Partial Module GenNextX
                 Dim NumberrTemp As Integer = 0
                 For i = 1 To NumberOfDancers
                     If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         NumberrTemp += 1
                     End If
                 Next
@@ -39,7 +39,7 @@ Partial Module GenNextX
                         & vbCrLf & "NumReadyAny  = " & NumberrTemp
                 DebugTypeC(18, "", DebugText)
             End If
-            ' Gives every in-tip dancer still DANCER_ANY a boy or girl role. NumReadyBoy and
+            ' Gives every in-tip dancer still ROLE_ANY a boy or girl role. NumReadyBoy and
             ' NumReadyGirl are counts of dancers already holding each role. They are updated by
             ' reference as roles are set, so the caller sees the final totals.
             ReDim SortedDancer(NumberOfDancers)
@@ -58,7 +58,7 @@ Partial Module GenNextX
 
             For i = 1 To NumberOfDancers
                 If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                     PartnerIDancer = DesiredIPartnerFromIDancer(i)
                     ' Every pass skips dancers whose desired partner is in this tip, through the
                     ' empty Then branch, and saves them for the last loop. Numv and Nump therefore
@@ -67,9 +67,9 @@ Partial Module GenNextX
                             AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                     Else
                         Select Case DancerInfoRec(i).PreferredRole
-                            Case DANCER_BOY
+                            Case ROLE_BOY
                                 Numv += 1
-                            Case DANCER_GIRL
+                            Case ROLE_GIRL
                                 Nump += 1
                         End Select
                     End If
@@ -89,14 +89,14 @@ Partial Module GenNextX
                 For m = 1 To NumberOfDancers
                     i = SortedDancer(m)
                     If ThisTipRec(i).InTipFlag _
-                            AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                            AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         PartnerIDancer = DesiredIPartnerFromIDancer(i)
                         If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                        ElseIf DancerInfoRec(i).PreferredRole = DANCER_BOY Then
+                        ElseIf DancerInfoRec(i).PreferredRole = ROLE_BOY Then
                             If (Numv > 0) AndAlso (NumReadyBoy < NumReadyGirl) Then
                                 Numv -= 1
                                 NumReadyBoy += 1
-                                ThisTipRec(i).Role = DANCER_BOY
+                                ThisTipRec(i).Role = ROLE_BOY
                             Else
                                 Exit For
                             End If
@@ -110,14 +110,14 @@ Partial Module GenNextX
                 For m = 1 To NumberOfDancers
                     i = SortedDancer(m)
                     If ThisTipRec(i).InTipFlag _
-                            AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                            AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         PartnerIDancer = DesiredIPartnerFromIDancer(i)
                         If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                        ElseIf DancerInfoRec(i).PreferredRole = DANCER_GIRL Then
+                        ElseIf DancerInfoRec(i).PreferredRole = ROLE_GIRL Then
                             If (Nump > 0) AndAlso (NumReadyGirl < NumReadyBoy) Then
                                 Nump -= 1
                                 NumReadyGirl += 1
-                                ThisTipRec(i).Role = DANCER_GIRL
+                                ThisTipRec(i).Role = ROLE_GIRL
                             Else
                                 Exit For
                             End If
@@ -140,10 +140,10 @@ Partial Module GenNextX
                 For m = 1 To NumberOfDancers
                     i = SortedDancer(m)
                     If ThisTipRec(i).InTipFlag _
-                            AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                            AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         PartnerIDancer = DesiredIPartnerFromIDancer(i)
                         If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                        ElseIf DancerInfoRec(i).PreferredRole = DANCER_BOY Then
+                        ElseIf DancerInfoRec(i).PreferredRole = ROLE_BOY Then
                             BoyPref = i
                             Exit For
                         End If
@@ -152,10 +152,10 @@ Partial Module GenNextX
                 For m = 1 To NumberOfDancers
                     i = SortedDancer(m)
                     If ThisTipRec(i).InTipFlag _
-                            AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                            AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         PartnerIDancer = DesiredIPartnerFromIDancer(i)
                         If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                        ElseIf DancerInfoRec(i).PreferredRole = DANCER_GIRL Then
+                        ElseIf DancerInfoRec(i).PreferredRole = ROLE_GIRL Then
                             GirlPref = i
                             Exit For
                         End If
@@ -169,11 +169,11 @@ Partial Module GenNextX
                 '
                 Numv -= 1
                 NumReadyBoy += 1
-                ThisTipRec(BoyPref).Role = DANCER_BOY
+                ThisTipRec(BoyPref).Role = ROLE_BOY
                 '
                 Nump -= 1
                 NumReadyGirl += 1
-                ThisTipRec(GirlPref).Role = DANCER_GIRL
+                ThisTipRec(GirlPref).Role = ROLE_GIRL
             Loop
             '
             'equalize the roles with dancers that have no preference
@@ -183,15 +183,15 @@ Partial Module GenNextX
                     If NumReadyBoy > NumReadyGirl Then
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                             Else
                                 Select Case DancerInfoRec(i).PreferredRole
-                                    Case DANCER_BOY, DANCER_GIRL
+                                    Case ROLE_BOY, ROLE_GIRL
                                     Case Else
                                         NumReadyGirl += 1
-                                        ThisTipRec(i).Role = DANCER_GIRL
+                                        ThisTipRec(i).Role = ROLE_GIRL
                                 End Select
                             End If
                         End If
@@ -202,15 +202,15 @@ Partial Module GenNextX
                     If NumReadyBoy < NumReadyGirl Then
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                             Else
                                 Select Case DancerInfoRec(i).PreferredRole
-                                    Case DANCER_BOY, DANCER_GIRL
+                                    Case ROLE_BOY, ROLE_GIRL
                                     Case Else
                                         NumReadyBoy += 1
-                                        ThisTipRec(i).Role = DANCER_BOY
+                                        ThisTipRec(i).Role = ROLE_BOY
                                 End Select
                             End If
                         End If
@@ -245,10 +245,10 @@ Partial Module GenNextX
                     For m = 1 To NumberOfDancers
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                            ElseIf DancerInfoRec(i).PreferredRole = DANCER_BOY Then
+                            ElseIf DancerInfoRec(i).PreferredRole = ROLE_BOY Then
                                 nExchangeBoy = i
                                 Exit For
                             End If
@@ -257,12 +257,12 @@ Partial Module GenNextX
                     For m = 1 To NumberOfDancers
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                             Else
                                 Select Case DancerInfoRec(i).PreferredRole
-                                    Case DANCER_BOY, DANCER_GIRL
+                                    Case ROLE_BOY, ROLE_GIRL
                                     Case Else
                                         GirlPref2 = i
                                         Exit For
@@ -274,10 +274,10 @@ Partial Module GenNextX
                         exchangeb = True
                         Numv -= 1
                         NumReadyBoy += 1
-                        ThisTipRec(nExchangeBoy).Role = DANCER_BOY
+                        ThisTipRec(nExchangeBoy).Role = ROLE_BOY
 
                         NumReadyGirl += 1
-                        ThisTipRec(GirlPref2).Role = DANCER_GIRL
+                        ThisTipRec(GirlPref2).Role = ROLE_GIRL
                     End If
                 Loop
             End If
@@ -292,10 +292,10 @@ Partial Module GenNextX
                     For m = 1 To NumberOfDancers
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
-                            ElseIf DancerInfoRec(i).PreferredRole = DANCER_GIRL Then
+                            ElseIf DancerInfoRec(i).PreferredRole = ROLE_GIRL Then
                                 nExchangeGirl = i
                                 Exit For
                             End If
@@ -304,12 +304,12 @@ Partial Module GenNextX
                     For m = 1 To NumberOfDancers
                         i = SortedDancer(m)
                         If ThisTipRec(i).InTipFlag _
-                                AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                                AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                             PartnerIDancer = DesiredIPartnerFromIDancer(i)
                             If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                             Else
                                 Select Case DancerInfoRec(i).PreferredRole
-                                    Case DANCER_BOY, DANCER_GIRL
+                                    Case ROLE_BOY, ROLE_GIRL
                                     Case Else
                                         BoyPref2 = i
                                         Exit For
@@ -321,10 +321,10 @@ Partial Module GenNextX
                         exchangeg = True
                         Nump -= 1
                         NumReadyGirl += 1
-                        ThisTipRec(nExchangeGirl).Role = DANCER_GIRL
+                        ThisTipRec(nExchangeGirl).Role = ROLE_GIRL
 
                         NumReadyBoy += 1
-                        ThisTipRec(BoyPref2).Role = DANCER_BOY
+                        ThisTipRec(BoyPref2).Role = ROLE_BOY
                     End If
                 Loop
             End If
@@ -337,7 +337,7 @@ Partial Module GenNextX
                 Dim NumberrTemp As Integer = 0
                 For i = 1 To NumberOfDancers
                     If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         NumberrTemp += 1
                     End If
                 Next
@@ -353,20 +353,20 @@ Partial Module GenNextX
             For m = 1 To NumberOfDancers
                 i = SortedDancer(m)
                 If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                     '
                     PartnerIDancer = DesiredIPartnerFromIDancer(i)
                     If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                     ElseIf NumReadyBoy < NumReadyGirl Then
                         NumReadyBoy += 1
-                        ThisTipRec(i).Role = DANCER_BOY
+                        ThisTipRec(i).Role = ROLE_BOY
                     ElseIf NumReadyBoy > NumReadyGirl Then
                         NumReadyGirl += 1
-                        ThisTipRec(i).Role = DANCER_GIRL
+                        ThisTipRec(i).Role = ROLE_GIRL
                     Else
                         ' lastrole is Static, so it survives between calls. The first tie is
                         ' settled by RandomClass.Next(1, 3), which yields 1 or 2. Each later tie
-                        ' flips the remembered role between DANCER_BOY and DANCER_GIRL, so tied
+                        ' flips the remembered role between ROLE_BOY and ROLE_GIRL, so tied
                         ' dancers do not all land on one side.
                         If lastrole = -1 Then
                             randy = RandomClass.Next(1, 3)
@@ -377,19 +377,19 @@ Partial Module GenNextX
                             End If
                         Else
                             Select Case lastrole
-                                Case DANCER_BOY
-                                    lastrole = DANCER_GIRL
-                                Case DANCER_GIRL
-                                    lastrole = DANCER_BOY
+                                Case ROLE_BOY
+                                    lastrole = ROLE_GIRL
+                                Case ROLE_GIRL
+                                    lastrole = ROLE_BOY
                             End Select
                         End If
                         '
-                        If lastrole = DANCER_BOY Then
+                        If lastrole = ROLE_BOY Then
                             NumReadyBoy += 1
-                            ThisTipRec(i).Role = DANCER_BOY
+                            ThisTipRec(i).Role = ROLE_BOY
                         Else
                             NumReadyGirl += 1
-                            ThisTipRec(i).Role = DANCER_GIRL
+                            ThisTipRec(i).Role = ROLE_GIRL
                         End If
                     End If
                 End If
@@ -405,7 +405,7 @@ Partial Module GenNextX
                 Dim NumberrTemp As Integer = 0
                 For i = 1 To NumberOfDancers
                     If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         NumberrTemp += 1
                     End If
                 Next
@@ -416,34 +416,34 @@ Partial Module GenNextX
             End If
             ' Partnered dancers are placed last, after every other pass has narrowed the gap. A
             ' pair then usually meets a tie and can take opposite roles. When a dancer here also
-            ' sets the partner's role, the partner is no longer DANCER_ANY and is skipped when the
+            ' sets the partner's role, the partner is no longer ROLE_ANY and is skipped when the
             ' loop reaches it.
             For m = 1 To NumberOfDancers
                 i = SortedDancer(m)
                 '
                 If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                     PartnerIDancer = DesiredIPartnerFromIDancer(i)
                     If (PartnerIDancer > 0) AndAlso ThisTipRec(PartnerIDancer).InTipFlag Then
                         ' When the counts are uneven the dancer simply takes the short role,
                         ' whatever role the partner holds.
                         If NumReadyBoy < NumReadyGirl Then
                             NumReadyBoy += 1
-                            ThisTipRec(i).Role = DANCER_BOY
+                            ThisTipRec(i).Role = ROLE_BOY
                         ElseIf NumReadyGirl < NumReadyBoy Then
                             NumReadyGirl += 1
-                            ThisTipRec(i).Role = DANCER_GIRL
+                            ThisTipRec(i).Role = ROLE_GIRL
                         Else
                             ' On a tie, taking the role opposite a partner who already has one
                             ' keeps the desired pair able to dance together.
                             Select Case ThisTipRec(PartnerIDancer).Role
                                 '
-                                Case DANCER_BOY
+                                Case ROLE_BOY
                                     NumReadyGirl += 1
-                                    ThisTipRec(i).Role = DANCER_GIRL
-                                Case DANCER_GIRL
+                                    ThisTipRec(i).Role = ROLE_GIRL
+                                Case ROLE_GIRL
                                     NumReadyBoy += 1
-                                    ThisTipRec(i).Role = DANCER_BOY
+                                    ThisTipRec(i).Role = ROLE_BOY
                                 ' The partner is still unassigned, so both are set together and
                                 ' both counts rise by one, which leaves the difference unchanged.
                                 ' The dancer's own preference wins, then the partner's, and with
@@ -454,23 +454,23 @@ Partial Module GenNextX
                                     NumReadyBoy += 1
                                     NumReadyGirl += 1
                                     Select Case DancerInfoRec(i).PreferredRole
-                                        Case DANCER_BOY
-                                            ThisTipRec(i).Role = DANCER_BOY
-                                            ThisTipRec(PartnerIDancer).Role = DANCER_GIRL
-                                        Case DANCER_GIRL
-                                            ThisTipRec(i).Role = DANCER_GIRL
-                                            ThisTipRec(PartnerIDancer).Role = DANCER_BOY
+                                        Case ROLE_BOY
+                                            ThisTipRec(i).Role = ROLE_BOY
+                                            ThisTipRec(PartnerIDancer).Role = ROLE_GIRL
+                                        Case ROLE_GIRL
+                                            ThisTipRec(i).Role = ROLE_GIRL
+                                            ThisTipRec(PartnerIDancer).Role = ROLE_BOY
                                         Case Else
                                             Select Case DancerInfoRec(PartnerIDancer).PreferredRole
-                                                Case DANCER_BOY
-                                                    ThisTipRec(i).Role = DANCER_GIRL
-                                                    ThisTipRec(PartnerIDancer).Role = DANCER_BOY
-                                                Case DANCER_GIRL
-                                                    ThisTipRec(i).Role = DANCER_BOY
-                                                    ThisTipRec(PartnerIDancer).Role = DANCER_GIRL
+                                                Case ROLE_BOY
+                                                    ThisTipRec(i).Role = ROLE_GIRL
+                                                    ThisTipRec(PartnerIDancer).Role = ROLE_BOY
+                                                Case ROLE_GIRL
+                                                    ThisTipRec(i).Role = ROLE_BOY
+                                                    ThisTipRec(PartnerIDancer).Role = ROLE_GIRL
                                                 Case Else
-                                                    ThisTipRec(i).Role = DANCER_BOY
-                                                    ThisTipRec(PartnerIDancer).Role = DANCER_GIRL
+                                                    ThisTipRec(i).Role = ROLE_BOY
+                                                    ThisTipRec(PartnerIDancer).Role = ROLE_GIRL
                                             End Select
                                     End Select
                             End Select
@@ -482,7 +482,7 @@ Partial Module GenNextX
                 Dim NumberrTemp As Integer = 0
                 For i = 1 To NumberOfDancers
                     If ThisTipRec(i).InTipFlag _
-                        AndAlso ThisTipRec(i).Role = DANCER_ANY Then
+                        AndAlso ThisTipRec(i).Role = ROLE_ANY Then
                         NumberrTemp += 1
                     End If
                 Next

@@ -37,7 +37,7 @@ Partial Module GenNextX
             If GenDebugFlag(24) = True Then DebugTypeC(24, "", "")
 
             'First, match up partners based on PartnerId who have asked for each other.
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     Select Case DancerIdToGlobalId(DancerInfoRec(IDan).DancerId)
                         Case 1
@@ -101,7 +101,7 @@ Partial Module GenNextX
                                             D1 = OrderArray(K1)
                                             If D1 <> IDan AndAlso D1 <> IP Then
                                                 If ThisTipRec(D1).InTipFlag = True Then
-                                                    If DancerInfoRec(D1).Role = ROLE_NOSEX Then
+                                                    If DancerInfoRec(D1).Role = ROLE_ANY Then
                                                         If ThisTipRec(D1).Role <> ThisTipRec(IDan).Role Then
                                                             If ThisTipRec(D1).PartnerIndex = -1 Then
                                                                 Msg &= D1.ToString.PadLeft(3) & Space(4) & RoleStr(ThisTipRec(D1).Role).PadLeft(4) & Space(4) & RoleStr(DancerInfoRec(D1).PreferredRole).PadLeft(4) & Space(4) & ThisTipRec(D1).PartnerIndex.ToString.PadLeft(3) & Space(4) & DesiredIPartnerFromIDancer(D1).ToString.PadLeft(3) & Space(4) & DancerInfoRec(D1).LongName & vbCrLf
@@ -145,7 +145,7 @@ Partial Module GenNextX
             End If
 
             'Obey the desired partner if we can
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     If ThisTipRec(IDan).InTipFlag = True AndAlso ThisTipRec(IDan).PartnerIndex <= 0 Then
                         Dim ListString As String
@@ -211,8 +211,8 @@ Partial Module GenNextX
                 MyMsgBox2X.MyMsgBox2NoReturn(Msg, MsgBoxStyle.OkOnly, "", MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
             End If
 
-            ' The partner checks are skipped for TIP_A_MIX, and so are the request-based passes.
-            If TipType <> TIP_A_MIX Then
+            ' The partner checks are skipped for GenNextTipWrapperX.TIPTYPE.A_MIX, and so are the request-based passes.
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
 
                 For IDan = 1 To NumberOfDancers
                     If ThisTipRec(IDan).InTipFlag = True Then
@@ -508,7 +508,7 @@ Partial Module GenNextX
             Loop
             If GenDebugFlag(28) = True Then DebugTypeD(28, "Everyone should be paired")
             ' Back to more sanity checks
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 ' After the matching, every in-tip dancer must have a partner who points back. Any
                 ' failure shows the full table and leaves AbortFlag True.
                 For IDan = 1 To NumberOfDancers
@@ -604,7 +604,7 @@ Partial Module GenNextX
             Next IDan
 
 
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     If ThisTipRec(IDan).InTipFlag = True Then
                         IP = ThisTipRec(IDan).PartnerIndex
@@ -632,20 +632,20 @@ Partial Module GenNextX
 
             ' Make the lesser role invert it's roles to match the roles of their partner.
             For IDan = 1 To NumberOfDancers
-                ' This applies only to couples in which both dancers have ROLE_NOSEX and their
+                ' This applies only to couples in which both dancers have ROLE_ANY and their
                 ' preferred roles differ. The two dancers swap roles when the current assignment
                 ' goes against a stated preference. The swap keeps one boy and one girl in the
                 ' couple.
-                If ThisTipRec(IDan).InTipFlag = True And DancerInfoRec(IDan).Role = ROLE_NOSEX Then
+                If ThisTipRec(IDan).InTipFlag = True And DancerInfoRec(IDan).Role = ROLE_ANY Then
                     IP = ThisTipRec(IDan).PartnerIndex
-                    If DancerInfoRec(IP).Role = ROLE_NOSEX Then
+                    If DancerInfoRec(IP).Role = ROLE_ANY Then
                         Dim LB = False
-                        If DancerInfoRec(IDan).PreferredRole = ROLE_NOSEX Then
-                            If DancerInfoRec(IP).PreferredRole <> ROLE_NOSEX Then
+                        If DancerInfoRec(IDan).PreferredRole = ROLE_ANY Then
+                            If DancerInfoRec(IP).PreferredRole <> ROLE_ANY Then
                                 LB = True
                             End If
                         Else
-                            If DancerInfoRec(IP).PreferredRole = ROLE_NOSEX Then
+                            If DancerInfoRec(IP).PreferredRole = ROLE_ANY Then
                                 LB = True
                             Else
                                 If DancerInfoRec(IDan).PreferredRole <> DancerInfoRec(IP).PreferredRole Then
@@ -683,7 +683,7 @@ Partial Module GenNextX
             ' A boy whose desired partner is an in-tip girl is given that girl even if earlier
             ' passes paired them differently. This runs after the role swaps so that Role reflects
             ' the final assignment.
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     If ThisTipRec(IDan).InTipFlag = True AndAlso ThisTipRec(IDan).Role = ROLE_BOY Then
                         IP = DesiredIPartnerFromIDancer(IDan)
@@ -711,7 +711,7 @@ Partial Module GenNextX
             End If
             ' This is the final check that the exchanges above left every in-tip dancer in a
             ' mutual couple.
-            If TipType <> TIP_A_MIX Then
+            If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     If ThisTipRec(IDan).InTipFlag = True Then
                         IP = ThisTipRec(IDan).PartnerIndex

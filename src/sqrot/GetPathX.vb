@@ -183,7 +183,7 @@ Module GetPathX
             ' Any existing file is deleted as soon as the user confirms, before the caller writes
             ' anything.
             If SelectedFlag Then
-               If NorleniaMisc.ExistFile(Pathname) Then
+               If VdcMisc.ExistFile(Pathname) Then
                   Try
                      System.IO.File.Delete(Pathname)
                   Catch ex As Exception

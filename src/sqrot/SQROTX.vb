@@ -355,6 +355,13 @@ Module SQROTX
    Public Const DT_NORMAL As Integer = 1
    Public Const DT_CONDENSED As Integer = 2
    '
+   '   Tip display layout (frmTipDisplay.TipDisplayType, kept in the registry)
+   '
+   Public Enum enumTipDisplayType
+      SQ = 1
+      NAME = 2
+   End Enum
+   '
    '  Source transaction object value codes
    '
    Public Const SBT_DANCER As Integer = 1

@@ -4,6 +4,12 @@ Imports dao
 
 Namespace sqrot
 Module SqrotDatabaseX
+    ''' <summary>
+    ''' Tab index in frmPreferencesGlobal.TabControl1, passed to SQROTX.ShowPreferencesGlobal.
+    ''' </summary>
+    Public Enum PrefDialogPage As Integer
+        SCANNER = 5
+    End Enum
 
     Public Function DancerHasDancedATip(ByVal RotationId As Int32, ByVal DancerId As Int32) As Boolean
 

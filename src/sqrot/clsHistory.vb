@@ -354,9 +354,9 @@ Friend Class clsHistory
                     End If
 
                     If ComboboxFilename Then
-                        Exists = NorleniaMisc.ExistFile(S)
+                        Exists = VdcMisc.ExistFile(S)
                     ElseIf ComboboxFoldename Then
-                        Exists = NorleniaMisc.ExistFolder(S)
+                        Exists = VdcMisc.ExistFolder(S)
                     Else
                         Exists = True
                     End If
@@ -398,7 +398,7 @@ Friend Class clsHistory
             Do While I > 1
                 I -= 1
                 Dim Pathname As String = FileRoutX.FolderAndFilename(S, History(I))
-                If Not NorleniaMisc.ExistFile(Pathname) Then
+                If Not VdcMisc.ExistFile(Pathname) Then
                     DeleteByIndex(I)
                     ' After a deletion, the scan restarts from the new end of the list.
                     I = LocalNHistory + 1
@@ -529,7 +529,7 @@ Friend Class clsHistory
             I = LocalNHistory + 1
             Do While I > 1
                 I -= 1
-                If Not NorleniaMisc.ExistFile(History(I)) Then
+                If Not VdcMisc.ExistFile(History(I)) Then
                     DeleteByIndex(I)
                     I = LocalNHistory + 1
                 End If

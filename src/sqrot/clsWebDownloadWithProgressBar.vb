@@ -144,7 +144,7 @@ EarlyExit:
 
       ' DownloadFileAsync returns immediately. The handlers run through the calling thread's
       ' synchronization context, so on the UI thread they run only while messages are pumped.
-      myWebClient.DownloadFileAsync(New Uri(MeSource), MeDestination)
+      myWebClient.DownloadFileAsync(New Uri(WebHostMap(MeSource)), MeDestination)
 
     Catch ex As Exception
       Dim Msg As String = "Source = " & MeSource & vbNewLine & "Destination = " & MeDestination

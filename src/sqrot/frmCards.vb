@@ -109,12 +109,12 @@ Friend Class frmCards
 
         Try
             LoadIpFlag = True
-            FormSetIcon(Me, SQROT_ICO)
+            FormSetIcon(Me, MIL.SQROT)
 
-            ButtonSetPicture(cmdPrintPreview, GIF_PRINT, 0)
-            ButtonSetPicture(cmdGenerateCards, WPT_CARDSANDPENS, 0)
-            ButtonSetPicture(cmdClose, GIF_CLOSE_DOOR, 0)
-            ButtonSetPicture(cmdHelp, BMP_HELP, 0)
+            ButtonSetPicture(cmdPrintPreview, MIL.PRINT, 0)
+            ButtonSetPicture(cmdGenerateCards, MIL.CARDS, 0)
+            ButtonSetPicture(cmdClose, MIL.CLOSE, 0)
+            ButtonSetPicture(cmdHelp, MIL.HELP_DATABASE, 0)
 
             SelectAllOnEnterNumericUpDown(NumericUpDownStartCouple)
             SelectAllOnEnterNumericUpDown(NumericUpDownEndCouple)

@@ -81,10 +81,10 @@ Partial Friend Class frmDancerTableItemEdit
 
             ' set form icon/title
             If IsNewFlag Then
-                FormSetIcon(Me, vbIconNewDancer)
+                FormSetIcon(Me, MIL.[NEW])
                 FormTitle = "Add Dancer"
             Else
-                FormSetIcon(Me, vbIconDancerTable)
+                FormSetIcon(Me, MIL.DANCER_LIST)
                 FormTitle = "Dancer Table"
             End If
 
@@ -99,21 +99,21 @@ Partial Friend Class frmDancerTableItemEdit
             optIn1Out3.Text = "In 1, Out 3"
             optIn2Out2.Text = "In 2, Out 2"
 
-            ButtonSetPicture(cmdSave, vbIconSave, 0)
-            ButtonSetPicture(cmdCancel, vbIconCancel, 0)
-            ButtonSetPicture(cmdCall1, vbIconCall, 0)
-            ButtonSetPicture(cmdCall2, vbIconCall, 0)
-            ButtonSetPicture(cmdEmail1, vbIconInternetMail, 0)
-            ButtonSetPicture(cmdEmail2, vbIconInternetMail, 0)
-            ButtonSetPicture(cmdAddressEdit, vbIconItemText, 0)
-            ButtonSetPicture(cmdCountryClear, vbIconItemClose, 0)
-            ButtonSetPicture(cmdStateClear, vbIconItemClose, 0)
-            ButtonSetPicture(cmdPartnerEdit, vbIconFieldPartner, 0)
-            ButtonSetPicture(cmdPartnerSort, vbIconSort, 0)
-            ButtonSetPicture(cmdPartnerClear, vbIconItemClose, 0)
-            ButtonSetPicture(cmdCoupleNameSwap, vbIconUpDown, 0)
-            ButtonSetPicture(cmdCoupleNameClear, vbIconItemClose, 0)
-            ButtonSetPicture(cmdCoupleNameDefault, vbIconFavorites, 0)
+            ButtonSetPicture(cmdSave, MIL.GREEN_CHECK, 0)
+            ButtonSetPicture(cmdCancel, MIL.RED_X, 0)
+            ButtonSetPicture(cmdCall1, MIL.PHONE_CALL, 0)
+            ButtonSetPicture(cmdCall2, MIL.PHONE_CALL, 0)
+            ButtonSetPicture(cmdEmail1, MIL.EMAIL, 0)
+            ButtonSetPicture(cmdEmail2, MIL.EMAIL, 0)
+            ButtonSetPicture(cmdAddressEdit, MIL.EDIT, 0)
+            ButtonSetPicture(cmdCountryClear, MIL.CLEAR, 0)
+            ButtonSetPicture(cmdStateClear, MIL.CLEAR, 0)
+            ButtonSetPicture(cmdPartnerEdit, MIL.PARTNER_EDIT, 0)
+            ButtonSetPicture(cmdPartnerSort, MIL.FIRST_LAST_TOGGLE, 0)
+            ButtonSetPicture(cmdPartnerClear, MIL.CLEAR, 0)
+            ButtonSetPicture(cmdCoupleNameSwap, MIL.SWAP_PLUS, 0)
+            ButtonSetPicture(cmdCoupleNameClear, MIL.CLEAR, 0)
+            ButtonSetPicture(cmdCoupleNameDefault, MIL.[DEFAULT], 0)
             ButtonSetPicture(cmdCountrySort, 87, 0)
 
             BlueOrBlackInitCheckBox(chkOkWithSingle, 25)
@@ -133,14 +133,14 @@ Partial Friend Class frmDancerTableItemEdit
 
             PanelLastUpdated.BackColor = Drawing.SystemColors.Control
 
-            FieldImageInit(FieldImageFirstName, vbIconViewDetail, lblHeaderFirstName, 1)
-            FieldImageInit(FieldImageTag, vbIconCircles, lblHeaderTag, 1)
-            FieldImageInit(FieldImageNotes, vbIconNotes, cmdNotes, 1)
-            FieldImageInit(FieldImageAttributes, vbIconTagAttributes, frameAttributes, 2)
-            FieldImageInit(FieldImageAddress, vbIconAddress, lblHeaderAddress, 1)
-            FieldImageInit(FieldImagePhone, vbIconPhone, lblHeaderPhone1, 1)
+            FieldImageInit(FieldImageFirstName, GIF.PERSON, lblHeaderFirstName, 1)
+            FieldImageInit(FieldImageTag, GIF.TAG, lblHeaderTag, 1)
+            FieldImageInit(FieldImageNotes, GIF.NOTES, cmdNotes, 1)
+            FieldImageInit(FieldImageAttributes, GIF.ATTRIBUTES, frameAttributes, 2)
+            FieldImageInit(FieldImageAddress, GIF.ADDRESS, lblHeaderAddress, 1)
+            FieldImageInit(FieldImagePhone, GIF.PHONE, lblHeaderPhone1, 1)
             FieldImageInit(FieldImageEmail, 33, lblHeaderEmail1, 1)
-            FieldImageInit(FieldImageFlags, vbIconFlagFolder, cmdFlags, 1)
+            FieldImageInit(FieldImageFlags, GIF.FLAGS, cmdFlags, 1)
 
             ' prefer role
             ComboBoxAddItem(ComboPreferredRole, "-", -1)

@@ -37,9 +37,9 @@ Public Class frmGlobalNew
 
             BlueOrBlackInitAll(Me, 1)
 
-            ButtonSetPicture(cmdCountryClear, eIMG.RedX16, 0)
-            ButtonSetPicture(cmdStateClear, eIMG.RedX16, 0)
-            ButtonSetPicture(cmdCountrySort, eIMG.img2Arrows16, 0)
+            ButtonSetPicture(cmdCountryClear, MIL.RED_X, 0)
+            ButtonSetPicture(cmdStateClear, MIL.RED_X, 0)
+            ButtonSetPicture(cmdCountrySort, MIL.SORT_TOGGLE, 0)
 
             CountryListPopulateComboBox(Me, comboCountryList)
 
@@ -114,11 +114,11 @@ Public Class frmGlobalNew
 
             Dim RoleX As Int32
             If optBoy.Checked Then
-                RoleX = RoleEnum.eBoy
+                RoleX = ROLE_BOY
             ElseIf optGirl.Checked Then
-                RoleX = RoleEnum.eGirl
+                RoleX = ROLE_GIRL
             ElseIf optAny.Checked Then
-                RoleX = RoleEnum.eAny
+                RoleX = ROLE_ANY
             ElseIf optAnyPreferBoy.Checked Then
                 RoleX = RoleEnum.eAnyPreferBoy
             ElseIf optAnyPreferGirl.Checked Then

@@ -556,7 +556,7 @@ ExitProc:
         Try
 
             '----- Do we have the program file?
-            Filename = FileRoutX.FolderAndFilename(NorleniaMisc.AppExeFolder, "GenCode128.dll")
+            Filename = FileRoutX.FolderAndFilename(VdcMisc.AppExeFolder, "GenCode128.dll")
             ' The same name is used for the local file in the program folder and for the download.
             Call DownloadIfRequiredX.DownloadIfRequired("Bar Code DLL", "", Filename, "GenCode128.dll", Dlir, 8)
 

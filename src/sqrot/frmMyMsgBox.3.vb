@@ -721,7 +721,7 @@ Partial Friend Class frmMyMsgBox
                 ' The old file is deleted before writing. If it still exists afterwards, the
                 ' edited text is dropped and the file is left as it was.
                 FileRoutX.FileDelete(MessageStr, 1)
-                If NorleniaMisc.ExistFile(MessageStr) Then Exit Sub
+                If VdcMisc.ExistFile(MessageStr) Then Exit Sub
                 s = Me.txtHidden.Text
                 Me.txtHidden.Text = ""
                 FileRoutX.FileContentsWriteString(MessageStr, s, bUnused)

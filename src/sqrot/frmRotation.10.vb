@@ -665,8 +665,8 @@ NextI:
 		Dim DiQuery As String
 
 		Try
-			Url = "https://www.ellavan.net/rotation/dancer.php" _
-			 & "?r=" & CurRotationRec.WebRotationId
+			Url = WebHostMap("https://www.ellavan.net/rotation/dancer.php" _
+			 & "?r=" & CurRotationRec.WebRotationId)
 			If CurRotationRec.WebPassword.Length > 0 Then
 				Url &= "&pw=" & CurRotationRec.WebPassword
 			End If

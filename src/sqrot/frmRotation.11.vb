@@ -107,13 +107,13 @@ Partial Friend Class frmRotation
                 ' all, this dancer stays first.
                 Ira = 0
 
-                If RoleAle = MALE Or RoleLena = FEMALE Then
+                If RoleAle = ROLE_BOY Or RoleLena = ROLE_GIRL Then
                 Else
-                    If PreferredRoleAle = MALE Or PreferredRoleLena = FEMALE Then
+                    If PreferredRoleAle = ROLE_BOY Or PreferredRoleLena = ROLE_GIRL Then
                     Else
-                        If RoleAle = FEMALE Or RoleLena = MALE Then
+                        If RoleAle = ROLE_GIRL Or RoleLena = ROLE_BOY Then
                             Ira = 1
-                        ElseIf PreferredRoleAle = FEMALE Or PreferredRoleLena = MALE Then
+                        ElseIf PreferredRoleAle = ROLE_GIRL Or PreferredRoleLena = ROLE_BOY Then
                             Ira = 1
                         End If
                     End If
@@ -243,7 +243,7 @@ Partial Friend Class frmRotation
             n = n + 1 : ListBoxText(n) = "Last Name" : CheckValue(n) = CurDynamicRec.DisplayLastNameFlag
 
             Dim frm As New frmMultipleCheckbox
-            frm.InitializeFormIcon(MasterImageList, MasterImageListInd.StandardDisplay)
+            frm.InitializeFormIcon(MasterImageList, MIL.SHOW_BY_ROW)
 
             frm.NBox = n
             frm.FormCaption = "Standard Display - Select Fields"
@@ -411,7 +411,7 @@ Partial Friend Class frmRotation
             ' The same-role test applies only when the first dancer is male or female. Other roles
             ' may be joined with anyone.
             Select Case RotDancerOneRec.Role
-                Case SQROTX.FEMALE, SQROTX.MALE
+                Case SQROTX.ROLE_GIRL, SQROTX.ROLE_BOY
                     If RotDancerTwoRec.Role = RotDancerOneRec.Role Then
                         TraceAppend("Unable to join " & RotDancerOneRec.LongName & " and  " & RotDancerTwoRec.LongName _
                                          & " into a couple.  Both are " & RoleStr(RotDancerOneRec.Role) & "s", -100, "", 1)
@@ -463,7 +463,7 @@ Partial Friend Class frmRotation
 
             ' The second dancer is named first when the first is female or the second is male.
             ' Otherwise the first dancer leads.
-            If RotDancerOneRec.Role = SQROTX.FEMALE Or RotDancerTwoRec.Role = SQROTX.MALE Then
+            If RotDancerOneRec.Role = SQROTX.ROLE_GIRL Or RotDancerTwoRec.Role = SQROTX.ROLE_BOY Then
                 CoupleName = RotDancerTwoRec.LongName & CoupleDelimiter & RotDancerOneRec.LongName
             Else
                 CoupleName = RotDancerOneRec.LongName & CoupleDelimiter & RotDancerTwoRec.LongName

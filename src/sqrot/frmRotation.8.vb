@@ -29,7 +29,7 @@ Partial Friend Class frmRotation
                     .ParentHourglassCursor = True
                     .MakeModal = True
                     .BeginForm()
-                    .ShowFormIcon(True, SQROTX.MasterImageList, EnumImageListIndex.ICON_WEB)
+                    .ShowFormIcon(True, SQROTX.MasterImageList, MIL.REMOTE_ACCESS)
                 End With
                 If WebMiscRout.GotInternetConnection("RemoteAccessOnOff", True) = False Then
                     EnableFlag = False
@@ -152,7 +152,7 @@ Partial Friend Class frmRotation
                 .MakeModal = True
                 .SetCallingForm(Me)
                 .BeginForm()
-                .ShowFormIcon(True, SQROTX.MasterImageList, EnumImageListIndex.ICON_WEB)
+                .ShowFormIcon(True, SQROTX.MasterImageList, MIL.REMOTE_ACCESS)
             End With
 
             If CurRotationRec.WebRotationId <= 0 Then

@@ -20,6 +20,16 @@ Module GenNextTipWrapperX
     '
     ' This module comprises the high-level code for generating a new tip.
     '
+    ''' <summary>
+    ''' TipType codes, stored in SQROTX.TipDataRecord.TipType. A normal tip is 0; star tip C is 5,
+    ''' not 3. A_MIX is the hidden type 4 of the table below; the partner and role checks skip it.
+    ''' </summary>
+    Public Enum TIPTYPE
+        STAR_TIP_A = 1
+        STAR_TIP_B = 2
+        A_MIX = 4
+        STAR_TIP_C = 5
+    End Enum
     Public Sub GenerateTipOne(ByRef CallingForm As Form, ByRef PassedRotationRec As RotationRecord, ByRef NamesEditedFlag As Boolean, ByVal TipType As Integer, ByVal OptionMask As Short)
         '
         ' TipType       SetNumber   Note
@@ -1089,7 +1099,7 @@ HaltGenerateLabel:
                 .ParentHourglassCursor = True
                 .MakeModal = True
                 .BeginForm()
-                .ShowFormIcon(True, MasterImageList, SqrotImageIdx.phone)
+                .ShowFormIcon(True, MasterImageList, MIL.PHONE_CALL)
             End With
 
             '

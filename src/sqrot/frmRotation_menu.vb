@@ -679,11 +679,11 @@ StatusBarUpdateCountsExit:
     End Sub
 
     Private Sub mnuViewGridCondensed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewGridCondensed.Click
-        SetDisplay(DisplayTypeEnum.DISPLAY_TYPE_CONDENSED)
+        SetDisplay(DT_CONDENSED)
     End Sub
 
     Private Sub mnuViewGridStandard_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewGridStandard.Click
-        SetDisplay(DisplayTypeEnum.DISPLAY_TYPE_STANDARD)
+        SetDisplay(DT_NORMAL)
     End Sub
 
 End Class

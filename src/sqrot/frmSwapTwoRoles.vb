@@ -84,12 +84,12 @@ Friend Class frmSwapTwoRoles
 
             Select Case Role
                 Case 1
-                    Call FormSetIcon(Me, Icons.SwapTwoBoys)
-                    Call ButtonSetPicture(cmdOK, Icons.SwapTwoBoys, 0)
+                    Call FormSetIcon(Me, MIL.SWAP_BOYS)
+                    Call ButtonSetPicture(cmdOK, MIL.SWAP_BOYS, 0)
                     cmdOK.Text = "  Swap Boys"
                 Case 2
-                    Call FormSetIcon(Me, Icons.SwapTwoGirls)
-                    Call ButtonSetPicture(cmdOK, Icons.SwapTwoGirls, 0)
+                    Call FormSetIcon(Me, MIL.SWAP_GIRLS)
+                    Call ButtonSetPicture(cmdOK, MIL.SWAP_GIRLS, 0)
                     cmdOK.Text = "  Swap Girls"
             End Select
 

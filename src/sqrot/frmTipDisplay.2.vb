@@ -502,13 +502,13 @@ Partial Friend Class frmTipDisplay
             UpdateTipDisplay()
             ' %%%%% SET TIPTYPESTR TO THE CORRECT STRING NAME %%%%%
             Select Case SQROTX.TipDataRec(TipToDisplay).TipType
-                Case EnStarTipType.TipTypeA
+                Case GenNextTipWrapperX.TIPTYPE.STAR_TIP_A
                     TipTypeStr = PassedRotationRec.StarTipAText.Trim
 
-                Case EnStarTipType.TipTypeB
+                Case GenNextTipWrapperX.TIPTYPE.STAR_TIP_B
                     TipTypeStr = PassedRotationRec.StarTipBText.Trim
 
-                Case EnStarTipType.TipTypeC
+                Case GenNextTipWrapperX.TIPTYPE.STAR_TIP_C
                     TipTypeStr = PassedRotationRec.StarTipCText.Trim
                 Case Else
                     TipTypeStr = String.Empty

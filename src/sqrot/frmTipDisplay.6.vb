@@ -334,7 +334,7 @@ Partial Friend Class frmTipDisplay
          QrTempShow(False)
 
          Dim ByNameFlag As Boolean
-         ByNameFlag = (TipDisplayType = CC.TIP_TYPE_BY_NAME)
+         ByNameFlag = (TipDisplayType = SQROTX.enumTipDisplayType.NAME)
 
          Dim F0 As New frmTipDispCustomize
          With F0
@@ -474,11 +474,11 @@ Partial Friend Class frmTipDisplay
       ' Any type other than by-name switches to by-name, so an unexpected value falls back to the
       ' name view.
       Select Case TipDisplayType
-         Case CC.TIP_TYPE_BY_NAME
-            DoDisplay(CC.TIP_TYPE_BY_SQUARE)
+         Case SQROTX.enumTipDisplayType.NAME
+            DoDisplay(SQROTX.enumTipDisplayType.SQ)
 
          Case Else
-            DoDisplay(CC.TIP_TYPE_BY_NAME)
+            DoDisplay(SQROTX.enumTipDisplayType.NAME)
       End Select
       MeCheckHtmlPageFits()
 

@@ -111,8 +111,8 @@ Partial Friend Class frmTipDisplay
                 SetNumber = NameTipRec(IDancer, TipToDisplay).SetNumber
                 DancerNumber = IDancer.ToString()
                 DancerName = DancerInfoRec(IDancer).LongName
-                If DancerInfoRec(IDancer).Role = RoleEnum.Trouble Then
-                    If DancerInfoRec(IDancer).PreferredRole = RoleEnum.Trouble Then
+                If DancerInfoRec(IDancer).Role = ROLE_ANY Then
+                    If DancerInfoRec(IDancer).PreferredRole = ROLE_ANY Then
                         PreferredString = "Any - no pref"
                     Else
                         PreferredString = "Any - pref " & RoleStr(DancerInfoRec(IDancer).PreferredRole)
@@ -199,8 +199,8 @@ Partial Friend Class frmTipDisplay
     End Sub
     Private Function StyleFromRole(ByVal Role As Integer) As String
         Select Case Role
-            Case RoleEnum.Beau : Return "boy"
-            Case RoleEnum.Belle : Return "girl"
+            Case ROLE_BOY : Return "boy"
+            Case ROLE_GIRL : Return "girl"
             ' Any role other than Beau or Belle, Trouble included, gets the "couple" style.
             Case Else : Return "couple"
         End Select
@@ -241,7 +241,7 @@ Partial Friend Class frmTipDisplay
             mnuEditRotationDatabase1.Text = "    Edit in Dancer Table"
             mnuSwapWith1.Text = "    Swap with ..."
             PopupDancerOne = IDancerOne
-            If TipDataRec(TipToDisplay).RoleThisTip(PopupDancerOne) = RoleEnum.Beau Then
+            If TipDataRec(TipToDisplay).RoleThisTip(PopupDancerOne) = ROLE_BOY Then
                 MenuSetIcon(mnuSwapWith1, 109)
             Else
                 MenuSetIcon(mnuSwapWith1, 110)
@@ -258,7 +258,7 @@ Partial Friend Class frmTipDisplay
                 mnuEditRotationDatabase2.Text = "    Edit in Dancer Table"
                 mnuSwapWith2.Text = "    Swap with ..."
                 PopupDancerTwo = IDancerTwo
-                If TipDataRec(TipToDisplay).RoleThisTip(PopupDancerTwo) = RoleEnum.Beau Then
+                If TipDataRec(TipToDisplay).RoleThisTip(PopupDancerTwo) = ROLE_BOY Then
                     MenuSetIcon(mnuSwapWith2, 109)
                 Else
                     MenuSetIcon(mnuSwapWith2, 110)
@@ -552,13 +552,13 @@ Partial Friend Class frmTipDisplay
             Dim IDancerIsBoy As Boolean
             ' The boy's name goes first. Actual roles this session decide before preferred roles.
             ' If neither settles it, IDancerIsBoy stays False and the partner's name goes first.
-            If IDancerRole = RoleEnum.Beau Or IPartnerRole = RoleEnum.Belle Then
+            If IDancerRole = ROLE_BOY Or IPartnerRole = ROLE_GIRL Then
                 IDancerIsBoy = True
-            ElseIf IDancerRole = RoleEnum.Belle Or IPartnerRole = RoleEnum.Beau Then
+            ElseIf IDancerRole = ROLE_GIRL Or IPartnerRole = ROLE_BOY Then
                 IDancerIsBoy = False
-            ElseIf IDancerPreferredRole = RoleEnum.Beau Or IPartnerPreferredRole = RoleEnum.Belle Then
+            ElseIf IDancerPreferredRole = ROLE_BOY Or IPartnerPreferredRole = ROLE_GIRL Then
                 IDancerIsBoy = True
-            ElseIf IDancerPreferredRole = RoleEnum.Belle Or IPartnerPreferredRole = RoleEnum.Beau Then
+            ElseIf IDancerPreferredRole = ROLE_GIRL Or IPartnerPreferredRole = ROLE_BOY Then
                 IDancerIsBoy = False
             End If
             If IDancerIsBoy = True Then

@@ -612,7 +612,7 @@ Friend Class frmTipOpen
 
 	Private Sub MeChangeForeColor()
 		Try 
-			ColorDialog(OpenTipForeColor, True)
+			ColorDialogX.ColorDialog(OpenTipForeColor, True)
 
             RegistryWriteColor(REG_FORECOLOR, OpenTipForeColor)
 
@@ -650,7 +650,7 @@ Friend Class frmTipOpen
 
 	Private Sub mnuBackColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBackColor.Click
 		Try 
-			ColorDialog(OpenTipBackColor, True)
+			ColorDialogX.ColorDialog(OpenTipBackColor, True)
 
             RegistryWriteColor(REG_BACKCOLOR, OpenTipBackColor)
 

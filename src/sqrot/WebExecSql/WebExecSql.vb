@@ -84,7 +84,7 @@ Public Module WebExecSql
                 Dim MeData As New System.Collections.Specialized.NameValueCollection
                 MeData.Add("sql", SqlHex)
                 MeData.Add("PIN", PasswordStr)
-                Dim ResponseAsBytes As Byte() = MeWebClient.UploadValues("https://www.sqlhost.example/admin2/web_exec_sql.php", "POST", MeData)
+                Dim ResponseAsBytes As Byte() = MeWebClient.UploadValues(WebHostMap("https://www.sqlhost.example/admin2/web_exec_sql.php"), "POST", MeData)
                 ' The reply is decoded as UTF-8 and compared with the literals below, so a reply
                 ' with extra characters, such as a trailing newline, falls to Case Else.
                 Dim ResponseText As String = New UTF8Encoding().GetString(ResponseAsBytes)
@@ -113,7 +113,7 @@ Public Module WebExecSql
                 Dim MeData As New System.Collections.Specialized.NameValueCollection
                 MeData.Add("sql", SqlHex)
                 MeData.Add("PIN", PasswordStr)
-                Dim ResponseAsBytes As Byte() = MeWebClient.UploadValues("https://www.sqlhost.example/admin2/web_exec_sql.php", "POST", MeData)
+                Dim ResponseAsBytes As Byte() = MeWebClient.UploadValues(WebHostMap("https://www.sqlhost.example/admin2/web_exec_sql.php"), "POST", MeData)
                 ResultStr = New UTF8Encoding().GetString(ResponseAsBytes)
               End Using
             Catch ex As Exception

@@ -1,0 +1,34 @@
+Namespace sqrot
+Module PasswordX
+    ''' <summary>
+    ''' PasswordPromptOwner over the active form, starting empty.
+    ''' </summary>
+    Public Function PasswordPrompt(ByVal OptionMask As Integer) As String
+        Return PasswordPromptOwner(Form.ActiveForm, "", OptionMask)
+    End Function
+
+    ''' <summary>
+    ''' Asks for a password in frmEditText with the typing hidden, starting from DefaultPassword.
+    ''' Returns what was entered, or "" on Cancel. Without OptionMask bit 1 the entry is upper case.
+    ''' </summary>
+    Public Function PasswordPromptOwner(ByVal Owner As Form, ByVal DefaultPassword As String, ByVal OptionMask As Integer) As String
+        Try
+            Using Frm As New frmEditText
+                Frm.FormCaption = "Password"
+                Frm.PromptStr = "Enter password:"
+                Frm.StrToEdit = DefaultPassword
+                Frm.IconIndex = EditTextX.EnumEditTextIconIndex.NONE
+                ' 2 select all, 4 OK only when not empty, 16 Reset empties the box (so its tooltip
+                ' never shows the password), 1 upper case.
+                Frm.OptionMask = CShort(2 Or 4 Or 16 Or If((OptionMask And 1) = 0, 1, 0))
+                Frm.Text1.PasswordChar = "*"c
+                Frm.ShowDialog(Owner)
+                If Frm.ReturnValue = MsgBoxResult.Ok Then Return Frm.StrToEdit
+            End Using
+        Catch ex As Exception
+            ExceptionMessage(ex, "")
+        End Try
+        Return String.Empty
+    End Function
+End Module
+End Namespace
