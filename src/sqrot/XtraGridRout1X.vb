@@ -27,7 +27,7 @@ Partial Module XtraGridRout1X
             Dim LocalImageCollection As New DevExpress.Utils.ImageCollection
             With LocalImageCollection
                 ' Images are set to 16x16 whatever their size in PassedImageList.
-                .ImageSize = New Drawing.Size(16, 16)
+                .ImageSize = New System.Drawing.Size(16, 16)
                 For I As Integer = 0 To NItem - 1
                     .AddImage(PassedImageList.Images(MilArray(I)))
                 Next

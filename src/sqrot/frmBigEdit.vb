@@ -24,7 +24,7 @@ Partial Friend Class frmBigEdit
     ''' <summary>
     ''' The message-box image for each EnumBigEditIconIndex value, in enum order from DOCUMENT.
     ''' </summary>
-    Private ReadOnly BigEditIcon() As MyMsgBox2X.MMB2 = {MyMsgBox2X.MMB2.DOCUMENT, MyMsgBox2X.MMB2.EDIT, MyMsgBox2X.MMB2.NEW,
+    Private ReadOnly BigEditIcon() As MyMsgBox2X.MMB2 = {MyMsgBox2X.MMB2.DOCUMENT, MyMsgBox2X.MMB2.EDIT, MyMsgBox2X.MMB2.[NEW],
         MyMsgBox2X.MMB2.VIEW_HTML, MyMsgBox2X.MMB2.PROPERTIES, MyMsgBox2X.MMB2.DATABASE, MyMsgBox2X.MMB2.ARTICLES, MyMsgBox2X.MMB2.DOCUMENT}
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
