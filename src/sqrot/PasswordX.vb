@@ -9,7 +9,7 @@ Module PasswordX
 
     ''' <summary>
     ''' Asks for a password in frmEditText with the typing hidden, starting from DefaultPassword.
-    ''' Returns what was entered, or "" on Cancel. Without OptionMask bit 1 the entry is upper case.
+    ''' Returns what was entered (upper-cased unless OptionMask has bit 1), or "" on Cancel.
     ''' </summary>
     Public Function PasswordPromptOwner(ByVal Owner As Form, ByVal DefaultPassword As String, ByVal OptionMask As Integer) As String
         Try
@@ -19,11 +19,13 @@ Module PasswordX
                 Frm.StrToEdit = DefaultPassword
                 Frm.IconIndex = EditTextX.EnumEditTextIconIndex.NONE
                 ' 2 select all, 4 OK only when not empty, 16 Reset empties the box (so its tooltip
-                ' never shows the password), 1 upper case.
-                Frm.OptionMask = CShort(2 Or 4 Or 16 Or If((OptionMask And 1) = 0, 1, 0))
+                ' never shows the password).
+                Frm.OptionMask = 2 Or 4 Or 16
                 Frm.Text1.PasswordChar = "*"c
                 Frm.ShowDialog(Owner)
-                If Frm.ReturnValue = MsgBoxResult.Ok Then Return Frm.StrToEdit
+                If Frm.ReturnValue = MsgBoxResult.Ok Then
+                    Return If((OptionMask And 1) = 0, Frm.StrToEdit.ToUpper, Frm.StrToEdit)
+                End If
             End Using
         Catch ex As Exception
             ExceptionMessage(ex, "")

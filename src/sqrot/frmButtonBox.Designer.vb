@@ -35,7 +35,6 @@ Namespace sqrot
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmButtonBox"
-        Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "frmButtonBox"
         Me.ResumeLayout(False)

@@ -650,6 +650,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Private Sub RebuildRows()
             mRowsDirty = False
+            If mFocusedColumn Is Nothing Then mFocusedColumn = VisibleColumnsInOrder().FirstOrDefault()
             Snap()
             Dim oldRow = RowOf(mFocused), oldHandle = mFocused
             Rows.Clear() : HandleOf.Clear()
@@ -1112,7 +1113,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Public Overrides Function PostEditor() As Boolean
-            If mGrid Is Nothing OrElse Not mGrid.IsCurrentCellInEditMode Then Return True
+            If mGrid Is Nothing OrElse mGrid.Pushing OrElse Not mGrid.IsCurrentCellInEditMode Then Return True
             Return mGrid.EndEdit()
         End Function
 
@@ -1183,17 +1184,11 @@ Namespace DevExpress.XtraGrid.Views.Base
             mGrid.ShowState()
         End Sub
 
-        ''' <summary>The user moved the grid's current cell.</summary>
-        Friend Sub OnGridFocus(rowHandle As Integer, column As GridColumn)
+        ''' <summary>The user moved the grid's current cell or changed its selection.</summary>
+        Friend Sub OnGridState(rowHandle As Integer, column As GridColumn, rows As IEnumerable(Of DataRow), cells As IEnumerable(Of Tuple(Of DataRow, GridColumn)))
             Snap()
             mFocused = rowHandle
             mFocusedColumn = column
-            Fire()
-        End Sub
-
-        ''' <summary>The user changed the grid's selection.</summary>
-        Friend Sub OnGridSelection(rows As IEnumerable(Of DataRow), cells As IEnumerable(Of Tuple(Of DataRow, GridColumn)))
-            Snap()
             Dim newRows As New HashSet(Of DataRow)(rows), newCells As New HashSet(Of Tuple(Of DataRow, GridColumn))(cells)
             If Not newRows.SetEquals(SelRows) OrElse Not newCells.SetEquals(SelCells) Then
                 SelRows.Clear() : SelRows.UnionWith(newRows)
@@ -1241,6 +1236,8 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         ''' <summary>Applies the view's options and appearances to the grid (GridView adds its own).</summary>
         Friend Overridable Sub ApplyOptions(g As DataGridView)
+            g.DefaultCellStyle.Font = ViewFont()
+            g.RowTemplate.Height = ViewFont().Height + 8
             g.MultiSelect = IsMultiSelect
             g.SelectionMode = If(IsCellSelect, DataGridViewSelectionMode.CellSelect, DataGridViewSelectionMode.FullRowSelect)
         End Sub

@@ -458,14 +458,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
             g.CellBorderStyle = If(h, If(v, DataGridViewCellBorderStyle.Single, DataGridViewCellBorderStyle.SingleHorizontal),
                                    If(v, DataGridViewCellBorderStyle.SingleVertical, DataGridViewCellBorderStyle.None))
             g.AllowUserToResizeColumns = mCustomization.AllowColumnResizing
-            ApplyAppearance(g.DefaultCellStyle, mAppearance.Row, True)
-            g.DefaultCellStyle.Font = If(mAppearance.Row.Options.UseFont, mAppearance.Row.Font, Nothing)
+            ApplyAppearance(g.DefaultCellStyle, mAppearance.Row, False)
             If mAppearance.SelectedRow.Options.UseBackColor Then g.DefaultCellStyle.SelectionBackColor = mAppearance.SelectedRow.BackColor
             If mAppearance.SelectedRow.Options.UseForeColor Then g.DefaultCellStyle.SelectionForeColor = mAppearance.SelectedRow.ForeColor
             Dim hp = mAppearance.HeaderPanel
             g.EnableHeadersVisualStyles = Not (hp.Options.UseBackColor OrElse hp.Options.UseForeColor)
             ApplyAppearance(g.ColumnHeadersDefaultCellStyle, hp, False)
-            g.RowTemplate.Height = ViewFont().Height + 8
+            g.ColumnHeadersDefaultCellStyle.Font = If(hp.Options.UseFont, hp.Font, ViewFont())
         End Sub
 
         ''' <summary>Copies the set colours (and font) of an appearance onto a cell style.</summary>

@@ -12,6 +12,9 @@ Namespace DevExpress.Stub.Internal
         ''' <summary>True while the view changes the grid, so the grid's events are not reported back.</summary>
         Friend Syncing As Boolean
         Private mEditBox As Control
+        Private mChangingRaised As Boolean
+        ''' <summary>True while an edited value is being saved.</summary>
+        Friend Pushing As Boolean
 
         Friend Sub New(view As ColumnView)
             mView = view
@@ -200,12 +203,21 @@ Namespace DevExpress.Stub.Internal
         Protected Overrides Sub OnCellValuePushed(e As DataGridViewCellValueEventArgs)
             MyBase.OnCellValuePushed(e)
             Dim c = ColumnAt(e.ColumnIndex)
-            If c Is Nothing Then Return
+            If c Is Nothing OrElse Pushing Then Return
+            Pushing = True
             Try
+                ' Mono's check box saves its value at once, without a dirty state first.
+                If TypeOf Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn AndAlso Not mChangingRaised Then
+                    mChangingRaised = True
+                    mView.RaiseCellValueChanging(HandleAt(e.RowIndex), c, e.Value)
+                End If
                 mView.PushCellValue(HandleAt(e.RowIndex), c, e.Value)
             Catch ex As Exception
                 Debug.WriteLine("DevExpress stand-in: value not saved: " & ex.Message)
                 Beep()
+            Finally
+                Pushing = False
+                mChangingRaised = False
             End Try
         End Sub
 
@@ -221,6 +233,7 @@ Namespace DevExpress.Stub.Internal
             If Syncing OrElse Not IsCurrentCellDirty OrElse Not TypeOf CurrentCell Is DataGridViewCheckBoxCell Then Return
             Dim cell = CurrentCell
             mView.RaiseCellValueChanging(HandleAt(cell.RowIndex), ColumnAt(cell.ColumnIndex), cell.EditedFormattedValue)
+            mChangingRaised = True
             If IsCurrentCellDirty Then CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
 
@@ -246,14 +259,80 @@ Namespace DevExpress.Stub.Internal
             MyBase.OnDataError(False, e)
         End Sub
 
+        ' Mono's grid moves its current cell to the first cell on these; the view's state is shown again.
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            Syncing = True
+            Try
+                MyBase.OnHandleCreated(e)
+            Finally
+                Syncing = False
+            End Try
+            mView.PushToGrid()
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+            Syncing = True
+            Try
+                MyBase.OnBindingContextChanged(e)
+            Finally
+                Syncing = False
+            End Try
+            mView.PushToGrid()
+        End Sub
+
+        Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+            Syncing = True
+            MyBase.OnHandleDestroyed(e)
+        End Sub
+
+        ' The grid moves its current cell and selection in steps while it handles a click or a key; the view
+        ' takes the result once the message is handled, so its events fire once, with the final state.
+        Private mInput As Integer
+        Private mPending As Boolean
+
+        Private Function AsInput(Of T)(handle As Func(Of T)) As T
+            mInput += 1
+            Dim r As T
+            Try
+                r = handle()
+            Finally
+                mInput -= 1
+            End Try
+            If mInput = 0 AndAlso mPending Then ReportState()
+            Return r
+        End Function
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Dim msg = m
+            AsInput(Function()
+                        MyBase.WndProc(msg)
+                        Return True
+                    End Function)
+            m = msg
+        End Sub
+
+        ' Keys typed into a cell editor reach the grid through these.
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            Return AsInput(Function() MyBase.ProcessDialogKey(keyData))
+        End Function
+
+        Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            Return AsInput(Function() MyBase.ProcessDataGridViewKey(e))
+        End Function
+
         Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
-            If Syncing OrElse CurrentCell Is Nothing Then Return
-            mView.OnGridFocus(HandleAt(CurrentCell.RowIndex), ColumnAt(CurrentCell.ColumnIndex))
+            If Not Syncing Then If mInput > 0 Then mPending = True Else ReportState()
         End Sub
 
         Protected Overrides Sub OnSelectionChanged(e As EventArgs)
             MyBase.OnSelectionChanged(e)
+            If Not Syncing Then If mInput > 0 Then mPending = True Else ReportState()
+        End Sub
+
+        ''' <summary>Tells the view the grid's current cell and selection, as the user left them.</summary>
+        Private Sub ReportState()
+            mPending = False
             If Syncing Then Return
             Dim rows As New List(Of DataRow), cells As New List(Of Tuple(Of DataRow, GridColumn))
             If mView.IsCellSelect Then
@@ -267,7 +346,11 @@ Namespace DevExpress.Stub.Internal
                     If r IsNot Nothing Then rows.Add(r)
                 Next
             End If
-            mView.OnGridSelection(rows, cells)
+            If CurrentCell Is Nothing Then
+                mView.OnGridState(mView.FocusedRowHandle, mView.FocusedColumn, rows, cells)
+            Else
+                mView.OnGridState(HandleAt(CurrentCell.RowIndex), ColumnAt(CurrentCell.ColumnIndex), rows, cells)
+            End If
         End Sub
 
         Protected Overrides Sub OnColumnHeaderMouseClick(e As DataGridViewCellMouseEventArgs)
@@ -292,8 +375,9 @@ Namespace DevExpress.Stub.Internal
             Return New MouseEventArgs(e.Button, e.Clicks, e.X + Left, e.Y + Top, e.Delta)
         End Function
 
+        ''' <summary>A right click leaves focus and selection as they are (for the context menu).</summary>
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
+            If e.Button <> MouseButtons.Right Then MyBase.OnMouseDown(e)
             mView.RaiseMouseDown(ToGrid(e))
             If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseDown(ToGrid(e))
         End Sub

@@ -145,6 +145,13 @@ Namespace DevExpress.XtraGrid
             Next
         End Sub
 
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            For Each v In mViews
+                v.LayoutChanged()
+            Next
+        End Sub
+
         Protected Overrides Sub OnGotFocus(e As EventArgs)
             MyBase.OnGotFocus(e)
             Dim v = TryCast(mMainView, ColumnView)
