@@ -479,27 +479,10 @@ Module TaskbarX
     Public Sub TaskbarShow(ByVal PassedForm As Form, ByVal ShowInTaskbarFlag As Boolean, ByVal OptionMask As Short)
     ' Bit 1 of OptionMask set brings the window to the front and activates it.
     Try
-        Dim hwnd As IntPtr, r As Integer, ExStyle As Integer, BringToFrontFlag As Boolean
-        hwnd = PassedForm.Handle
+        Dim BringToFrontFlag As Boolean
         BringToFrontFlag = ((OptionMask And 1) <> 0)
-        ExStyle = NativeMethods.GetWindowLong(hwnd, GWL_EXSTYLE)
 
-        If ShowInTaskbarFlag Then
-            ExStyle = ExStyle Or WS_EX_APPWINDOW
-        Else
-            ExStyle = ExStyle And (Not WS_EX_APPWINDOW)
-        End If
-
-        ' The taskbar picks up a change to WS_EX_APPWINDOW only when the window is shown again, so
-        ' it is hidden, restyled, then reshown.
-        r = NativeMethods.ShowWindow(hwnd, SW_HIDE)
-        r = NativeMethods.SetWindowLong(hwnd, GWL_EXSTYLE, ExStyle)
-        If BringToFrontFlag Then
-            r = NativeMethods.ShowWindow(hwnd, SW_SHOW)
-        Else
-            ' Shows the window again without taking focus from the active window.
-            r = NativeMethods.ShowWindow(hwnd, SW_SHOWNOACTIVATE)
-        End If
+        PassedForm.Show()
         ' Setting ShowInTaskbar makes Windows Forms recreate the handle, so it is set only when
         ' the value really changes.
         If Not PassedForm.ShowInTaskbar = ShowInTaskbarFlag Then
@@ -507,6 +490,7 @@ Module TaskbarX
         End If
         If BringToFrontFlag Then
             PassedForm.BringToFront()
+            PassedForm.Activate()
         End If
 
     Catch ex As Exception

@@ -27,22 +27,14 @@ Module DoEventsIfNecessaryX
 
 
     ''' <summary>
-    ''' GetQueueStatus returns which kinds of input are queued for the thread. DoEvents runs only
-    ''' when a key, mouse-button, paint or hot-key message is waiting, so mouse moves or timers on
-    ''' their own do not trigger it.
+    ''' Runs the waiting messages (keys, clicks, paints) through Application.DoEvents, which
+    ''' returns at once when none is waiting. GetQueueStatus, which asked first, is not there
+    ''' under Mono.
     ''' </summary>
     Public Sub DoEventsIfNecessary()
-        Dim ret As Integer
 
         Try
-
-
-            'returns a nonzero value if there are any pending  events
-            ret = NativeMethods.GetQueueStatus(QS_KEY Or QS_MOUSEBUTTON _
-                                               Or QS_PAINT Or QS_HOTKEY)
-            If ret Then
-                NetMisc.DoEvents()
-            End If
+            NetMisc.DoEvents()
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try

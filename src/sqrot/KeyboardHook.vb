@@ -11,9 +11,9 @@ Friend Class KeyboardHook
     Private Const WM_SYSKEYDOWN As Integer = &H104
 
     ''' <summary>
-    ''' CurKey is the key code alone, without modifier bits; Shift and Control come as their left
-    ''' or right keys (LShiftKey, LControlKey, ...). Setting CancelFlag True drops the keystroke, so
-    ''' the focused control never gets it.
+    ''' CurKey is the key code alone, without modifier bits; Shift and Control come as LShiftKey
+    ''' and LControlKey. Setting CancelFlag True drops the keystroke, so the focused control never
+    ''' gets it.
     ''' </summary>
     Public Event KeyDown(CurKey As Keys, ByRef CancelFlag As Boolean)
 
@@ -26,13 +26,12 @@ Friend Class KeyboardHook
         Try
             If m.Msg <> WM_KEYDOWN AndAlso m.Msg <> WM_SYSKEYDOWN Then Return False
             Dim CurKey As Keys = CType(CInt(m.WParam.ToInt64 And &HFFFF), Keys)
-            ' lParam bits 16-23 hold the scan code (&H36 = right Shift), bit 24 the extended-key
-            ' flag (set for right Control).
-            Dim LParam As Long = m.LParam.ToInt64
+            ' The message says Shift or Control without a reliable left/right tell (Mono puts the
+            ' X key code in lParam), so both count as the left key, the one scanners send.
             If CurKey = Keys.ShiftKey Then
-                CurKey = If(((LParam >> 16) And &HFF) = &H36, Keys.RShiftKey, Keys.LShiftKey)
+                CurKey = Keys.LShiftKey
             ElseIf CurKey = Keys.ControlKey Then
-                CurKey = If(((LParam >> 24) And 1) = 1, Keys.RControlKey, Keys.LControlKey)
+                CurKey = Keys.LControlKey
             End If
             RaiseEvent KeyDown(CurKey, CancelFlag)
         Catch ex As Exception

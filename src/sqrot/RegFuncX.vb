@@ -1,5 +1,6 @@
 #Region "Imports"
 Imports System.IO
+Imports Microsoft.Win32
 #End Region
 
 Namespace sqrot
@@ -140,56 +141,37 @@ Module RegFuncX
 
     '----------------------------------------------------------------------------
 
+    ''' <summary>
+    ''' Opens Section under the hive whose handle value Group holds (RegistryHive has the same
+    ''' numbers as the HKEY_* constants). Nothing when the key is absent.
+    ''' </summary>
+    Private Function RegKeyOpen(ByVal Group As Integer, ByVal Section As String, Optional ByVal Writable As Boolean = False) As RegistryKey
+        Return RegistryKey.OpenBaseKey(CType(Group, RegistryHive), RegistryView.Default).OpenSubKey(Section, Writable)
+    End Function
+
+    ''' <summary>
+    ''' The text of value Key: REGFUNC_NOT_FOUND when it or its key is absent, a DWORD as a decimal
+    ''' of at least three digits (5 gives "005"), binary data as two hex digits a byte (0x0A gives
+    ''' "0A"), any other value as its text.
+    ''' </summary>
+    Private Function RegValueText(ByVal RegKey As RegistryKey, ByVal Key As String) As String
+        Dim Value As Object = If(RegKey Is Nothing, Nothing, RegKey.GetValue(Key))
+        If Value Is Nothing Then Return REGFUNC_NOT_FOUND
+        Select Case RegKey.GetValueKind(Key)
+            Case RegistryValueKind.DWord
+                ' The Integer is read as unsigned, as the four bytes were before.
+                Return Format$(CLng(Value) And &HFFFFFFFFL, "000")
+            Case RegistryValueKind.Binary
+                Return BitConverter.ToString(CType(Value, Byte())).Replace("-", "")
+        End Select
+        Return CStr(Value)
+    End Function
+
     Public Function ReadRegistryGetValue(ByVal Group As Integer, ByVal Section As String, ByVal Key As String) As String
-        Dim Ret As Integer
-        Dim RegPtr As UIntPtr
-        Dim HKeyRes As Integer
-        Dim Buffer As String
-        Dim BufferSize As Integer
-        Dim Value As Double
-        Dim i As Integer
-        Dim c As String
-        Dim RetStr As String
-
         Try
-            Ret = NativeMethods.RegOpenKey(Group, Section, RegPtr)
-            ' BufferSize goes in as the capacity and comes back as the number of bytes stored. A
-            ' value larger than 2048 bytes makes the query fail, so it is reported as
-            ' REGFUNC_NOT_FOUND.
-            Buffer = Space(2048)
-            BufferSize = Buffer.Length
-
-            Ret = NativeMethods.RegQueryValueEx(RegPtr, Key, ERROR_NONE, HKeyRes, Buffer, BufferSize)
-            If (Ret = ERROR_NONE) Then
-                If (HKeyRes = REG_DWORD) Then
-                    ' The four bytes are little-endian. For example, bytes 2C 01 00 00 give 44 +
-                    ' 1*256 = 300, shown as "300". The Double factor keeps a high byte of 128 or
-                    ' more from overflowing Integer. Format "000" pads small numbers, so 5 becomes
-                    ' "005".
-                    Value = Asc(Buffer.Substring(0, 1)) + (Asc(Buffer.Substring(1, 1)) * 256) + (Asc(Buffer.Substring(2, 1)) * 65536) + (Asc(Buffer.Substring(3, 1)) * 16777216.0)
-                    Buffer = Format$(Value, "000")
-                ElseIf (HKeyRes = REG_BINARY) Then
-                    RetStr = ""
-                    ' Each byte becomes two hex digits, so byte 0x0A becomes "0A".
-                    For i = 0 To BufferSize - 1
-                        c = Hex(Asc(Buffer.Substring(i, 1)))
-                        If c.Length = 1 Then
-                            c = "0" & c
-                        End If
-                        RetStr = RetStr & c
-                    Next i
-                    Buffer = RetStr
-                Else
-                    'REG_SZ and REG_EXPAND_SZ  but not REG_BINARY, REG_DWORD
-                    'Get rid of the trailing Chr(0) char.
-                    Buffer = Buffer.Substring(0, BufferSize - 1)
-                End If
-            Else
-                Buffer = REGFUNC_NOT_FOUND
-            End If
-
-            Ret = NativeMethods.RegCloseKey(RegPtr)
-            Return Buffer
+            Using RegKey As RegistryKey = RegKeyOpen(Group, Section)
+                Return RegValueText(RegKey, Key)
+            End Using
         Catch Excp As Exception
             ExceptionRout.ExceptionMessage(Excp, "")
         End Try
@@ -240,41 +222,18 @@ Module RegFuncX
     '----------------------------------------------------------------------------
 
     Public Sub ReadRegistryGetAll(ByVal Group As Integer, ByVal Section As String, ByRef Idx As Integer, ByRef ReturnedKeyName As String, ByRef ReturnedValue As String)
-        Dim Ret As Integer
-        Dim RegPtr As UIntPtr
-        Dim HKeyRet As Integer
-        Dim Buffer As String
-        Dim BufferSize As Integer
-        Dim BufferKeyName As String
-        Dim BufferKeyNameSize As Integer
-        Dim Value As Double
-
         Try
-            Ret = NativeMethods.RegOpenKey(Group, Section, RegPtr)
-            ' Both sizes are in/out arguments, so they are reset to the full capacity on each
-            ' call.
-            Buffer = Space(2048)
-            BufferKeyName = Space(2048)
-            BufferSize = Buffer.Length
-            BufferKeyNameSize = BufferKeyName.Length
-
-            Ret = NativeMethods.RegEnumValue(RegPtr, Idx, BufferKeyName, BufferKeyNameSize, ERROR_NONE, HKeyRet, Buffer, BufferSize)
-            If (Ret = ERROR_NONE) Then
-                If (HKeyRet = REG_DWORD) Then
-                    Value = Asc(Buffer.Substring(0, 1)) + (Asc(Buffer.Substring(1, 1)) * 256) + (Asc(Buffer.Substring(2, 1)) * 65536) + (Asc(Buffer.Substring(3, 1)) * 16777216.0)
-                    Buffer = Format$(Value, "000")
+            ' Idx is the zero-based position of the value. Past the last one, or when the key is
+            ' absent, ReturnedValue is REGFUNC_NOT_FOUND.
+            Using RegKey As RegistryKey = RegKeyOpen(Group, Section)
+                Dim Names() As String = If(RegKey Is Nothing, New String() {}, RegKey.GetValueNames())
+                If Idx < Names.Length Then
+                    ReturnedKeyName = Names(Idx)
+                    ReturnedValue = RegValueText(RegKey, Names(Idx))
+                Else
+                    ReturnedValue = REGFUNC_NOT_FOUND
                 End If
-                Buffer = Buffer.Substring(0, BufferSize - 1)
-                ' The returned name length excludes the terminator, whereas the data length
-                ' includes it.
-                BufferKeyName = BufferKeyName.Substring(0, BufferKeyNameSize)
-            Else
-                Buffer = REGFUNC_NOT_FOUND
-            End If
-
-            Ret = NativeMethods.RegCloseKey(RegPtr)
-            ReturnedKeyName = BufferKeyName
-            ReturnedValue = Buffer
+            End Using
 
         Catch Excp As Exception
             ExceptionRout.ExceptionMessage(Excp, "")
@@ -302,13 +261,10 @@ Module RegFuncX
     '----------------------------------------------------------------------------
 
     Public Sub RegistryDeleteValue(ByVal Group As Integer, ByVal Section As String, ByVal Key As String)
-        Dim Ret As Integer
-        Dim RegPtr As UIntPtr
-
         Try
-            Ret = NativeMethods.RegOpenKey(Group, Section, RegPtr)
-            Ret = NativeMethods.RegDeleteValue(RegPtr, Key)
-            Ret = NativeMethods.RegCloseKey(RegPtr)
+            Using RegKey As RegistryKey = RegKeyOpen(Group, Section, True)
+                If RegKey IsNot Nothing Then RegKey.DeleteValue(Key, False)
+            End Using
         Catch Excp As Exception
             ExceptionRout.ExceptionMessage(Excp, "")
         End Try

@@ -5,6 +5,15 @@ Partial Friend Class frmRotation
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
         InitializeComponent()
+        KeysHook = New KeyboardHook
+    End Sub
+
+    ''' <summary>
+    ''' KeysHook sees the keys of every window of the program, so it ends with this window (shown
+    ''' by ShowDialog, which does not dispose it).
+    ''' </summary>
+    Private Sub KeysHookEnd(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        KeysHook.Dispose()
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -68,19 +68,19 @@ Public Class frmScannerDebug
     End Sub
     Private Sub RichTextBox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.GotFocus
         ' Remove caret from box
-        Dim res As Int32 = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        Call SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyUp
         ' Remove caret from box
-        Dim res As Int32 = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        Call SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseDown
         ' Remove caret from box
-        Dim res As Int32 = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        Call SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.SelectionChanged
         ' Remove caret from box
-        Dim res As Int32 = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        If RichTextBox1.Focused Then Call SetFocusTo(cmdHidden)
     End Sub
     Private Sub mnuClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdHidden.Click
         Me.Close()

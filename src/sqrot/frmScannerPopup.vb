@@ -409,18 +409,18 @@ Public Class frmScannerPopup
     End Sub
 
     Private Sub RichTextBox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.GotFocus
-        ' The caret shows again after focus, keys, clicks and selection changes, so each of these
-        ' events hides it.
-        Dim SiHide As Integer = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        ' The box shows a caret while it has focus, so focus, keys, clicks and selection changes in
+        ' it each hand the focus to the hidden button.
+        Misc.SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyUp
-        Dim SiHide As Integer = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        Misc.SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseDown
-        Dim SiHide As Integer = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        Misc.SetFocusTo(cmdHidden)
     End Sub
     Private Sub RichTextBox1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.SelectionChanged
-        Dim SiHide As Integer = NativeMethods.HideCaret(Me.RichTextBox1.Handle)
+        If RichTextBox1.Focused Then Misc.SetFocusTo(cmdHidden)
     End Sub
 
     Private Sub TimerWait_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerWait.Tick

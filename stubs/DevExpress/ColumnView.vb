@@ -671,11 +671,14 @@ Namespace DevExpress.XtraGrid.Views.Base
                 Next
                 Dim keys = SortKeys()
                 If keys.Count > 0 Then
-                    Dim rowsOf = Rows.ToDictionary(Function(i) i, Function(i) mList(i).Row)
+                    Dim vals(mList.Count - 1)() As Object
+                    For Each i In Rows
+                        vals(i) = keys.Select(Function(k) ValueOf(mList(i).Row, k.Key.FieldName)).ToArray()
+                    Next
                     Rows.Sort(Function(x, y)
-                                  For Each k In keys
-                                      Dim c = CompareValues(ValueOf(rowsOf(x), k.Key.FieldName), ValueOf(rowsOf(y), k.Key.FieldName))
-                                      If c <> 0 Then Return If(k.Value, -c, c)
+                                  For k As Integer = 0 To keys.Count - 1
+                                      Dim c = CompareValues(vals(x)(k), vals(y)(k))
+                                      If c <> 0 Then Return If(keys(k).Value, -c, c)
                                   Next
                                   Return x.CompareTo(y)
                               End Function)
@@ -956,7 +959,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             mSortLock -= 1
             If mSortLock = 0 Then
                 RebuildRows()
-                RequestLayout()
                 RaiseEvent EndSorting(Me, EventArgs.Empty)
             End If
             EndUpdate()

@@ -281,6 +281,18 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
         End Property
 
+        Private mRowHeight As Integer = -1
+
+        ''' <summary>Height of the data rows in pixels (-1: from the font).</summary>
+        Public Property RowHeight As Integer
+            Get
+                Return mRowHeight
+            End Get
+            Set(value As Integer)
+                mRowHeight = value : LayoutChanged()
+            End Set
+        End Property
+
         Public Property FocusRectStyle As DrawFocusRectStyle = DrawFocusRectStyle.CellFocus
         ''' <summary>The images of the column headers (an ImageList or ImageCollection).</summary>
         Public Property Images As Object
@@ -465,6 +477,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             g.EnableHeadersVisualStyles = Not (hp.Options.UseBackColor OrElse hp.Options.UseForeColor)
             ApplyAppearance(g.ColumnHeadersDefaultCellStyle, hp, False)
             g.ColumnHeadersDefaultCellStyle.Font = If(hp.Options.UseFont, hp.Font, ViewFont())
+            If mRowHeight > 0 Then g.RowTemplate.Height = mRowHeight
         End Sub
 
         ''' <summary>Copies the set colours (and font) of an appearance onto a cell style.</summary>

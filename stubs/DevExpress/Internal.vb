@@ -136,6 +136,7 @@ Namespace DevExpress.Stub.Internal
             Try
                 If RowCount <> mView.Display.Count Then
                     If IsCurrentCellInEditMode Then EndEdit()
+                    If mView.Display.Count < RowCount Then Rows.Clear()
                     RowCount = mView.Display.Count
                 End If
                 ShowSortGlyphs()

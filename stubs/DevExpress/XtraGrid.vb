@@ -229,6 +229,7 @@ Namespace DevExpress.XtraGrid
         End Sub
 
         Protected Overrides Sub InsertItem(index As Integer, item As BaseView)
+            If Contains(item) Then Return
             If item.GridControl Is Nothing Then item.GridControl = mGrid
             MyBase.InsertItem(index, item)
         End Sub
