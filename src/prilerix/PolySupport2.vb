@@ -490,7 +490,6 @@ Module TaskbarX
         End If
         If BringToFrontFlag Then
             PassedForm.BringToFront()
-            PassedForm.Activate()
         End If
 
     Catch ex As Exception

@@ -11,17 +11,8 @@ Module LocaleRoutX
 	
 	Public Function LocaleCurrencySymbol() As String
 		
-		Dim Sw As String
-		Dim i As Int32
-		
-		' The buffer is 100 characters and the call is told 99. The text ends at the first null,
-		' and without one the result is empty.
-		Sw = Space(100)
-		
-		i = NativeMethods.GetLocaleInfo(LOCALE_USER_DEFAULT, LOCALE_SCURRENCY, Sw, 99)
-		'note: Vb does not recognize default sign of pound sterling
-		
-		LocaleCurrencySymbol = LpstrToVbString(Sw)
+		' The user's currency symbol, as GetLocaleInfo gave it on Windows.
+		LocaleCurrencySymbol = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol
 		
 	End Function
 	

@@ -471,7 +471,8 @@ Namespace DevExpress.XtraGrid.Views.Base
 #Region "Rows and values"
 
         Friend Function RowOf(rowHandle As Integer) As DataRow
-            If rowHandle < 0 OrElse rowHandle >= Rows.Count OrElse mList Is Nothing Then Return Nothing
+            ' Inside BeginDataUpdate the list may have changed under the row list.
+            If rowHandle < 0 OrElse rowHandle >= Rows.Count OrElse mList Is Nothing OrElse Rows(rowHandle) >= mList.Count Then Return Nothing
             Return mList(Rows(rowHandle)).Row
         End Function
 
@@ -652,53 +653,56 @@ Namespace DevExpress.XtraGrid.Views.Base
             mRowsDirty = False
             If mFocusedColumn Is Nothing Then mFocusedColumn = VisibleColumnsInOrder().FirstOrDefault()
             Snap()
-            Dim oldRow = RowOf(mFocused), oldHandle = mFocused
-            Rows.Clear() : HandleOf.Clear()
-            If mList IsNot Nothing Then
-                Dim pass = FilterPass()
-                Dim words = mFindText.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-                Dim findCols = If(words.Length = 0, Nothing, VisibleColumnsInOrder())
-                For i As Integer = 0 To mList.Count - 1
-                    Dim r = mList(i).Row
-                    Dim vis = (pass Is Nothing OrElse pass.Contains(r)) AndAlso
-                              words.All(Function(w) findCols.Any(Function(c) DisplayText(c, ValueOf(r, c.FieldName)).IndexOf(w, StringComparison.OrdinalIgnoreCase) >= 0))
-                    If CustomRowFilterEvent IsNot Nothing Then
-                        Dim e As New RowFilterEventArgs(i, vis)
-                        RaiseEvent CustomRowFilter(Me, e)
-                        If e.Handled Then vis = e.Visible
-                    End If
-                    If vis Then Rows.Add(i)
-                Next
-                Dim keys = SortKeys()
-                If keys.Count > 0 Then
-                    Dim vals(mList.Count - 1)() As Object
-                    For Each i In Rows
-                        vals(i) = keys.Select(Function(k) ValueOf(mList(i).Row, k.Key.FieldName)).ToArray()
+            Try
+                Dim oldRow = RowOf(mFocused), oldHandle = mFocused
+                Rows.Clear() : HandleOf.Clear()
+                If mList IsNot Nothing Then
+                    Dim pass = FilterPass()
+                    Dim words = mFindText.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                    Dim findCols = If(words.Length = 0, Nothing, VisibleColumnsInOrder())
+                    For i As Integer = 0 To mList.Count - 1
+                        Dim r = mList(i).Row
+                        Dim vis = (pass Is Nothing OrElse pass.Contains(r)) AndAlso
+                                  words.All(Function(w) findCols.Any(Function(c) DisplayText(c, ValueOf(r, c.FieldName)).IndexOf(w, StringComparison.OrdinalIgnoreCase) >= 0))
+                        If CustomRowFilterEvent IsNot Nothing Then
+                            Dim e As New RowFilterEventArgs(i, vis)
+                            RaiseEvent CustomRowFilter(Me, e)
+                            If e.Handled Then vis = e.Visible
+                        End If
+                        If vis Then Rows.Add(i)
                     Next
-                    Rows.Sort(Function(x, y)
-                                  For k As Integer = 0 To keys.Count - 1
-                                      Dim c = CompareValues(vals(x)(k), vals(y)(k))
-                                      If c <> 0 Then Return If(keys(k).Value, -c, c)
-                                  Next
-                                  Return x.CompareTo(y)
-                              End Function)
+                    Dim keys = SortKeys()
+                    If keys.Count > 0 Then
+                        Dim vals(mList.Count - 1)() As Object
+                        For Each i In Rows
+                            vals(i) = keys.Select(Function(k) ValueOf(mList(i).Row, k.Key.FieldName)).ToArray()
+                        Next
+                        Rows.Sort(Function(x, y)
+                                      For k As Integer = 0 To keys.Count - 1
+                                          Dim c = CompareValues(vals(x)(k), vals(y)(k))
+                                          If c <> 0 Then Return If(keys(k).Value, -c, c)
+                                      Next
+                                      Return x.CompareTo(y)
+                                  End Function)
+                    End If
+                    For h As Integer = 0 To Rows.Count - 1
+                        HandleOf(mList(Rows(h)).Row) = h
+                    Next
                 End If
-                For h As Integer = 0 To Rows.Count - 1
-                    HandleOf(mList(Rows(h)).Row) = h
-                Next
-            End If
-            ' Focus stays on its row while the row is shown, else on the same place.
-            If oldRow IsNot Nothing AndAlso HandleOf.ContainsKey(oldRow) Then
-                mFocused = HandleOf(oldRow)
-            ElseIf Not IsFocusable(mFocused) OrElse IsDataRow(mFocused) OrElse oldHandle = GridControl.InvalidRowHandle Then
-                mFocused = If(Rows.Count = 0, GridControl.InvalidRowHandle, Math.Max(0, Math.Min(oldHandle, Rows.Count - 1)))
-            End If
-            Dim removed = SelRows.RemoveWhere(Function(r) Not HandleOf.ContainsKey(r)) + SelCells.RemoveWhere(Function(c) Not HandleOf.ContainsKey(c.Item1))
-            If removed > 0 Then mSelVersion += 1
-            If (Not IsMultiSelect OrElse (SelRows.Count = 0 AndAlso SelCells.Count = 0)) AndAlso RowOf(mFocused) IsNot oldRow Then SelectFocused()
-            BuildDisplay()
-            PushToGrid()
-            Fire()
+                ' Focus stays on its row while the row is shown, else on the same place.
+                If oldRow IsNot Nothing AndAlso HandleOf.ContainsKey(oldRow) Then
+                    mFocused = HandleOf(oldRow)
+                ElseIf Not IsFocusable(mFocused) OrElse IsDataRow(mFocused) OrElse oldHandle = GridControl.InvalidRowHandle Then
+                    mFocused = If(Rows.Count = 0, GridControl.InvalidRowHandle, Math.Max(0, Math.Min(oldHandle, Rows.Count - 1)))
+                End If
+                Dim removed = SelRows.RemoveWhere(Function(r) Not HandleOf.ContainsKey(r)) + SelCells.RemoveWhere(Function(c) Not HandleOf.ContainsKey(c.Item1))
+                If removed > 0 Then mSelVersion += 1
+                If (Not IsMultiSelect OrElse (SelRows.Count = 0 AndAlso SelCells.Count = 0)) AndAlso RowOf(mFocused) IsNot oldRow Then SelectFocused()
+                BuildDisplay()
+                PushToGrid()
+            Finally
+                Fire()
+            End Try
         End Sub
 
         ''' <summary>The rows that pass the column filters; Nothing when there is no filter (or it cannot be read).</summary>
@@ -1125,7 +1129,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Friend Sub OnColumnWidthChanged(column As GridColumn)
-            If mGrid IsNot Nothing AndAlso Not mGrid.Syncing Then mGrid.ApplyWidth(column)
+            If mGrid IsNot Nothing AndAlso Not mGrid.Syncing Then mGrid.ApplyWidths()
         End Sub
 
         Public Sub BestFitColumns()

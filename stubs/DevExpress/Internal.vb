@@ -97,12 +97,8 @@ Namespace DevExpress.Stub.Internal
             Return DataGridViewContentAlignment.NotSet
         End Function
 
-        Friend Sub ApplyWidth(column As GridColumn)
-            ApplyWidths()
-        End Sub
-
         ''' <summary>Column widths; when the columns share the width, the Width values become weights (their sum kept under the grid's limit).</summary>
-        Private Sub ApplyWidths()
+        Friend Sub ApplyWidths()
             Dim was = Syncing
             Syncing = True
             Try
