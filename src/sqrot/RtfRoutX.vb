@@ -5,7 +5,7 @@ Namespace sqrot
 ''' <summary>
 ''' Helpers for a RichTextBox passed in by the caller. Most routines report exceptions through
 ''' ExceptionMessage rather than throwing; the scroll, line and tab-clear routines do not catch.
-''' Native messages go through NativeMethods below.
+''' The tab-stop routines send native messages through NativeMethods below.
 ''' </summary>
 Friend Module RtfRoutX
 
@@ -339,12 +339,12 @@ Friend Module RtfRoutX
     '--------------------------------------------------------------------------
     Public Function RtfGetTopLine(ByVal RichTextBox1 As RichTextBox) As Integer
 
-        ' EM_GETFIRSTVISIBLELINE returns the zero-based index of the topmost visible line.
-        Const EM_GETFIRSTVISIBLELINE As Int32 = &HCE
+        ' The character at the top-left pixel of the client area lies on the topmost visible
+        ' line. The result is zero-based.
         Dim RtfTopLine As Int32
 
-        RtfTopLine = NativeMethods.SendMessageByVal(RichTextBox1.Handle, _
-                            EM_GETFIRSTVISIBLELINE, 0, 0)
+        RtfTopLine = RichTextBox1.GetLineFromCharIndex( _
+                            RichTextBox1.GetCharIndexFromPosition(New Point(0, 0)))
 
         Return (RtfTopLine)
 
@@ -429,10 +429,9 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_TOP, 0)
+        ' The caret goes to the start of the text and ScrollToCaret brings it into view.
+        RichTextBox1.Select(0, 0)
+        RichTextBox1.ScrollToCaret()
 
     End Sub
     '--------------------------------------------------------------------------
@@ -456,10 +455,8 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_BOTTOM, 0)
+        RichTextBox1.Select(RichTextBox1.TextLength, 0)
+        RichTextBox1.ScrollToCaret()
 
     End Sub
     '--------------------------------------------------------------------------
@@ -483,11 +480,8 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        ' EM_SCROLL scrolls vertically only; wParam picks the amount and lParam is unused.
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_PAGEUP, 0)
+        ' A page is the number of lines from the top visible line to the bottom one.
+        RtfScrollByLineCount(RichTextBox1, RtfGetTopLine(RichTextBox1) - RtfGetBottomLine(RichTextBox1))
 
     End Sub
     '--------------------------------------------------------------------------
@@ -511,10 +505,7 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_PAGEDOWN, 0)
+        RtfScrollByLineCount(RichTextBox1, RtfGetBottomLine(RichTextBox1) - RtfGetTopLine(RichTextBox1))
 
     End Sub
     '--------------------------------------------------------------------------
@@ -538,10 +529,7 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_LINEUP, 0)
+        RtfScrollByLineCount(RichTextBox1, -1)
 
     End Sub
     '--------------------------------------------------------------------------
@@ -565,10 +553,7 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_SCROLL, _
-            SB_LINEDOWN, 0)
+        RtfScrollByLineCount(RichTextBox1, 1)
 
     End Sub
     '--------------------------------------------------------------------------
@@ -591,27 +576,25 @@ Friend Module RtfRoutX
         Const SB_THUMBTRACK As Int32 = 5
         Const SB_TOP As Int32 = 6
 
-        Dim iTest As Int32
-
-        ' An lParam of zero addresses the window's own horizontal scroll bar rather than a
-        ' separate scroll bar control.
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, WM_HSCROLL, _
-            SB_LEFT, 0)
+        ' The caret goes to the start of its line, and ScrollToCaret scrolls fully left to it.
+        RichTextBox1.Select(RichTextBox1.GetFirstCharIndexOfCurrentLine(), 0)
+        RichTextBox1.ScrollToCaret()
 
     End Sub
     '--------------------------------------------------------------------------
     Public Sub RtfScrollByLineCount(ByVal RichTextBox1 As RichTextBox, _
                                 ByVal ScrollCount As Integer)
 
-        Const EM_LINESCROLL As Int32 = &HB6
-        Dim ScrollByLineCount = ScrollCount
-
-        Dim iTest As Int32
-
-        ' EM_LINESCROLL takes a horizontal character count in wParam, fixed at zero here, and a
-        ' vertical line count in lParam. Negative counts scroll up.
-        iTest = NativeMethods.SendMessageByVal(RichTextBox1.Handle, EM_LINESCROLL, _
-            0, ScrollByLineCount)
+        ' Negative counts scroll up. The caret goes to the start of line top + ScrollCount, kept
+        ' within the text. ScrollToCaret scrolls no further than it must, so going down the view
+        ' first goes to the end, and then back up to leave that line at the top.
+        With RichTextBox1
+            Dim RtfLine As Integer = Math.Max(0, Math.Min(RtfGetTopLine(RichTextBox1) + ScrollCount, _
+                                                          .GetLineFromCharIndex(.TextLength)))
+            If ScrollCount > 0 Then RtfScrollToBottom(RichTextBox1)
+            RtfSetCaretToStartOfLine(RichTextBox1, RtfLine)
+            .ScrollToCaret()
+        End With
 
     End Sub
     '--------------------------------------------------------------------------
@@ -636,15 +619,11 @@ Friend Module RtfRoutX
 
 
         Try
-            Const EM_LINEINDEX As Int32 = &HBB
-
             With RichTextBox1
-                ' Both values are 1-based. EM_LINEINDEX with wParam -1 gives the first character
-                ' index of the caret's line. Example: line starting at 40 and SelectionStart 43
+                ' Both values are 1-based. Example: line starting at 40 and SelectionStart 43
                 ' give ICol 4.
                 IRow = .GetLineFromCharIndex(.SelectionStart) + 1
-                ICol = .SelectionStart - _
-                        NativeMethods.SendMessageByVal(.Handle, EM_LINEINDEX, -1, CInt(0)) + 1
+                ICol = .SelectionStart - .GetFirstCharIndexOfCurrentLine() + 1
             End With
 
         Catch ex As Exception
@@ -791,8 +770,6 @@ Friend Module RtfRoutX
     Public Sub RtfMaximizeVisibleLines(ByVal RichTextBox1 As RichTextBox)
 
         Try
-            Const EM_GETFIRSTVISIBLELINE As Int32 = &HCE
-            Const EM_LINEINDEX As Int32 = &HBB
             Dim FirstVisibleLine As Int32
             Dim iIndex As Int32
 
@@ -816,8 +793,7 @@ Friend Module RtfRoutX
                 ' start of that line. Either way the caret is left moved, at that line start or at
                 ' the end of the text.
                 If FirstVisibleLine < iFirstVisibleLine Then
-                    iIndex = NativeMethods.SendMessageByVal(.Handle, EM_LINEINDEX, _
-                        FirstVisibleLine, 0)
+                    iIndex = .GetFirstCharIndexFromLine(FirstVisibleLine)
 
                     .SelectionStart = iIndex
                     .ScrollToCaret()

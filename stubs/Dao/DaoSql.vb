@@ -185,8 +185,6 @@ Namespace dao
             If TypeOf v Is Long OrElse TypeOf v Is Integer Then Return "LONG"
             If TypeOf v Is Double Then Return "DOUBLE"
             If TypeOf v Is Byte() Then Return "LONGBINARY"
-            If TypeOf v Is DateTime Then Return "DATE"
-            If TypeOf v Is Boolean Then Return "LOGICAL"
             Return If(v Is Nothing, "", "VARCHAR")
         End Function
 

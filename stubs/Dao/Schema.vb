@@ -6,7 +6,6 @@ Imports System.Text.RegularExpressions
 Namespace dao
 
     Public Class TableDefs
-        Implements IEnumerable
 
         Private ReadOnly Db As Database
         Private ReadOnly Kind As String
@@ -61,10 +60,6 @@ Namespace dao
         Public Sub Delete(ByVal Name As String)
             Db.Run("DROP " & Kind & " " & Q(Item(Name).Name))
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Names().Select(Function(s) New TableDef(Db, s, False)).GetEnumerator
-        End Function
 
     End Class
 
@@ -296,7 +291,6 @@ Namespace dao
             End Get
             Set(ByVal value As Integer)
                 Auto = (value And FieldAttributeEnum.dbAutoIncrField) <> 0
-                Pk = Pk OrElse Auto
             End Set
         End Property
 
@@ -333,16 +327,14 @@ Namespace dao
         End Sub
 
         ''' <summary>
-        ''' DAO's built-in field properties by position: 0 Value, 1 Attributes, 3 Type, 4 Name, 6 Size.
+        ''' DAO's built-in field properties by position: 1 Attributes, 3 Type, 4 Name.
         ''' </summary>
         Public ReadOnly Property Properties(ByVal Index As Object) As [Property]
             Get
                 Select Case CInt(Index)
-                    Case 0 : Return New [Property](Value)
                     Case 1 : Return New [Property](Attributes)
                     Case 3 : Return New [Property](DaoType)
                     Case 4 : Return New [Property](mName)
-                    Case 6 : Return New [Property](Size)
                 End Select
                 Throw Fail(3265, "Item not found in this collection.")
             End Get

@@ -627,7 +627,7 @@ Namespace DevExpress.XtraGrid.Views.Base
                         Snap()
                         Rows.Add(e.NewIndex)
                         HandleOf(mList(e.NewIndex).Row) = Rows.Count - 1
-                        If Not IsDataRow(mFocused) Then FocusRow(0)
+                        If mFocused = GridControl.InvalidRowHandle Then FocusRow(0)
                         BuildDisplay()
                         PushToGrid()
                         Fire()

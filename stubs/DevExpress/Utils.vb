@@ -469,10 +469,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItem
         Public Event EditValueChanged As EventHandler
 
-        Friend Sub RaiseEditValueChanged(sender As Object)
-            RaiseEvent EditValueChanged(sender, EventArgs.Empty)
-        End Sub
-
         ''' <summary>The text shown for a value, Nothing to show the value itself.</summary>
         Friend Overridable Function DisplayText(value As Object) As String
             Return Nothing
