@@ -223,15 +223,15 @@ Module RegFuncX
 
     Public Sub ReadRegistryGetAll(ByVal Group As Integer, ByVal Section As String, ByRef Idx As Integer, ByRef ReturnedKeyName As String, ByRef ReturnedValue As String)
         Try
-            ' Idx is the zero-based position of the value. Past the last one, or when the key is
-            ' absent, ReturnedValue is REGFUNC_NOT_FOUND.
+            ' Idx is the zero-based position of the value. Past the last one, when the key is
+            ' absent or the read fails, ReturnedValue is REGFUNC_NOT_FOUND, which ends the callers'
+            ' loops.
+            ReturnedValue = REGFUNC_NOT_FOUND
             Using RegKey As RegistryKey = RegKeyOpen(Group, Section)
                 Dim Names() As String = If(RegKey Is Nothing, New String() {}, RegKey.GetValueNames())
                 If Idx < Names.Length Then
                     ReturnedKeyName = Names(Idx)
                     ReturnedValue = RegValueText(RegKey, Names(Idx))
-                Else
-                    ReturnedValue = REGFUNC_NOT_FOUND
                 End If
             End Using
 

@@ -13,6 +13,14 @@ Friend Class clsHistory
     Private RegistryDescription As String = String.Empty
     Private RegistryData As String = String.Empty
 
+    ''' <summary>
+    ''' What a history combo box lists (the OptionMask of ComboBoxRefresh): Item is each entry's
+    ''' whole text, with no filtering.
+    ''' </summary>
+    Public Enum cbColumns As Short
+        Item = 0
+    End Enum
+
     Sub New()
         LocalRegistryKey = String.Empty
         LocalMaxHistory = 6 ' default value
