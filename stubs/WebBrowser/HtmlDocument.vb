@@ -218,7 +218,8 @@ Public Class HtmlDocument
                     If Not Closing AndAlso Not AtLineStart() Then Out.Append(vbTab)
                 Case "A"
                     If Closing AndAlso LinkStart >= 0 AndAlso Links IsNot Nothing Then Links.Add(Tuple.Create(LinkStart, Out.Length, Href))
-                    Href = If(Closing, Nothing, HtmlElement.AttributesRead(M.Groups(3).Value)("href"))
+                    Href = Nothing
+                    If Not Closing Then HtmlElement.AttributesRead(M.Groups(3).Value).TryGetValue("href", Href)
                     LinkStart = If(Href Is Nothing, -1, Out.Length)
                 Case Else
                     If Array.IndexOf(LineTags, Name) >= 0 AndAlso Not AtLineStart() Then Out.Append(vbLf)
@@ -255,7 +256,7 @@ Public Class HtmlElement
         For Each M As Match In AttributeRegex.Matches(AttributeText)
             Result(M.Groups(1).Value) = WebUtility.HtmlDecode(M.Groups(2).Value & M.Groups(3).Value & M.Groups(4).Value)
         Next
-        Return New Dictionary(Of String, String)(Result, StringComparer.OrdinalIgnoreCase) With {}
+        Return Result
     End Function
 
     Private ReadOnly Property InPage As Boolean
