@@ -15,17 +15,39 @@ Public Class GroupBoxEx
     Public Property BackgroundPanelImage As Image = Nothing
     Public Property DrawGroupBorder As Boolean = True
     Public Property GroupBorderColor As Color = Color.Black
-    Public Property GroupPanelColor As Color = SystemColors.Control
     Public Property GroupPanelShape As PanelType = PanelType.Rounded
     Public Property TextBackColor As Color = Color.White
     Public Property TextBorderColor As Color = Color.Black
 
     Private Const CORNER_DIAMETER As Integer = 16
 
+    ''' <summary>
+    ''' Kept as the BackColor, so the controls on the panel take the panel's colour.
+    ''' </summary>
+    Public Property GroupPanelColor() As Color
+        Get
+            Return BackColor
+        End Get
+        Set(ByVal Value As Color)
+            BackColor = Value
+        End Set
+    End Property
+
     Public Sub New()
         MyBase.New()
         Me.ResizeRedraw = True
         Me.DoubleBuffered = True
+    End Sub
+
+    ''' <summary>
+    ''' Outside the panel (its corners, above its top edge) the parent's colour shows.
+    ''' </summary>
+    Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
+        If Parent Is Nothing Then
+            MyBase.OnPaintBackground(e)
+        Else
+            e.Graphics.Clear(Parent.BackColor)
+        End If
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

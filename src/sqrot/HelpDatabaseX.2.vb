@@ -2,6 +2,11 @@ Namespace sqrot
 Partial Module HelpDatabaseX
 
     ''' <summary>
+    ''' The help database on the web site, for the auto update and for one item.
+    ''' </summary>
+    Public Const HELP_DATABASE_URL As String = "https://www.downloads.example/csds2/sqrot_help.mdb"
+
+    ''' <summary>
     ''' UniqueId values of help topics (rows of HelpDb) that the program opens by name. Each must
     ''' have its row in sqrot_help.mdb.
     ''' </summary>

@@ -1306,7 +1306,7 @@ End Sub
 '
 'PURPOSE: Get the height of the document and of the viewport.
 '******************************************************************************
-Public Sub WebBrowserGetHeightInfo(ByVal WebBrowser1 As System.Windows.Forms.WebBrowser, _
+Public Sub WebBrowserGetHeightInfo(ByVal WebBrowser1 As WebBrowser, _
     ByRef ContentHeight As Integer, _
     ByRef ViewportHeight As Integer)
   ' -1 is left in both outputs when there is no document or the DOM read fails.
@@ -1330,7 +1330,7 @@ End Sub
 '
 'PURPOSE: Get the width of the document and of the viewport.
 '******************************************************************************
-Public Sub WebBrowserGetWidthInfo(ByVal WebBrowser1 As System.Windows.Forms.WebBrowser, _
+Public Sub WebBrowserGetWidthInfo(ByVal WebBrowser1 As WebBrowser, _
     ByRef ContentWidth As Integer, _
     ByRef ViewportWidth As Integer)
   ContentWidth = -1
@@ -1351,7 +1351,7 @@ End Sub
 '
 'PURPOSE: Write data into the document.
 '******************************************************************************
-Public Sub WebBrowserDocumentPut(ByVal WebBrowser1 As System.Windows.Forms.WebBrowser, _
+Public Sub WebBrowserDocumentPut(ByVal WebBrowser1 As WebBrowser, _
     ByVal HtmlContents As String)
 
   Try

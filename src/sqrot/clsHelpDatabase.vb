@@ -8,8 +8,6 @@ Namespace sqrot
 ''' </summary>
 Friend Class clsHelpDatabase
 
-    Private Const HELP_DATABASE_URL As String = "https://www.downloads.example/csds2/sqrot_help.mdb"
-
     Public FormCaption As String = "Help"
     ''' <summary>
     ''' True shows the viewer's administrator menus (editing, images, upload).

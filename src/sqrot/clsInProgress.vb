@@ -37,9 +37,13 @@ Friend Class clsInProgress
         CallingForm = PassedForm
     End Sub
 
+    ''' <summary>
+    ''' Also the caption of the Cancel prompt, unless CancelMsgboxCaption is set.
+    ''' </summary>
     Public WriteOnly Property FormCaption() As String
         Set(ByVal Value As String)
             IpWindow.Text = Value
+            IpControl.Text = Value
         End Set
     End Property
 

@@ -45,6 +45,7 @@ Partial Class frmDatabaseSelect
         Me.lstDatabase.Location = New System.Drawing.Point(12, 32)
         Me.lstDatabase.Name = "lstDatabase"
         Me.lstDatabase.Size = New System.Drawing.Size(376, 260)
+        Me.lstDatabase.Sorted = True
         Me.lstDatabase.TabIndex = 1
         '
         'cmdOK
@@ -58,7 +59,6 @@ Partial Class frmDatabaseSelect
         '
         'cmdCancel
         '
-        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.Location = New System.Drawing.Point(288, 304)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(100, 28)
@@ -71,7 +71,6 @@ Partial Class frmDatabaseSelect
         Me.AcceptButton = Me.cmdOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(400, 344)
         Me.Controls.Add(Me.lblFolder)
         Me.Controls.Add(Me.lstDatabase)

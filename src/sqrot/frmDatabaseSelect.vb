@@ -1,3 +1,5 @@
+Imports System.IO
+
 Namespace sqrot
 ''' <summary>
 ''' Lists the rotation databases (*.mdb) in DatabaseFolder by name, without ".mdb", with the open
@@ -16,10 +18,9 @@ Friend Class frmDatabaseSelect
             FormSetIcon(Me, 70)
             lblFolder.Text = DatabaseFolder
 
-            ' FileList option 1 sorts the names, 2 drops the extension; element 0 is always empty.
-            Dim Names() As String = FileListX.FileList(DatabaseFolder, "*.mdb", 1 Or 2)
-            For I As Integer = 1 To Names.Length - 1
-                lstDatabase.Items.Add(Names(I))
+            ' The list box is sorted.
+            For Each Pathname As String In Directory.GetFiles(DatabaseFolder, "*.mdb")
+                lstDatabase.Items.Add(Path.GetFileNameWithoutExtension(Pathname))
             Next
             lstDatabase.SelectedIndex = lstDatabase.FindStringExact(FilenameLessExtensionFromPathname(RotationDatabaseFilename))
             cmdOK.Enabled = (lstDatabase.SelectedIndex >= 0)

@@ -33,22 +33,22 @@ Namespace sqrot
         '
         Me.lblBestSoFar.Location = New System.Drawing.Point(12, 40)
         Me.lblBestSoFar.Name = "lblBestSoFar"
-        Me.lblBestSoFar.Size = New System.Drawing.Size(256, 16)
+        Me.lblBestSoFar.Size = New System.Drawing.Size(256, 20)
         Me.lblBestSoFar.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblTimeElapsedCaption
         '
-        Me.lblTimeElapsedCaption.Location = New System.Drawing.Point(12, 64)
+        Me.lblTimeElapsedCaption.Location = New System.Drawing.Point(12, 68)
         Me.lblTimeElapsedCaption.Name = "lblTimeElapsedCaption"
-        Me.lblTimeElapsedCaption.Size = New System.Drawing.Size(128, 16)
+        Me.lblTimeElapsedCaption.Size = New System.Drawing.Size(128, 20)
         Me.lblTimeElapsedCaption.Text = "Time elapsed:"
         Me.lblTimeElapsedCaption.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'lblTimeElapsed
         '
-        Me.lblTimeElapsed.Location = New System.Drawing.Point(144, 64)
+        Me.lblTimeElapsed.Location = New System.Drawing.Point(144, 68)
         Me.lblTimeElapsed.Name = "lblTimeElapsed"
-        Me.lblTimeElapsed.Size = New System.Drawing.Size(124, 16)
+        Me.lblTimeElapsed.Size = New System.Drawing.Size(124, 20)
         Me.lblTimeElapsed.Text = "0:00"
         Me.lblTimeElapsed.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -56,7 +56,6 @@ Namespace sqrot
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(280, 92)
         Me.ControlBox = False
         Me.Controls.Add(Me.lblMixType)
         Me.Controls.Add(Me.lblBestSoFar)
@@ -69,6 +68,7 @@ Namespace sqrot
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "frmGenerateInProgress"
+        Me.ClientSize = New System.Drawing.Size(280, 100)
         Me.ResumeLayout(False)
     End Sub
 End Class

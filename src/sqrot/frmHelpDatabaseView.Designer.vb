@@ -82,7 +82,7 @@ Partial Class frmHelpDatabaseView
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuTurnOffAdministratorMode = New System.Windows.Forms.ToolStripMenuItem()
         Me.panelResizeRL = New System.Windows.Forms.PictureBox()
-        Me.WebBrowser1 = New System.Windows.Forms.WebBrowser()
+        Me.WebBrowser1 = New WebBrowser()
         Me.LocalImageList = New System.Windows.Forms.ImageList(Me.components)
         Me.TreeView1 = New System.Windows.Forms.TreeView()
         Me.TreeViewImageList = New System.Windows.Forms.ImageList(Me.components)

@@ -64,7 +64,7 @@ Partial Friend Class frmHelpDatabaseView
     Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
     Friend WithEvents panelResizeRL As System.Windows.Forms.PictureBox
-    Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowser1 As WebBrowser
     Friend WithEvents LocalImageList As System.Windows.Forms.ImageList
     Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
     Friend WithEvents TreeViewImageList As System.Windows.Forms.ImageList

@@ -9,9 +9,9 @@ Namespace sqrot
         MyBase.Dispose(Disposing)
     End Sub
     Private components As System.ComponentModel.IContainer
-    Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowser1 As WebBrowser
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.WebBrowser1 = New System.Windows.Forms.WebBrowser
+        Me.WebBrowser1 = New WebBrowser
         Me.SuspendLayout()
         '
         'WebBrowser1

@@ -2,12 +2,12 @@ Namespace sqrot
 Partial Class frmTipDisplay
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents WebBrowserName As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowserName As WebBrowser
     Public WithEvents panelTipGenerationTime As System.Windows.Forms.Panel
     Public WithEvents lblTipTimeBefore As System.Windows.Forms.Label
     Public WithEvents lblTipTimeValue As System.Windows.Forms.Label
     Public WithEvents lblTipTimeAfter As System.Windows.Forms.Label
-    Friend WithEvents WebBrowserSquare As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowserSquare As WebBrowser
     Public WithEvents ToolbarProtected As System.Windows.Forms.ToolStrip
     Friend WithEvents TimerControlC As System.Windows.Forms.Timer
     Friend WithEvents TimerNextTip As System.Windows.Forms.Timer

@@ -166,7 +166,7 @@ Partial Friend Class frmTipDisplay
          ' When the WebBrowser has focus, its keys are handled through WebBrowserPreviewKeyDown,
          ' so they are skipped here.
          If Me.ActiveControl IsNot Nothing Then
-            If TypeOf Me.ActiveControl Is System.Windows.Forms.WebBrowser Then Exit Sub
+            If TypeOf Me.ActiveControl Is WebBrowser Then Exit Sub
          End If
 
          MeProcessKeyDown(EventArgs)

@@ -94,12 +94,12 @@ Partial Class frmTipDisplay
         Me.lblTipNumber = New System.Windows.Forms.Label
         Me.TimerMinuteGenerated = New System.Windows.Forms.Timer(Me.components)
         Me.Toolbar1 = New System.Windows.Forms.ToolStrip
-        Me.WebBrowserName = New System.Windows.Forms.WebBrowser
+        Me.WebBrowserName = New WebBrowser
         Me.panelTipGenerationTime = New System.Windows.Forms.Panel
         Me.lblTipTimeBefore = New System.Windows.Forms.Label
         Me.lblTipTimeValue = New System.Windows.Forms.Label
         Me.lblTipTimeAfter = New System.Windows.Forms.Label
-        Me.WebBrowserSquare = New System.Windows.Forms.WebBrowser
+        Me.WebBrowserSquare = New WebBrowser
         Me.TimerControlC = New System.Windows.Forms.Timer(Me.components)
         Me.TimerNextTip = New System.Windows.Forms.Timer(Me.components)
         Me.PanelName = New System.Windows.Forms.Panel

@@ -263,6 +263,10 @@ Namespace DevExpress.XtraGrid.Views.Base
         Friend Overridable Sub Deactivate()
         End Sub
 
+        ''' <summary>The grid has arranged its children around this view, its main view (after each change of layout).</summary>
+        Friend Overridable Sub OnArranged()
+        End Sub
+
         Friend Sub RaiseDoubleClick(e As EventArgs)
             RaiseEvent DoubleClick(Me, e)
         End Sub
@@ -300,7 +304,11 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private mFocusedColumn As GridColumn
         Friend ReadOnly SelRows As New HashSet(Of DataRow)
         Friend ReadOnly SelCells As New HashSet(Of Tuple(Of DataRow, GridColumn))
+        ''' <summary>Selected group rows (their handles; emptied when the rows are built again).</summary>
+        Friend ReadOnly SelGroups As New HashSet(Of Integer)
         Private mSelVersion As Integer
+        ''' <summary>The grouping columns in GroupIndex order (only GridView shows groups).</summary>
+        Friend ReadOnly GroupList As New List(Of GridColumn)
 
         Private mOps, mPaintLock, mDataLock, mSortLock As Integer
         Private mRowsDirty, mLayoutDirty, mGridDirty As Boolean
@@ -308,6 +316,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private mSnapRow As DataRow
         Private mSnapColumn As GridColumn
 
+        Private mControl As Control
         Private mGrid As DevExpress.Stub.Internal.InnerGrid
         Private mFindBox As Controls.FindControl
         Private mFindShown As Boolean
@@ -597,7 +606,7 @@ Namespace DevExpress.XtraGrid.Views.Base
                 If mList IsNot Nothing Then AddHandler mList.ListChanged, AddressOf OnListChanged
             End If
             If mList IsNot Nothing AndAlso mColumns.Count = 0 Then PopulateColumns()
-            If mGrid IsNot Nothing Then mLayoutDirty = True
+            If mControl IsNot Nothing Then mLayoutDirty = True
             RequestRows()
             RequestLayout()
         End Sub
@@ -689,6 +698,8 @@ Namespace DevExpress.XtraGrid.Views.Base
                         HandleOf(mList(Rows(h)).Row) = h
                     Next
                 End If
+                If SelGroups.Count > 0 Then SelGroups.Clear() : mSelVersion += 1
+                RowsBuilt()
                 ' Focus stays on its row while the row is shown, else on the same place.
                 If oldRow IsNot Nothing AndAlso HandleOf.ContainsKey(oldRow) Then
                     mFocused = HandleOf(oldRow)
@@ -750,6 +761,18 @@ Namespace DevExpress.XtraGrid.Views.Base
         Friend Overridable Sub OnGroupingChanged()
         End Sub
 
+        ''' <summary>Called when the row list has been built, before focus and display are set.</summary>
+        Friend Overridable Sub RowsBuilt()
+        End Sub
+
+        ''' <summary>Groups by the column at the place index among the grouping columns (-1: not grouped).</summary>
+        Friend Sub SetGroupIndex(column As GridColumn, index As Integer)
+            If column.GroupIndex = index Then Return
+            GroupList.Remove(column)
+            If index >= 0 Then GroupList.Insert(Math.Min(index, GroupList.Count), column)
+            OnGroupingChanged()
+        End Sub
+
         ''' <summary>Fills Display (grid row -> handle) from Rows.</summary>
         Friend Overridable Sub BuildDisplay()
             Display.Clear()
@@ -789,9 +812,11 @@ Namespace DevExpress.XtraGrid.Views.Base
         ''' <summary>The focused row (or cell) becomes the only one selected.</summary>
         Private Sub SelectFocused()
             Dim r = RowOf(mFocused)
-            Dim before = SelRows.Count + SelCells.Count
-            SelRows.Clear() : SelCells.Clear()
-            If r IsNot Nothing Then
+            Dim before = SelRows.Count + SelCells.Count + SelGroups.Count
+            SelRows.Clear() : SelCells.Clear() : SelGroups.Clear()
+            If r Is Nothing AndAlso mFocused < 0 AndAlso IsValidRowHandle(mFocused) Then
+                SelGroups.Add(mFocused) : mSelVersion += 1
+            ElseIf r IsNot Nothing Then
                 If IsCellSelect Then
                     If mFocusedColumn IsNot Nothing Then SelCells.Add(Tuple.Create(r, mFocusedColumn))
                 Else
@@ -866,9 +891,9 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Public Sub ClearSelection()
-            If SelRows.Count = 0 AndAlso SelCells.Count = 0 Then Return
+            If SelRows.Count = 0 AndAlso SelCells.Count = 0 AndAlso SelGroups.Count = 0 Then Return
             Snap()
-            SelRows.Clear() : SelCells.Clear()
+            SelRows.Clear() : SelCells.Clear() : SelGroups.Clear()
             mSelVersion += 1
             PushToGrid()
             Fire()
@@ -886,7 +911,8 @@ Namespace DevExpress.XtraGrid.Views.Base
         ''' <summary>Handles of the selected rows in view order.</summary>
         Public Function GetSelectedRows() As Integer()
             Dim hs = If(IsCellSelect, SelCells.Select(Function(c) c.Item1).Distinct(), SelRows.AsEnumerable())
-            Return hs.Where(Function(r) HandleOf.ContainsKey(r)).Select(Function(r) HandleOf(r)).OrderBy(Function(h) h).ToArray()
+            Dim handles = hs.Where(Function(r) HandleOf.ContainsKey(r)).Select(Function(r) HandleOf(r)).Concat(SelGroups)
+            Return handles.OrderBy(Function(h) If(DisplayIndexOf.ContainsKey(h), DisplayIndexOf(h), Integer.MaxValue)).ThenBy(Function(h) h).ToArray()
         End Function
 
         Public ReadOnly Property SelectedRowsCount As Integer
@@ -897,7 +923,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Public Function IsRowSelected(rowHandle As Integer) As Boolean
             Dim r = RowOf(rowHandle)
-            If r Is Nothing Then Return False
+            If r Is Nothing Then Return SelGroups.Contains(rowHandle)
             If IsCellSelect Then Return SelCells.Any(Function(c) c.Item1 Is r)
             Return SelRows.Contains(r)
         End Function
@@ -1096,7 +1122,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Friend Sub ForgetColumn(column As GridColumn)
             VisibleOrder.Remove(column)
-            SortList.Remove(column) : mSortDesc.Remove(column)
+            SortList.Remove(column) : mSortDesc.Remove(column) : GroupList.Remove(column)
             mFilter.Remove(column)
             If mFocusedColumn Is column Then mFocusedColumn = Nothing
         End Sub
@@ -1115,7 +1141,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Public Overrides Sub Invalidate()
-            If mGrid IsNot Nothing Then mGrid.Invalidate()
+            If mControl IsNot Nothing Then mControl.Invalidate()
         End Sub
 
         Public Overrides Function PostEditor() As Boolean
@@ -1158,14 +1184,20 @@ Namespace DevExpress.XtraGrid.Views.Base
         ''' <summary>The control that shows this view inside its GridControl.</summary>
         Friend ReadOnly Property ViewControl As Control
             Get
-                If mGrid Is Nothing Then
-                    mGrid = New DevExpress.Stub.Internal.InnerGrid(Me)
+                If mControl Is Nothing Then
+                    mControl = NewViewControl()
+                    mGrid = TryCast(mControl, DevExpress.Stub.Internal.InnerGrid)
                     mLayoutDirty = True
                     RequestLayout()
                 End If
-                Return mGrid
+                Return mControl
             End Get
         End Property
+
+        ''' <summary>A new control for the view: a DataGridView (CardView draws its own cards).</summary>
+        Friend Overridable Function NewViewControl() As Control
+            Return New DevExpress.Stub.Internal.InnerGrid(Me)
+        End Function
 
         Friend ReadOnly Property Grid As DevExpress.Stub.Internal.InnerGrid
             Get
@@ -1175,30 +1207,32 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         ''' <summary>Lays the grid out again (columns, options, rows), now or at EndUpdate/EndInit.</summary>
         Friend Sub RequestLayout()
-            If mGrid Is Nothing Then Return
+            If mControl Is Nothing Then Return
             If mPaintLock > 0 OrElse InitDepth > 0 OrElse (GridControl IsNot Nothing AndAlso GridControl.Initializing) Then mLayoutDirty = True : Return
             mLayoutDirty = False
-            mGrid.Rebuild()
+            CType(mControl, DevExpress.Stub.Internal.IViewControl).Rebuild()
             PushToGrid()
+            If GridControl IsNot Nothing AndAlso GridControl.MainViewOrNothing Is Me Then GridControl.ArrangeChildren()
         End Sub
 
         ''' <summary>Shows rows, focus and selection in the grid.</summary>
         Friend Sub PushToGrid()
-            If mGrid Is Nothing Then Return
+            If mControl Is Nothing Then Return
             If mPaintLock > 0 OrElse mLayoutDirty Then mGridDirty = True : Return
             mGridDirty = False
-            mGrid.ShowState()
+            CType(mControl, DevExpress.Stub.Internal.IViewControl).ShowState()
         End Sub
 
         ''' <summary>The user moved the grid's current cell or changed its selection.</summary>
-        Friend Sub OnGridState(rowHandle As Integer, column As GridColumn, rows As IEnumerable(Of DataRow), cells As IEnumerable(Of Tuple(Of DataRow, GridColumn)))
+        Friend Sub OnGridState(rowHandle As Integer, column As GridColumn, rows As IEnumerable(Of DataRow), cells As IEnumerable(Of Tuple(Of DataRow, GridColumn)), groups As IEnumerable(Of Integer))
             Snap()
             mFocused = rowHandle
             mFocusedColumn = column
             Dim newRows As New HashSet(Of DataRow)(rows), newCells As New HashSet(Of Tuple(Of DataRow, GridColumn))(cells)
-            If Not newRows.SetEquals(SelRows) OrElse Not newCells.SetEquals(SelCells) Then
+            If Not newRows.SetEquals(SelRows) OrElse Not newCells.SetEquals(SelCells) OrElse Not SelGroups.SetEquals(groups) Then
                 SelRows.Clear() : SelRows.UnionWith(newRows)
                 SelCells.Clear() : SelCells.UnionWith(newCells)
+                SelGroups.Clear() : SelGroups.UnionWith(groups)
                 mSelVersion += 1
             End If
             Fire()

@@ -32,7 +32,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private mShowVerticalLines As DefaultBoolean = DefaultBoolean.Default
 
         Public Property AllowHtmlDrawHeaders As Boolean
-        Public Property ShowGroupPanel As Boolean = True
+        Private mShowGroupPanel As Boolean = True
+
+        ''' <summary>Shows the group panel above the column headers (drop a header there to group by it).</summary>
+        Public Property ShowGroupPanel As Boolean
+            Get
+                Return mShowGroupPanel
+            End Get
+            Set(value As Boolean)
+                mShowGroupPanel = value : OnChanged()
+            End Set
+        End Property
 
         Public Property ShowColumnHeaders As Boolean
             Get
@@ -218,7 +228,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Delegate Sub GroupLevelStyleEventHandler(sender As Object, e As GroupLevelStyleEventArgs)
     Public Delegate Sub ColumnHeaderCustomDrawEventHandler(sender As Object, e As ColumnHeaderCustomDrawEventArgs)
 
-    Public Class GridView : Inherits ColumnView
+    Partial Public Class GridView : Inherits ColumnView
         Private ReadOnly mSelection As New GridOptionsSelection
         Private ReadOnly mCustomization As New GridOptionsCustomization
         Private ReadOnly mAppearance As GridViewAppearances
@@ -355,33 +365,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return rowHandle = GridControl.AutoFilterRowHandle
         End Function
 
-        Public Function IsGroupRow(rowHandle As Integer) As Boolean
-            Return rowHandle < 0 AndAlso DisplayIndexOf.ContainsKey(rowHandle) AndAlso Not IsFilterRow(rowHandle)
-        End Function
-
-        ''' <summary>The group row above the row; InvalidRowHandle while the rows are not grouped.</summary>
-        Public Function GetParentRowHandle(rowHandle As Integer) As Integer
-            Return GridControl.InvalidRowHandle
-        End Function
-
-        ''' <summary>The index-th row under a group row; InvalidRowHandle while the rows are not grouped.</summary>
-        Public Function GetChildRowHandle(rowHandle As Integer, index As Integer) As Integer
-            Return GridControl.InvalidRowHandle
-        End Function
-
-        ''' <summary>Shows the rows of a group row (every row is shown while the rows are not grouped).</summary>
-        Public Sub ExpandGroupRow(rowHandle As Integer)
-        End Sub
-
-        Friend Overrides Sub BuildDisplay()
-            Display.Clear()
-            If OptionsView.ShowAutoFilterRow Then Display.Add(GridControl.AutoFilterRowHandle)
-            Display.AddRange(Enumerable.Range(0, Rows.Count))
-            IndexDisplay()
-        End Sub
-
         Friend Overrides Function IsFocusable(rowHandle As Integer) As Boolean
-            Return MyBase.IsFocusable(rowHandle) OrElse (IsFilterRow(rowHandle) AndAlso OptionsView.ShowAutoFilterRow)
+            Return IsValidRowHandle(rowHandle) OrElse (IsFilterRow(rowHandle) AndAlso OptionsView.ShowAutoFilterRow)
         End Function
 
 #End Region

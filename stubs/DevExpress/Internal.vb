@@ -7,7 +7,13 @@ Imports DevExpress.XtraGrid.Views.Base
 
 Namespace DevExpress.Stub.Internal
 
-    Friend Class InnerGrid : Inherits DataGridView
+    ''' <summary>The control of a view: Rebuild lays it out from the view's columns and options, ShowState shows rows, focus and selection.</summary>
+    Friend Interface IViewControl
+        Sub Rebuild()
+        Sub ShowState()
+    End Interface
+
+    Friend Class InnerGrid : Inherits DataGridView : Implements IViewControl
         Private ReadOnly mView As ColumnView
         ''' <summary>True while the view changes the grid, so the grid's events are not reported back.</summary>
         Friend Syncing As Boolean
@@ -50,7 +56,7 @@ Namespace DevExpress.Stub.Internal
         End Function
 
         ''' <summary>Builds the columns from the view's shown columns and applies its options.</summary>
-        Friend Sub Rebuild()
+        Friend Sub Rebuild() Implements IViewControl.Rebuild
             Syncing = True
             Try
                 If IsCurrentCellInEditMode Then EndEdit()
@@ -125,7 +131,7 @@ Namespace DevExpress.Stub.Internal
         End Sub
 
         ''' <summary>Shows the view's rows, focused cell and selection.</summary>
-        Friend Sub ShowState()
+        Friend Sub ShowState() Implements IViewControl.ShowState
             If Columns.Count = 0 Then Return
             Dim was = Syncing
             Syncing = True
@@ -331,22 +337,22 @@ Namespace DevExpress.Stub.Internal
         Private Sub ReportState()
             mPending = False
             If Syncing Then Return
-            Dim rows As New List(Of DataRow), cells As New List(Of Tuple(Of DataRow, GridColumn))
+            Dim rows As New List(Of DataRow), cells As New List(Of Tuple(Of DataRow, GridColumn)), groups As New List(Of Integer)
             If mView.IsCellSelect Then
                 For Each cell As DataGridViewCell In SelectedCells
-                    Dim r = mView.GetDataRow(HandleAt(cell.RowIndex))
-                    If r IsNot Nothing Then cells.Add(Tuple.Create(r, ColumnAt(cell.ColumnIndex)))
+                    Dim h = HandleAt(cell.RowIndex), r = mView.GetDataRow(h)
+                    If r IsNot Nothing Then cells.Add(Tuple.Create(r, ColumnAt(cell.ColumnIndex))) Else If mView.IsValidRowHandle(h) Then groups.Add(h)
                 Next
             Else
                 For Each row As DataGridViewRow In SelectedRows
-                    Dim r = mView.GetDataRow(HandleAt(row.Index))
-                    If r IsNot Nothing Then rows.Add(r)
+                    Dim h = HandleAt(row.Index), r = mView.GetDataRow(h)
+                    If r IsNot Nothing Then rows.Add(r) Else If mView.IsValidRowHandle(h) Then groups.Add(h)
                 Next
             End If
             If CurrentCell Is Nothing Then
-                mView.OnGridState(mView.FocusedRowHandle, mView.FocusedColumn, rows, cells)
+                mView.OnGridState(mView.FocusedRowHandle, mView.FocusedColumn, rows, cells, groups)
             Else
-                mView.OnGridState(HandleAt(CurrentCell.RowIndex), ColumnAt(CurrentCell.ColumnIndex), rows, cells)
+                mView.OnGridState(HandleAt(CurrentCell.RowIndex), ColumnAt(CurrentCell.ColumnIndex), rows, cells, groups)
             End If
         End Sub
 

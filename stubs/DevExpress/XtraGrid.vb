@@ -338,7 +338,7 @@ Namespace DevExpress.XtraGrid.Columns
             Dim changed As Action = AddressOf OnLayoutChanged
             DisplayFormat.Changed = changed
             AppearanceHeader.Changed = changed
-            AppearanceCell.Changed = changed
+            AppearanceCell.Changed = Sub() If View IsNot Nothing Then View.Invalidate()
         End Sub
 
         Public Property Name As String = ""
@@ -441,11 +441,11 @@ Namespace DevExpress.XtraGrid.Columns
         ''' <summary>Place among the grouping columns, -1 when the rows are not grouped by this column.</summary>
         Public Property GroupIndex As Integer
             Get
-                Return mGroupIndex
+                If View Is Nothing Then Return mGroupIndex
+                Return View.GroupList.IndexOf(Me)
             End Get
             Set(value As Integer)
-                mGroupIndex = value
-                If View IsNot Nothing Then View.OnGroupingChanged()
+                If View Is Nothing Then mGroupIndex = value Else View.SetGroupIndex(Me, value)
             End Set
         End Property
 
@@ -504,6 +504,7 @@ Namespace DevExpress.XtraGrid.Columns
         Friend Sub Attach(view As ColumnView)
             Me.View = view
             If mPendingVisibleIndex >= 0 Then view.SetVisibleIndex(Me, mPendingVisibleIndex)
+            If mGroupIndex >= 0 Then view.SetGroupIndex(Me, mGroupIndex)
             mPendingVisibleIndex = -1
         End Sub
 

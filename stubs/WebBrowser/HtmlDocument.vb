@@ -37,6 +37,7 @@ Public Class HtmlDocument
     Friend Sub SetHtml(ByVal NewHtml As String)
         Html = If(NewHtml, String.Empty)
         Elements = Nothing
+        Browser.Select(0, 0)  ' Mono's TextBox fails to take new text while some is selected
         Browser.Text = PlainText(Html, Links, TagPlaces)
     End Sub
 

@@ -194,7 +194,9 @@ Public Class WebBrowser
     ''' <summary>The scroll position in pixels: the first line shown times the line height.</summary>
     Friend Property ScrollY As Integer
         Get
-            Return GetLineFromCharIndex(GetCharIndexFromPosition(New Point(1, 1))) * Font.Height
+            ' The first line's place tells how far the text is scrolled: WinForms gives it above the top, Mono below.
+            If TextLength = 0 Then Return 0
+            Return CInt(Math.Round(Math.Abs(GetPositionFromCharIndex(0).Y) / Font.Height)) * Font.Height
         End Get
         Set(ByVal value As Integer)
             Dim LineNo As Integer = Math.Max(0, Math.Min(value \ Font.Height, Lines.Length - 1))
