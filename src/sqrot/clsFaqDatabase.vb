@@ -4,8 +4,8 @@ Imports System.Text
 Namespace sqrot
 ''' <summary>
 ''' The FAQ database (faq.mdb: FaqDb questions in FaqCategory categories in FaqSection sections).
-''' The program ships faq.mdb beside its exe; DatabaseOpen copies it to the given place the first
-''' time. ItemShow writes the questions and answers as one HTML page and shows it in the program's
+''' The program ships faq.mdb beside its exe; DatabaseOpen copies it from there to the given place
+''' the first time. ItemShow writes the questions and answers as one HTML page and shows it in the program's
 ''' web viewer.
 ''' </summary>
 Friend Class clsFaqDatabase
@@ -16,7 +16,7 @@ Friend Class clsFaqDatabase
     Public Sub DatabaseOpen(ByVal PassedPathname As String)
         Try
             Pathname = PassedPathname
-            If Not ExistFile(Pathname) Then FileCopyX(FolderAndFilename(AppExeFolder(), FAQ_DATABASE_FILENAME), Pathname, False, 0)
+            If Not ExistFile(Pathname) Then FileCopyX(FolderAndFilename(FolderFromPathname(GetType(clsFaqDatabase).Assembly.Location, 0), FAQ_DATABASE_FILENAME), Pathname, False, 0)
             If ExistFile(Pathname) Then Dbs = New dao.DBEngine().OpenDatabase(Pathname, False, False)
         Catch ex As Exception
             Dbs = Nothing

@@ -9,7 +9,10 @@ Namespace sqrot
 Partial Friend Class frmDancerTable
     Inherits System.Windows.Forms.Form
 
-    Private Sub MeAddSeveralCouples(ByVal AaceFlag As Boolean)
+    ''' <summary>
+    ''' Adds couples Start..End by number; OneCoupleFlag asks for one couple number only.
+    ''' </summary>
+    Private Sub MeAddSeveralCouples(ByVal AaceFlag As Boolean, Optional ByVal OneCoupleFlag As Boolean = False)
         Dim DancerId As Integer
         Dim Role As Integer
         Dim FirstName As String = ""
@@ -25,7 +28,7 @@ Partial Friend Class frmDancerTable
 
         Try
             AllowedMaximum = 10000
-            Caption = "Add Several Couples by Number"
+            Caption = If(OneCoupleFlag, "Add Couple by Number", "Add Several Couples by Number")
             If (AaceFlag = True) Then
                 Caption = "AACE - " & Caption
                 ' AACE names use the fixed "000" format, so the range is capped at three digits.
@@ -35,7 +38,12 @@ Partial Friend Class frmDancerTable
             AnswerFlag = RegistryX.RegistryReadBoolean("DefaultCoupleOkWithSingleFlag", True)
             Dim StartCouple As Integer = 1
             Dim EndCouple As Integer = 1
-            AskIntTwoValuesWithCheckBox("OK w/Single", AnswerFlag, Caption, "Start Couple #", 0, AllowedMaximum, StartCouple, "End Couple #", 1, AllowedMaximum, EndCouple, OkFlag, 1, AskIntTwoValuesX.AskTwoValuesIconIndex.MULTIPLE_PLUS)
+            If OneCoupleFlag Then
+                AskInt32Owner(Me, Caption, "Couple #", StartCouple, OkFlag, 0, AllowedMaximum, 0, AskIntNewX.Ask2IconIndex.NONE)
+                EndCouple = StartCouple
+            Else
+                AskIntTwoValuesWithCheckBox("OK w/Single", AnswerFlag, Caption, "Start Couple #", 0, AllowedMaximum, StartCouple, "End Couple #", 1, AllowedMaximum, EndCouple, OkFlag, 1, AskIntTwoValuesX.AskTwoValuesIconIndex.MULTIPLE_PLUS)
+            End If
             If (OkFlag = False) Then Exit Sub
             ' The checkbox choice is saved as the default only after the dialog is confirmed.
             RegistryX.RegistryWriteBoolean("DefaultCoupleOkWithSingleFlag", AnswerFlag)
@@ -302,7 +310,7 @@ Partial Friend Class frmDancerTable
         End If
     End Sub
 
-    Private Sub mnuEditFlags_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFlags.Click
+    Private Sub mnuEditFlags_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFlags.Click, mnuEditFlags2.Click
         MeEditFlags()
     End Sub
 
@@ -548,11 +556,11 @@ Partial Friend Class frmDancerTable
         End Try
     End Sub
 
-    Private Sub mnuAddSeveralCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSeveralCouples.Click
+    Private Sub mnuAddSeveralCouples_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSeveralCouples.Click, mnuAddSeveralCouples2.Click
         MeAddSeveralCouples(False)
     End Sub
 
-    Private Sub mnuAddCoupleByNumber_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddCoupleByNumber.Click
+    Private Sub mnuAddCoupleByNumber_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddCoupleByNumber.Click, mnuAddCoupleByNumber2.Click
         MeAddCoupleByNumber(False)
     End Sub
 

@@ -300,8 +300,9 @@ Partial Friend Class frmDancerTable
 #End Region
 
 #Region "mnuExportToCsvFile_Click"
-  Private Sub mnuExportToCsvFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportToCsvFile.Click
+  Private Sub mnuExportToCsvFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportToCsvFile.Click, mnuExportToTsvFile.Click
     Dim CancelledFlag As Boolean = False
+    Dim ExportType As TableExportTypeEnum = If(sender Is mnuExportToTsvFile, TableExportTypeEnum.TSV, TableExportTypeEnum.CSV)
     Try
 
       Dim Response As Integer = AllOrSelected()
@@ -310,12 +311,12 @@ Partial Friend Class frmDancerTable
       ' block, so this also runs after Exit Try or an exception.
       If MeDisplayType = 2 Then ListView1.Enabled = False
 
-      Dim FilePathname As String = FolderAndFilename(OutputFolder, RemoveFileExtension(RotationDatabaseFilename) & ".csv")
+      Dim FilePathname As String = FolderAndFilename(OutputFolder, RemoveFileExtension(RotationDatabaseFilename) & If(ExportType = TableExportTypeEnum.TSV, ".tsv", ".csv"))
       ' AllOrSelected returns -1 for cancel, 0 for selected only, and anything else for all.
       Dim SelectedFlag As Boolean = (Response = 0)
       If SelectedFlag Then GetSelectedIds()
 
-      TableExportWrapper(RotationDatabase, "DancerTable", TableExportTypeEnum.CSV, FilePathname, _
+      TableExportWrapper(RotationDatabase, "DancerTable", ExportType, FilePathname, _
                          SelectedFlag, ArraySelectedUniqueId, NArraySelectedUniqueId, _
                          CancelledFlag)
 

@@ -194,7 +194,7 @@ Partial Friend Class frmDancerTable
 
     End Sub
 
-    Private Sub mnuGlobalAddDancersFromGlobalDatabaseToDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGlobalAddDancersFromGlobalDatabaseToDancerTable.Click
+    Private Sub mnuGlobalAddDancersFromGlobalDatabaseToDancerTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGlobalAddDancersFromGlobalDatabaseToDancerTable.Click, mnuAddFromGlobalDatabase.Click, mnuAddFromGlobalDatabase2.Click
         MeGlobalDatabaseAddFrom()
     End Sub
 
@@ -222,7 +222,7 @@ Partial Friend Class frmDancerTable
         MeAddAsAbsent()
     End Sub
 
-    Private Sub cmdAddAsReadyBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAsReadyBottom.Click
+    Private Sub cmdAddAsReadyBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAsReadyBottom.Click, cmdAddAsReadyTop.Click, mnuAddToRotationAsReady2.Click
         MeAddToRotation()
     End Sub
 

@@ -62,6 +62,8 @@ Partial Friend Class frmHelpDatabaseView
             TreeView1.Font = RegistryReadFont(REG_TREEVIEW_FONT, TreeView1.Font)
             mnuViewSource.Checked = RegistryReadBoolean(REG_VIEW_HTML_SOURCE, False)
             TreeView1.ImageList = TreeViewImageList
+            ' The nodes' colour and image carry the marks (NodeMark), so the tree draws itself.
+            TreeView1.DrawMode = TreeViewDrawMode.Normal
             TreeView1.ContextMenuStrip = ContextMenuStrip1
             WebBrowser1.ContextMenuStrip = ContextMenuStrip1
             If ZoomPercent <> 100 Then WebBrowserZoomPercent(WebBrowser1, ZoomPercent)
@@ -372,10 +374,6 @@ Partial Friend Class frmHelpDatabaseView
 
     Private Sub TreeView1_NodeMouseClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
         If e.Button = MouseButtons.Right Then TreeView1.SelectedNode = e.Node
-    End Sub
-
-    Private Sub TreeView1_DrawNode(ByVal sender As Object, ByVal e As DrawTreeNodeEventArgs) Handles TreeView1.DrawNode
-        e.DrawDefault = True
     End Sub
 
     Private Sub TreeView1_BeforeLabelEdit(ByVal sender As Object, ByVal e As NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit
@@ -960,10 +958,10 @@ Partial Friend Class frmHelpDatabaseView
             Loop
             Rs.Close()
             Dim Report As New StringBuilder
-            For Each Img In Images
+            For Each Img As KeyValuePair(Of Integer, String) In Images
                 Report.AppendLine(Img.Value)
-                For Each Page In Pages.Where(Function(p) Regex.IsMatch(p.Value, Regex.Escape(IMAGE_LINK & Img.Key) & "(?!\d)"))
-                    Report.AppendLine(vbTab & Page.Key)
+                For Each PageItem As KeyValuePair(Of String, String) In Pages.Where(Function(p) Regex.IsMatch(p.Value, Regex.Escape(IMAGE_LINK & Img.Key) & "(?!\d)"))
+                    Report.AppendLine(vbTab & PageItem.Key)
                 Next
             Next
             OpenWithNotepad(If(Report.Length = 0, "No images", Report.ToString))

@@ -1043,6 +1043,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private Sub OnFilterChanged()
             RequestRows()
             Invalidate()
+            If GridControl IsNot Nothing AndAlso GridControl.MainViewOrNothing Is Me Then GridControl.ArrangeChildren()
             RaiseEvent ColumnFilterChanged(Me, EventArgs.Empty)
         End Sub
 
@@ -1081,17 +1082,12 @@ Namespace DevExpress.XtraGrid.Views.Base
             RequestRows()
         End Sub
 
-        Friend ReadOnly Property FindPanelShown As Boolean
-            Get
-                Return mFindShown
-            End Get
-        End Property
-
-        Friend ReadOnly Property FindBox As Controls.FindControl
-            Get
-                Return mFindBox
-            End Get
-        End Property
+        ''' <summary>The panels shown with the view, from the bottom one to the top one (here the find panel while shown).</summary>
+        Friend Overridable Function PanelControls() As List(Of Control)
+            Dim l As New List(Of Control)
+            If mFindShown Then l.Add(mFindBox)
+            Return l
+        End Function
 
         Private Sub OnFindTextChanged(sender As Object, e As EventArgs)
             If mOptionsFind.FindMode = DevExpress.XtraEditors.FindMode.FindClick Then Return

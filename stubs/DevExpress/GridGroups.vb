@@ -156,6 +156,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return MyBase.GetFocusedDisplayText()
         End Function
 
+        Friend Function GetRowExpanded(rowHandle As Integer) As Boolean
+            Dim g = GroupOf(rowHandle)
+            Return g IsNot Nothing AndAlso mExpanded.Contains(g.Key)
+        End Function
+
         ''' <summary>Shows the rows of a group row, expanding the groups above it so that it is shown too.</summary>
         Public Sub ExpandGroupRow(rowHandle As Integer)
             SetExpanded(rowHandle, True)

@@ -1,7 +1,8 @@
 ' Stand-in for DevExpress.XtraGrid.Views.Grid (GridView, its options, appearances, event arguments and hit
-' info) and DevExpress.XtraGrid.Views.Card (CardView): only the members the program calls, written from its
-' callers. The row engine is ColumnView (ColumnView.vb); GridView adds row/cell multi-selection, the
-' auto-filter row (display row 0, handle GridControl.AutoFilterRowHandle), header sorting and its look.
+' info): only the members the program calls, written from its callers. The row engine is ColumnView
+' (ColumnView.vb); GridView adds row/cell multi-selection, the auto-filter row (display row 0, handle
+' GridControl.AutoFilterRowHandle), header sorting and its look; grouping, painting and panels are in
+' GridGroups.vb, Painting.vb and Panels.vb. CardView is in CardView.vb.
 
 Imports DevExpress.Utils
 Imports DevExpress.XtraGrid
@@ -550,115 +551,6 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
                 Return HitTest = GridHitTest.Column OrElse HitTest = GridHitTest.ColumnPanel
             End Get
         End Property
-    End Class
-
-End Namespace
-
-Namespace DevExpress.XtraGrid.Views.Card
-
-    Public Class CardOptionsView : Inherits ColumnViewOptionsView
-        Public Property ShowLines As Boolean = True
-        Public Property ShowCardExpandButton As Boolean = True
-        Public Property ShowQuickCustomizeButton As Boolean = True
-    End Class
-
-    Public Class CardOptionsBehavior : Inherits ColumnViewOptionsBehavior
-    End Class
-
-    ''' <summary>Print and export settings; kept only.</summary>
-    Public Class CardOptionsPrint
-        Public Property PrintCardCaption As Boolean = True
-    End Class
-
-    Public Class CardViewAppearances
-        Public ReadOnly Property Card As New AppearanceObject
-        Public ReadOnly Property CardCaption As New AppearanceObject
-        Public ReadOnly Property FocusedCardCaption As New AppearanceObject
-        Public ReadOnly Property FieldCaption As New AppearanceObject
-        Public ReadOnly Property FieldValue As New AppearanceObject
-
-        Friend Sub New(changed As Action)
-            For Each a In {Card, CardCaption, FocusedCardCaption, FieldCaption, FieldValue}
-                a.Changed = changed
-            Next
-        End Sub
-    End Class
-
-    ''' <summary>A view of one card per row: a caption (CardCaptionFormat) above field caption/value lines.</summary>
-    Public Class CardView : Inherits ColumnView
-        Private ReadOnly mAppearance As CardViewAppearances
-
-        Public Event CustomDrawCardField As RowCellCustomDrawEventHandler
-        Public Event CustomDrawCardFieldValue As RowCellCustomDrawEventHandler
-
-        Public Sub New()
-            mAppearance = New CardViewAppearances(AddressOf LayoutChanged)
-        End Sub
-
-        Public Sub New(grid As GridControl)
-            Me.New()
-            GridControl = grid
-        End Sub
-
-        Friend Overrides Function CreateOptionsView() As ColumnViewOptionsView
-            Return New CardOptionsView
-        End Function
-
-        Friend Overrides Function CreateOptionsBehavior() As ColumnViewOptionsBehavior
-            Return New CardOptionsBehavior
-        End Function
-
-        Public Shadows ReadOnly Property OptionsView As CardOptionsView
-            Get
-                Return CType(mOptionsView, CardOptionsView)
-            End Get
-        End Property
-
-        Public Shadows ReadOnly Property OptionsBehavior As CardOptionsBehavior
-            Get
-                Return CType(mOptionsBehavior, CardOptionsBehavior)
-            End Get
-        End Property
-
-        Public ReadOnly Property OptionsPrint As New CardOptionsPrint
-
-        Public ReadOnly Property Appearance As CardViewAppearances
-            Get
-                Return mAppearance
-            End Get
-        End Property
-
-        Public Property CardInterval As Integer = 10
-        Public Property CardWidth As Integer = 200
-        Public Property CardScrollButtonBorderStyle As DevExpress.XtraEditors.Controls.BorderStyles = DevExpress.XtraEditors.Controls.BorderStyles.Default
-        ''' <summary>Caption of each card: {n} is the value of the n-th column (1-based), {0} the card's row number.</summary>
-        Public Property CardCaptionFormat As String = ""
-        Public Property FocusedCardTopFieldIndex As Integer
-        Public Property VertScrollVisibility As ScrollVisibility = ScrollVisibility.Auto
-
-        ''' <summary>What is under a point in GridControl client coordinates.</summary>
-        Public Function CalcHitInfo(pt As Point) As ViewInfo.CardHitInfo
-            Dim hi As New ViewInfo.CardHitInfo
-            If Grid Is Nothing Then Return hi
-            Dim ht = Grid.HitTest(pt.X - Grid.Left, pt.Y - Grid.Top)
-            If ht.Type = DataGridViewHitTestType.Cell OrElse ht.Type = DataGridViewHitTestType.RowHeader Then
-                hi.InCard = True
-                hi.RowHandle = Display(ht.RowIndex)
-                If ht.ColumnIndex >= 0 Then hi.InField = True : hi.Column = CType(Grid.Columns(ht.ColumnIndex).Tag, GridColumn)
-            End If
-            Return hi
-        End Function
-    End Class
-
-End Namespace
-
-Namespace DevExpress.XtraGrid.Views.Card.ViewInfo
-
-    Public Class CardHitInfo
-        Public Property InCard As Boolean
-        Public Property InField As Boolean
-        Public Property RowHandle As Integer = GridControl.InvalidRowHandle
-        Public Property Column As DevExpress.XtraGrid.Columns.GridColumn
     End Class
 
 End Namespace

@@ -13,7 +13,7 @@ Namespace DevExpress.Stub.Internal
         Sub ShowState()
     End Interface
 
-    Friend Class InnerGrid : Inherits DataGridView : Implements IViewControl
+    Partial Friend Class InnerGrid : Inherits DataGridView : Implements IViewControl
         Private ReadOnly mView As ColumnView
         ''' <summary>True while the view changes the grid, so the grid's events are not reported back.</summary>
         Friend Syncing As Boolean
@@ -63,7 +63,7 @@ Namespace DevExpress.Stub.Internal
                 RowCount = 0
                 Columns.Clear()
                 mView.ApplyOptions(Me)
-                For Each c In mView.VisibleColumnsInOrder()
+                For Each c In mView.VisibleColumnsInOrder().Where(Function(vc) Not mView.GroupList.Contains(vc))
                     Dim t = c.ColumnType
                     Dim dc As DataGridViewColumn
                     If t Is GetType(Boolean) AndAlso c.ColumnEdit Is Nothing Then
@@ -320,6 +320,7 @@ Namespace DevExpress.Stub.Internal
         End Function
 
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            If GroupKey(e) Then Return True
             Return AsInput(Function() MyBase.ProcessDataGridViewKey(e))
         End Function
 
@@ -359,7 +360,7 @@ Namespace DevExpress.Stub.Internal
         Protected Overrides Sub OnColumnHeaderMouseClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnColumnHeaderMouseClick(e)
             Dim c = ColumnAt(e.ColumnIndex)
-            If e.Button = MouseButtons.Left AndAlso c IsNot Nothing Then mView.SortByClick(c, (ModifierKeys And Keys.Shift) = Keys.Shift)
+            If e.Button = MouseButtons.Left AndAlso c IsNot Nothing AndAlso Not mDropped Then mView.SortByClick(c, (ModifierKeys And Keys.Shift) = Keys.Shift)
         End Sub
 
         Protected Overrides Sub OnColumnWidthChanged(e As DataGridViewColumnEventArgs)
@@ -380,12 +381,14 @@ Namespace DevExpress.Stub.Internal
 
         ''' <summary>A right click leaves focus and selection as they are (for the context menu).</summary>
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            StartHeaderDrag(e)
             If e.Button <> MouseButtons.Right Then MyBase.OnMouseDown(e)
             mView.RaiseMouseDown(ToGrid(e))
             If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseDown(ToGrid(e))
         End Sub
 
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            DropHeader(e)
             MyBase.OnMouseUp(e)
             mView.RaiseMouseUp(ToGrid(e))
             If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseUp(ToGrid(e))
@@ -403,24 +406,5 @@ Namespace DevExpress.Stub.Internal
             If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardDoubleClick(e)
         End Sub
     End Class
-
-    ''' <summary>Writes a table (first row: the headers) to a file in an export format.</summary>
-    Friend Module GridExport
-        Friend Sub Write(path As String, format As String, cells As List(Of String()))
-            Select Case format
-                Case "text"
-                    IO.File.WriteAllLines(path, cells.Select(Function(r) String.Join(vbTab, r)))
-                Case "html"
-                    Dim sb As New Text.StringBuilder("<html><head><meta charset=""utf-8""></head><body><table border=""1"">" & vbCrLf)
-                    For i As Integer = 0 To cells.Count - 1
-                        Dim tag = If(i = 0, "th", "td")
-                        sb.Append("<tr>").Append(String.Concat(cells(i).Select(Function(s) "<" & tag & ">" & Net.WebUtility.HtmlEncode(s) & "</" & tag & ">"))).Append("</tr>" & vbCrLf)
-                    Next
-                    IO.File.WriteAllText(path, sb.Append("</table></body></html>").ToString())
-                Case Else
-                    Throw New NotSupportedException("Export to " & format & " is not in the DevExpress stand-in yet")
-            End Select
-        End Sub
-    End Module
 
 End Namespace

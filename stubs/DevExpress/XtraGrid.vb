@@ -117,25 +117,29 @@ Namespace DevExpress.XtraGrid
             MyBase.Invalidate(True)
         End Sub
 
-        ''' <summary>Shows the main view's control filling the grid, its find panel (when shown) above it.</summary>
+        ''' <summary>Shows the main view's control filling the grid, with its panels (find, group, filter) around it.</summary>
         Friend Sub ArrangeChildren()
             If mInit > 0 Then Return
             Dim wanted As New List(Of Control)
             Dim v = TryCast(mMainView, ColumnView)
             If v IsNot Nothing Then
-                If v.FindPanelShown Then wanted.Add(v.FindBox)
                 wanted.Add(v.ViewControl)
+                wanted.AddRange(v.PanelControls())
+                v.ViewControl.Dock = DockStyle.Fill
             End If
             SuspendLayout()
             For Each c As Control In Controls.Cast(Of Control).ToList()
                 If Not wanted.Contains(c) Then Controls.Remove(c)
             Next
-            For Each c In wanted
-                If Not Controls.Contains(c) Then Controls.Add(c)
-                c.ContextMenuStrip = ContextMenuStrip
+            ' Docking goes from the last child to the first: the fill control is first, the topmost panel last.
+            For i As Integer = 0 To wanted.Count - 1
+                If Not Controls.Contains(wanted(i)) Then Controls.Add(wanted(i))
+                Controls.SetChildIndex(wanted(i), i)
+                wanted(i).ContextMenuStrip = ContextMenuStrip
+                wanted(i).Invalidate()
             Next
-            If v IsNot Nothing Then v.ViewControl.Dock = DockStyle.Fill : v.ViewControl.BringToFront()
             ResumeLayout()
+            If mMainView IsNot Nothing Then mMainView.OnArranged()
         End Sub
 
         Protected Overrides Sub OnContextMenuStripChanged(e As EventArgs)

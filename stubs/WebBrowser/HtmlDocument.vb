@@ -38,7 +38,9 @@ Public Class HtmlDocument
         Html = If(NewHtml, String.Empty)
         Elements = Nothing
         Browser.Select(0, 0)  ' Mono's TextBox fails to take new text while some is selected
-        Browser.Text = PlainText(Html, Links, TagPlaces)
+        Dim FontCss As String = Nothing
+        Browser.Text = PlainText(Html, Links, TagPlaces, FontCss)
+        Browser.PageFontSet(FontCss)
     End Sub
 
     ''' <summary>Replaces Length characters of the HTML at Start.</summary>
@@ -187,29 +189,54 @@ Public Class HtmlDocument
     ''' <summary>
     ''' The text of Html as shown: tags dropped, entities decoded, white space joined; a line for each break, row,
     ''' paragraph or other block, a tab before each table cell after the first; no text of style, script or title.
-    ''' Links and TagPlaces are filled when given.
+    ''' Links and TagPlaces are filled when given. FontCss gets the CSS declarations of the class, with a font-size,
+    ''' that holds most of the text (the page is shown in that one font), or Nothing.
     ''' </summary>
     Friend Shared Function PlainText(ByVal Html As String, Optional ByVal Links As List(Of Tuple(Of Integer, Integer, String)) = Nothing,
-            Optional ByVal TagPlaces As Dictionary(Of Integer, Integer) = Nothing) As String
+            Optional ByVal TagPlaces As Dictionary(Of Integer, Integer) = Nothing, Optional ByRef FontCss As String = Nothing) As String
         Dim Out As New StringBuilder
         Dim Hidden As String = Nothing
         Dim LinkStart As Integer = -1
         Dim Href As String = Nothing
+        Dim FontRules As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Dim OpenTags As New List(Of Tuple(Of String, String))  ' name and font class of each open element
+        Dim CharsByClass As New Dictionary(Of String, Integer)
         If Links IsNot Nothing Then Links.Clear()
         If TagPlaces IsNot Nothing Then TagPlaces.Clear()
         Dim AtLineStart As Func(Of Boolean) = Function() Out.Length = 0 OrElse Out(Out.Length - 1) = vbLf
         For Each M As Match In TokenRegex.Matches(Html)
             If M.Value.StartsWith("<!") Then Continue For
             If Not M.Groups(2).Success Then
+                If Hidden = "STYLE" Then
+                    For Each Rule As Match In Regex.Matches(M.Value, "([^{}]+)\{([^}]*font-size[^}]*)\}")
+                        For Each Selector As String In Rule.Groups(1).Value.Split(","c)
+                            FontRules(Selector.Substring(Selector.LastIndexOf("."c) + 1).Trim) = Rule.Groups(2).Value
+                        Next
+                    Next
+                End If
                 If Hidden IsNot Nothing Then Continue For
                 Dim Words As String = WebUtility.HtmlDecode(Regex.Replace(M.Value, "\s+", " "))
                 If AtLineStart() OrElse Out(Out.Length - 1) = vbTab OrElse Out(Out.Length - 1) = " " Then Words = Words.TrimStart(" "c)
                 Out.Append(Words)
+                Dim FontClass As Tuple(Of String, String) = OpenTags.FindLast(Function(x) x.Item2 IsNot Nothing)
+                If FontClass IsNot Nothing Then
+                    Dim Count As Integer
+                    CharsByClass.TryGetValue(FontClass.Item2, Count)
+                    CharsByClass(FontClass.Item2) = Count + Words.Trim.Length
+                End If
                 Continue For
             End If
             If TagPlaces IsNot Nothing Then TagPlaces(M.Index) = Out.Length
             Dim Name As String = M.Groups(2).Value.ToUpperInvariant
             Dim Closing As Boolean = (M.Groups(1).Value = "/")
+            If Closing Then
+                Dim I As Integer = OpenTags.FindLastIndex(Function(x) x.Item1 = Name)
+                If I >= 0 Then OpenTags.RemoveRange(I, OpenTags.Count - I)
+            ElseIf Array.IndexOf(VoidTags, Name) < 0 Then
+                Dim ClassNames As String = Nothing
+                HtmlElement.AttributesRead(M.Groups(3).Value).TryGetValue("class", ClassNames)
+                OpenTags.Add(Tuple.Create(Name, If(ClassNames, String.Empty).Split(" "c).FirstOrDefault(Function(x) FontRules.ContainsKey(x))))
+            End If
             Select Case Name
                 Case "STYLE", "SCRIPT", "TITLE"
                     Hidden = If(Closing, Nothing, Name)
@@ -226,6 +253,7 @@ Public Class HtmlDocument
                     If Array.IndexOf(LineTags, Name) >= 0 AndAlso Not AtLineStart() Then Out.Append(vbLf)
             End Select
         Next
+        If CharsByClass.Count > 0 Then FontCss = FontRules(CharsByClass.OrderByDescending(Function(x) x.Value).First.Key)
         Return Out.ToString.TrimEnd()
     End Function
 End Class

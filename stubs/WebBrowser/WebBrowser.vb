@@ -8,6 +8,7 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 
 Public Class WebBrowser
@@ -21,7 +22,9 @@ Public Class WebBrowser
     Private ReadOnly History As New List(Of Uri)
     Private HistoryIndex As Integer = -1
     Private mPageSettings As PageSettings
-    Private ZoomBaseFont As Font
+    Private BaseFont As Font
+    Private PageFont As Font
+    Private ZoomPercent As Integer = 100
     Private FindText As String = String.Empty
 
     Public Property AllowWebBrowserDrop As Boolean = True
@@ -151,6 +154,11 @@ Public Class WebBrowser
         If Href IsNot Nothing Then FollowLink(Href)
     End Sub
 
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        Cursor = If(mDocument.LinkAt(GetCharIndexFromPosition(e.Location)) Is Nothing, Cursors.IBeam, Cursors.Hand)
+    End Sub
+
     Public Function GoBack() As Boolean
         If HistoryIndex <= 0 OrElse Not Open(History(HistoryIndex - 1)) Then Return False
         HistoryIndex -= 1
@@ -187,8 +195,37 @@ Public Class WebBrowser
     ''' <summary>Reached late-bound through ActiveXInstance: command 63 (optical zoom) scales the text by Value percent.</summary>
     Public Sub ExecWB(ByVal CommandId As Integer, ByVal Options As Integer, ByVal Value As Object, ByVal Result As Object)
         If CommandId <> 63 Then Exit Sub
-        If ZoomBaseFont Is Nothing Then ZoomBaseFont = Font
-        Font = New Font(ZoomBaseFont.FontFamily, CSng(ZoomBaseFont.Size * CInt(Value) / 100), ZoomBaseFont.Style)
+        ZoomPercent = CInt(Value)
+        If PageFont Is Nothing Then PageFontSet(Nothing) Else FontApply()
+    End Sub
+
+    ''' <summary>
+    ''' The page is shown in one font: the control's own, or the font-family, font-size, font-weight and font-style
+    ''' of the given CSS declarations (those of the class holding most of the page's text).
+    ''' </summary>
+    Friend Sub PageFontSet(ByVal Css As String)
+        If BaseFont Is Nothing Then BaseFont = Font
+        PageFont = BaseFont
+        If Css Is Nothing Then
+            FontApply()
+            Exit Sub
+        End If
+        Dim Size As Match = Regex.Match(Css, "font-size\s*:\s*([\d.]+)\s*(pt|px)", RegexOptions.IgnoreCase)
+        Dim Family As Match = Regex.Match(Css, "font-family\s*:\s*['""]?([^,;'""]+)", RegexOptions.IgnoreCase)
+        Dim Style As FontStyle = FontStyle.Regular
+        If Regex.IsMatch(Css, "font-weight\s*:\s*bold", RegexOptions.IgnoreCase) Then Style = Style Or FontStyle.Bold
+        If Regex.IsMatch(Css, "font-style\s*:\s*italic", RegexOptions.IgnoreCase) Then Style = Style Or FontStyle.Italic
+        PageFont = New Font(If(Family.Success, Family.Groups(1).Value.Trim, BaseFont.Name),
+            If(Size.Success, CSng(Val(Size.Groups(1).Value) * If(Size.Groups(2).Value.ToLower = "px", 0.75, 1)), BaseFont.Size), Style)
+        FontApply()
+    End Sub
+
+    Private Sub FontApply()
+        Dim NewFont As New Font(PageFont.FontFamily, CSng(Math.Max(1, PageFont.Size * ZoomPercent / 100)), PageFont.Style)
+        If NewFont.Equals(Font) Then Exit Sub
+        Dim KeepSize As Size = Size
+        Font = NewFont
+        Size = KeepSize  ' Mono's TextBox takes one line's height when its font changes again
     End Sub
 
     ''' <summary>The scroll position in pixels: the first line shown times the line height.</summary>
@@ -196,13 +233,19 @@ Public Class WebBrowser
         Get
             ' The first line's place tells how far the text is scrolled: WinForms gives it above the top, Mono below.
             If TextLength = 0 Then Return 0
-            Return CInt(Math.Round(Math.Abs(GetPositionFromCharIndex(0).Y) / Font.Height)) * Font.Height
+            Return CInt(Math.Round(Math.Abs(GetPositionFromCharIndex(0).Y) / LineHeight()) * LineHeight())
         End Get
         Set(ByVal value As Integer)
-            Dim LineNo As Integer = Math.Max(0, Math.Min(value \ Font.Height, Lines.Length - 1))
+            Dim LineNo As Integer = Math.Max(0, Math.Min(CInt(Math.Floor(value / LineHeight())), Lines.Length - 1))
             ShowAtTop(If(TextLength = 0, 0, GetFirstCharIndexFromLine(LineNo)))
         End Set
     End Property
+
+    ''' <summary>The height of a line as shown.</summary>
+    Private Function LineHeight() As Double
+        If Lines.Length < 2 Then Return Font.Height
+        Return Math.Max(1, GetPositionFromCharIndex(GetFirstCharIndexFromLine(1)).Y - GetPositionFromCharIndex(0).Y)
+    End Function
 
     ''' <summary>Scrolls the text so the line holding character Index comes to the top.</summary>
     Friend Sub ShowAtTop(ByVal Index As Integer)
