@@ -47,7 +47,6 @@ Partial Friend Class frmDancerTable
 
             lblDatabasePathname.Text = RotationDatabasePathname
             lblUniqueId.Text = String.Empty
-            CheckBoxSetValue(chkShowNotes, RegistryReadBoolean(REG_SHOW_NOTES, False))
             MeDisplayType = RegistryReadInt32(REG_GRID_TYPE, 1)
             ' A caller's DesiredSelectId wins over the dancer selected when the table was last closed.
             If DesiredSelectId > 0 Then
@@ -58,6 +57,8 @@ Partial Friend Class frmDancerTable
 
             ToolbarInitialize()
             GridInit()
+            ' Set after GridInit: its CheckStateChanged shows the Notes preview of the grid.
+            CheckBoxSetValue(chkShowNotes, RegistryReadBoolean(REG_SHOW_NOTES, False))
             FormPropertiesRestoreNew(Me, Me.Name, 0)
         Catch ex As Exception
             ExceptionMessage(ex, "")
@@ -266,6 +267,12 @@ Partial Friend Class frmDancerTable
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
+    End Sub
+
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+        ' The list display's counterpart of GridView1_SelectionChanged.
+        AfterNavigate()
+        UpdateToolbar()
     End Sub
 
     Private Sub SetFocusToGrid()
@@ -540,7 +547,7 @@ Partial Friend Class frmDancerTable
             If MyMsgBox2(Msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Confirm Short Names", MMB2.NONE, 0, 0, 0, "", "", "") <> MsgBoxResult.Yes Then Exit Sub
 
             Dim NChanged As Integer = 0
-            MainRecordSet.Requery()
+            If MainRecordSet.RecordCount > 0 Then MainRecordSet.MoveFirst()
             Do While Not MainRecordSet.EOF
                 Dim ShortName As String = ShortNameFromFirstAndLast(RsGet_TextOrEmpty(MainRecordSet, FIELDNAME_FIRST_NAME), RsGet_TextOrEmpty(MainRecordSet, FIELDNAME_LAST_NAME))
                 If RsGet_TextOrEmpty(MainRecordSet, FIELDNAME_SHORT_NAME) <> ShortName Then

@@ -911,8 +911,8 @@ Namespace DevExpress.XtraGrid.Views.Base
         ''' <summary>Handles of the selected rows in view order.</summary>
         Public Function GetSelectedRows() As Integer()
             Dim hs = If(IsCellSelect, SelCells.Select(Function(c) c.Item1).Distinct(), SelRows.AsEnumerable())
-            Dim handles = hs.Where(Function(r) HandleOf.ContainsKey(r)).Select(Function(r) HandleOf(r)).Concat(SelGroups)
-            Return handles.OrderBy(Function(h) If(DisplayIndexOf.ContainsKey(h), DisplayIndexOf(h), Integer.MaxValue)).ThenBy(Function(h) h).ToArray()
+            Dim hh = hs.Where(Function(r) HandleOf.ContainsKey(r)).Select(Function(r) HandleOf(r)).Concat(SelGroups)
+            Return hh.OrderBy(Function(h) If(DisplayIndexOf.ContainsKey(h), DisplayIndexOf(h), Integer.MaxValue)).ThenBy(Function(h) h).ToArray()
         End Function
 
         Public ReadOnly Property SelectedRowsCount As Integer

@@ -104,8 +104,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             IndexDisplay()
         End Sub
 
-        Private Sub ShowRows(handles As List(Of Integer))
-            For Each h In handles
+        Private Sub ShowRows(rowHandles As List(Of Integer))
+            For Each h In rowHandles
                 Display.Add(h)
                 If h < 0 AndAlso mExpanded.Contains(mGroups(h).Key) Then ShowRows(mGroups(h).Children)
             Next

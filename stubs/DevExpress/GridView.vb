@@ -485,15 +485,24 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Function CalcHitInfo(pt As Point) As ViewInfo.GridHitInfo
             Dim hi As New ViewInfo.GridHitInfo With {.HitPoint = pt}
             If Grid Is Nothing Then Return hi
+            If mGroupPanel IsNot Nothing AndAlso mGroupPanel.Parent IsNot Nothing AndAlso mGroupPanel.Bounds.Contains(pt) Then
+                hi.Column = mGroupPanel.ColumnAt(New Point(pt.X - mGroupPanel.Left, pt.Y - mGroupPanel.Top))
+                hi.HitTest = If(hi.Column Is Nothing, ViewInfo.GridHitTest.GroupPanel, ViewInfo.GridHitTest.GroupPanelColumn)
+                Return hi
+            End If
             Dim ht = Grid.HitTest(pt.X - Grid.Left, pt.Y - Grid.Top)
             Select Case ht.Type
                 Case DataGridViewHitTestType.Cell
-                    hi.HitTest = ViewInfo.GridHitTest.RowCell
                     hi.RowHandle = Display(ht.RowIndex)
-                    hi.Column = CType(Grid.Columns(ht.ColumnIndex).Tag, GridColumn)
+                    If IsGroupRow(hi.RowHandle) Then
+                        hi.HitTest = ViewInfo.GridHitTest.Row
+                    Else
+                        hi.HitTest = ViewInfo.GridHitTest.RowCell
+                        hi.Column = CType(Grid.Columns(ht.ColumnIndex).Tag, GridColumn)
+                    End If
                 Case DataGridViewHitTestType.RowHeader
-                    hi.HitTest = ViewInfo.GridHitTest.RowIndicator
                     hi.RowHandle = Display(ht.RowIndex)
+                    hi.HitTest = If(IsGroupRow(hi.RowHandle), ViewInfo.GridHitTest.Row, ViewInfo.GridHitTest.RowIndicator)
                 Case DataGridViewHitTestType.ColumnHeader
                     hi.HitTest = ViewInfo.GridHitTest.Column
                     If ht.ColumnIndex >= 0 Then hi.Column = CType(Grid.Columns(ht.ColumnIndex).Tag, GridColumn)
@@ -517,7 +526,11 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         ColumnPanel
         RowIndicator
         RowCell
+        ''' <summary>A group row.</summary>
+        Row
         EmptyRow
+        GroupPanel
+        GroupPanelColumn
     End Enum
 
     Public Class GridHitInfo
@@ -526,10 +539,10 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         Public Property RowHandle As Integer = GridControl.InvalidRowHandle
         Public Property Column As DevExpress.XtraGrid.Columns.GridColumn
 
-        ''' <summary>On a row: a cell or the row indicator.</summary>
+        ''' <summary>On a row: a cell, the row indicator or a group row.</summary>
         Public ReadOnly Property InRow As Boolean
             Get
-                Return HitTest = GridHitTest.RowCell OrElse HitTest = GridHitTest.RowIndicator
+                Return HitTest = GridHitTest.RowCell OrElse HitTest = GridHitTest.RowIndicator OrElse HitTest = GridHitTest.Row
             End Get
         End Property
 

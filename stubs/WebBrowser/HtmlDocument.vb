@@ -4,7 +4,6 @@
 ' DomDocument and DomElement give the objects themselves; the DOM names the program reaches through them late-bound
 ' (body, documentElement, parentWindow, activeElement, selection, offsetHeight, scrollHeight, styleSheet, cssText,
 ' ...) are members here too.
-Imports System.Drawing
 Imports System.Net
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -101,10 +100,7 @@ Public Class HtmlDocument
                     OpenElements.RemoveRange(I, OpenElements.Count - I)
                 Else
                     Dim El As New HtmlElement(Me, Name, M.Groups(3).Value, M.Index, M.Index + M.Length)
-                    If OpenElements.Count > 0 Then
-                        El.mParent = OpenElements(OpenElements.Count - 1)
-                        El.mParent.Children.Add(El)
-                    End If
+                    If OpenElements.Count > 0 Then OpenElements(OpenElements.Count - 1).Children.Add(El)
                     Elements.Add(El)
                     If Array.IndexOf(VoidTags, Name) < 0 AndAlso Not M.Groups(3).Value.EndsWith("/") Then OpenElements.Add(El)
                 End If
@@ -265,7 +261,6 @@ Public Class HtmlElement
     Private ReadOnly mTagName As String
     Private ReadOnly Attributes As Dictionary(Of String, String)
     Private ReadOnly mChildren As New HtmlElementCollection
-    Friend mParent As HtmlElement
     ''' <summary>Where the opening tag, the inner HTML and the closing tag are in the page's HTML; -1 outside the page.</summary>
     Friend OpenStart, OpenEnd, CloseStart, CloseEnd As Integer
     ''' <summary>The inner HTML of an element outside the page.</summary>
@@ -303,12 +298,6 @@ Public Class HtmlElement
     Public ReadOnly Property Children As HtmlElementCollection
         Get
             Return mChildren
-        End Get
-    End Property
-
-    Public ReadOnly Property Parent As HtmlElement
-        Get
-            Return mParent
         End Get
     End Property
 

@@ -137,6 +137,8 @@ Public Class WebBrowser
         End Try
         mUrl = url
         mDocument.Load(Html)
+        ' An address ending in #name shows the page from that anchor.
+        If url.Fragment.Length > 1 AndAlso mDocument.All(url.Fragment.Substring(1)) IsNot Nothing Then mDocument.All(url.Fragment.Substring(1)).ScrollIntoView(True)
         RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(url))
         Return True
     End Function
