@@ -96,6 +96,20 @@ Friend Class frmDateTimeEdit
       Me.Close()
    End Sub
 
+   ''' <summary>
+   ''' CurDate takes the date picked and the time of dtTime; with the time hidden, dtTime still
+   ''' holds the time CurDate came in with.
+   ''' </summary>
+   Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+      Try
+         CurDate = dtDate.Value.Date + dtTime.Value.TimeOfDay
+         ReturnValue = MsgBoxResult.Ok
+         Me.Close()
+      Catch ex As Exception
+         ExceptionMessage(ex, "")
+      End Try
+   End Sub
+
    Private Sub cmdTimeClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTimeClear.Click
       ' clear time
       Try

@@ -335,5 +335,13 @@ Public Class frmGlobalNew
         CountryListToggleSortByMru()
         CountryListPopulateComboBox(Me, comboCountryList)
     End Sub
+
+    Private Sub cmdCountryClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCountryClear.Click
+        ComboBoxSelectionClear(comboCountryList)
+    End Sub
+
+    Private Sub cmdStateClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStateClear.Click
+        ComboBoxSelectionClear(comboStateList)
+    End Sub
 End Class
 End Namespace

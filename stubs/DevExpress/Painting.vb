@@ -80,7 +80,7 @@ Namespace DevExpress.Stub.Internal
             If gv.FocusRectStyle <> DrawFocusRectStyle.RowFocus AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.RowFullFocus Then Return
             Dim x = If(RowHeadersVisible, RowHeadersWidth, 0)
             Dim r As New Rectangle(x, e.RowBounds.Y, Math.Min(e.RowBounds.Right, Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + x - HorizontalScrollingOffset) - x - 1, e.RowBounds.Height - 1)
-            DevExpress.Utils.Paint.XPaint.Current.DrawFocusRectangle(e.Graphics, r, e.InheritedRowStyle.SelectionForeColor, e.InheritedRowStyle.SelectionBackColor)
+            DevExpress.Utils.Paint.XPaint.Current.DrawFocusRectangle(e.Graphics, r, DefaultCellStyle.SelectionForeColor, DefaultCellStyle.SelectionBackColor)
         End Sub
 
         Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
@@ -158,14 +158,14 @@ Namespace DevExpress.Stub.Internal
         ''' <summary>A group row across the grid: level indent, expand box, "Caption: value".</summary>
         Private Sub PaintGroupRow(gv As GridView, e As DataGridViewRowPrePaintEventArgs, h As Integer)
             Dim node = gv.GroupOf(h)
-            Dim a As New AppearanceObject With {.BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Font = New Font(e.InheritedRowStyle.Font, FontStyle.Bold)}
+            Dim a As New AppearanceObject With {.BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Font = New Font(DefaultCellStyle.Font, FontStyle.Bold)}
             For Each s In {gv.Appearance.GroupRow, If(node.Level < gv.LevelStyles.Count, gv.LevelStyles(node.Level), Nothing)}
                 If s Is Nothing Then Continue For
                 If s.Options.UseBackColor Then a.BackColor = s.BackColor
                 If s.Options.UseForeColor Then a.ForeColor = s.ForeColor
                 If s.Options.UseFont Then a.Font = s.Font
             Next
-            If (e.State And DataGridViewElementStates.Selected) <> 0 Then a.BackColor = e.InheritedRowStyle.SelectionBackColor : a.ForeColor = e.InheritedRowStyle.SelectionForeColor
+            If (e.State And DataGridViewElementStates.Selected) <> 0 Then a.BackColor = DefaultCellStyle.SelectionBackColor : a.ForeColor = DefaultCellStyle.SelectionForeColor
             Dim r As New Rectangle(0, e.RowBounds.Y, ClientSize.Width, e.RowBounds.Height - 1)
             Fill(e.Graphics, r, a.BackColor)
             e.Graphics.DrawLine(SystemPens.ControlDark, r.Left, r.Bottom, r.Right, r.Bottom)

@@ -36,9 +36,11 @@ Public Class HtmlDocument
     Friend Sub SetHtml(ByVal NewHtml As String)
         Html = If(NewHtml, String.Empty)
         Elements = Nothing
-        Browser.Select(0, 0)  ' Mono's TextBox fails to take new text while some is selected
+        ' Mono's TextBox fails to take new text while some is selected, and selects all of new text when focused.
+        Browser.Select(0, 0)
         Dim FontCss As String = Nothing
         Browser.Text = PlainText(Html, Links, TagPlaces, FontCss)
+        Browser.Select(0, 0)
         Browser.PageFontSet(FontCss)
     End Sub
 

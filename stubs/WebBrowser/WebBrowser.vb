@@ -138,7 +138,8 @@ Public Class WebBrowser
         mUrl = url
         mDocument.Load(Html)
         ' An address ending in #name shows the page from that anchor.
-        If url.Fragment.Length > 1 AndAlso mDocument.All(url.Fragment.Substring(1)) IsNot Nothing Then mDocument.All(url.Fragment.Substring(1)).ScrollIntoView(True)
+        Dim Anchor As HtmlElement = If(url.Fragment.Length > 1, mDocument.All(url.Fragment.Substring(1)), Nothing)
+        If Anchor IsNot Nothing Then Anchor.ScrollIntoView(True)
         RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(url))
         Return True
     End Function
@@ -212,13 +213,14 @@ Public Class WebBrowser
             FontApply()
             Exit Sub
         End If
-        Dim Size As Match = Regex.Match(Css, "font-size\s*:\s*([\d.]+)\s*(pt|px)", RegexOptions.IgnoreCase)
-        Dim Family As Match = Regex.Match(Css, "font-family\s*:\s*['""]?([^,;'""]+)", RegexOptions.IgnoreCase)
+        Dim SizeMatch As Match = Regex.Match(Css, "font-size\s*:\s*([\d.]+)\s*(pt|px)", RegexOptions.IgnoreCase)
+        Dim FamilyMatch As Match = Regex.Match(Css, "font-family\s*:\s*['""]?([^,;'""]+)", RegexOptions.IgnoreCase)
+        Dim PointSize As Double = BaseFont.Size
+        If SizeMatch.Success Then PointSize = Val(SizeMatch.Groups(1).Value) * If(SizeMatch.Groups(2).Value.ToLower = "px", 0.75, 1)
         Dim Style As FontStyle = FontStyle.Regular
         If Regex.IsMatch(Css, "font-weight\s*:\s*bold", RegexOptions.IgnoreCase) Then Style = Style Or FontStyle.Bold
         If Regex.IsMatch(Css, "font-style\s*:\s*italic", RegexOptions.IgnoreCase) Then Style = Style Or FontStyle.Italic
-        PageFont = New Font(If(Family.Success, Family.Groups(1).Value.Trim, BaseFont.Name),
-            If(Size.Success, CSng(Val(Size.Groups(1).Value) * If(Size.Groups(2).Value.ToLower = "px", 0.75, 1)), BaseFont.Size), Style)
+        PageFont = New Font(If(FamilyMatch.Success, FamilyMatch.Groups(1).Value.Trim, BaseFont.Name), CSng(Math.Max(1, PointSize)), Style)
         FontApply()
     End Sub
 
