@@ -43,7 +43,7 @@ Public Sub XtraGridQuicKReport(ByVal CallingForm As Form, _
         ReDim SelectedFieldIds(NSelected)
 
         For i = 0 To NSelected - 1
-            SelectedFieldIds(i + 1) = GridInfo.get_FieldIdFromFieldName(SelectedFields(i))
+            SelectedFieldIds(i + 1) = GridInfo.FieldIdFromFieldName(SelectedFields(i))
         Next i
 
         NVisible = GridInfo.NItem
@@ -56,8 +56,8 @@ Public Sub XtraGridQuicKReport(ByVal CallingForm As Form, _
 
         With GridInfo
             For i = .MinFieldId To .MaxFieldId
-                VisibleFields(i) = GridInfo.get_FieldNameFromFieldId(i)
-                FieldCaption(i) = GridInfo.get_ColumnCaptionFromFieldId(i)
+                VisibleFields(i) = GridInfo.FieldNameFromFieldId(i)
+                FieldCaption(i) = GridInfo.ColumnCaptionFromFieldId(i)
                 VisibleFieldWidth(i) = XtraGridColumnWidthGet(GridControl, VisibleFields(i))
                 VisibleFieldIdFlag(i) = XtraGridColumnIsVisible(GridControl, VisibleFields(i))
             Next

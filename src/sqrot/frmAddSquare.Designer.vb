@@ -34,16 +34,15 @@ Partial Friend Class frmAddSquare
         Me.lstDancers.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lstDancers.CheckOnClick = True
         Me.lstDancers.IntegralHeight = False
-        Me.lstDancers.Location = New System.Drawing.Point(12, 12)
+        Me.lstDancers.Location = New System.Drawing.Point(12, 32)
         Me.lstDancers.Name = "lstDancers"
-        Me.lstDancers.Size = New System.Drawing.Size(376, 360)
+        Me.lstDancers.Size = New System.Drawing.Size(376, 340)
         Me.lstDancers.TabIndex = 0
         '
         'lblCount
         '
-        Me.lblCount.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblCount.AutoSize = True
-        Me.lblCount.Location = New System.Drawing.Point(12, 390)
+        Me.lblCount.Location = New System.Drawing.Point(12, 9)
         Me.lblCount.Name = "lblCount"
         Me.lblCount.TabIndex = 1
         Me.lblCount.Text = "lblCount"

@@ -398,7 +398,7 @@ Public Class frmExceptionFileViewer
             HiddenId = XtraGridUniqueIdAfterDelete(GridControl1)
 
             For I = 1 To LastIndex
-                RowRemoveByUniqueId(GridDataTable, WhichData(I))
+                clsDataTable.RowRemoveByUniqueId(GridDataTable, WhichData(I))
 
                 ' The file is not changed here. The count only makes FormClosing offer to save.
                 DeletedCount += 1
@@ -704,11 +704,11 @@ Public Class frmExceptionFileViewer
                         XtraGridGroupClear(GridControl1)
 
                         For I As Integer = 0 To XtraGridDataTableRowCount(GridControl1) - 1
-                            DateTime = CellGetByRowIndex_Date(GridDataTable, I, FIELDNAME_DATETIME)
+                            DateTime = clsDataTable.CellGetByRowIndex_Date(GridDataTable, I, FIELDNAME_DATETIME)
 
-                            VersionString = CellGetByRowIndex_String(GridDataTable, I, FIELDNAME_VERSION)
+                            VersionString = clsDataTable.CellGetByRowIndex_String(GridDataTable, I, FIELDNAME_VERSION)
 
-                            TextData = CellGetByRowIndex_String(GridDataTable, I, FIELDNAME_TEXT)
+                            TextData = clsDataTable.CellGetByRowIndex_String(GridDataTable, I, FIELDNAME_TEXT)
 
                             ' Writes each entry back in the exact block layout that LoadData
                             ' parses.

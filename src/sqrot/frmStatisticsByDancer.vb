@@ -17,7 +17,7 @@ Partial Friend Class frmStatisticsByDancer
 
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            FormSetIcon(Me, 33)
+            FormSetIcon(Me, MIL.STATISTICS)
             FormPropertiesRestoreNew(Me, REG_SAVE_LOCATION)
             Me.Text = "Statistics By Dancer - " & PassedRotationRec.Description
             StatisticsCount(SameSquare, Partner, Danced, SatOut, Absent)

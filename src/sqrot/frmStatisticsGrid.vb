@@ -17,7 +17,7 @@ Partial Friend Class frmStatisticsGrid
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim SameSquare(,), Partner(,), Danced(), SatOut(), Absent() As Integer
         Try
-            FormSetIcon(Me, 33)
+            FormSetIcon(Me, MIL.STATISTICS)
             FormPropertiesRestoreNew(Me, REG_SAVE_LOCATION)
             Me.Text = "Statistics - " & PassedRotationRec.Description
             lblHelp.Text = NumberOfTips & " tips. A dancer's column counts the tips danced in one square with the row's dancer."

@@ -633,7 +633,7 @@ Friend Class frmXtraGridColumns
                             End If
                             DR.Item(FIELDNAME_HIDDEN_FIELDNAME) = FieldName
                             DR.Item(FIELDNAME_FIXED) = fixed
-                            DR.Item(FIELDNAME_DEFAULT_WIDTH) = GridInfo.Item(HiddenId)
+                            DR.Item(FIELDNAME_DEFAULT_WIDTH) = GridInfo(HiddenId)
                             .Rows.Add(DR)
                         End With
                     End If
@@ -998,7 +998,7 @@ Friend Class frmXtraGridColumns
             Select Case e.Column.FieldName
                 Case FIELDNAME_VISIBLE
                     Dim IsVisible As Boolean = CBool(e.Value)
-                    clsDataTable.CellPutByUniqueId_Boolean(LocalGridDataTable, uniqueId, FIELDNAME_VISIBLE, IsVisible)
+                    clsDataTable.CellPutByUniqueId_Boolean(LocalGridDataTable, uniqueId, FIELDNAME_VISIBLE, IsVisible, 0)
                     ''''
                     Dim Ix, W As Integer
                     W = 0
@@ -1012,13 +1012,13 @@ Friend Class frmXtraGridColumns
                     End If
                     ''''
                     If IsVisible Then
-                        clsDataTable.CellPutByUniqueId_Integer(LocalGridDataTable, uniqueId, FIELDNAME_WIDTH, W)
+                        clsDataTable.CellPutByUniqueId_Integer(LocalGridDataTable, uniqueId, FIELDNAME_WIDTH, W, 0)
                     Else
-                        clsDataTable.CellPutByUniqueId_DbNull(LocalGridDataTable, uniqueId, FIELDNAME_WIDTH)
+                        clsDataTable.CellPutByUniqueId_DbNull(LocalGridDataTable, uniqueId, FIELDNAME_WIDTH, 0)
                     End If
                 Case FIELDNAME_FIXED
                     Dim FixedFlag As Boolean = CBool(e.Value)
-                    clsDataTable.CellPutByUniqueId_Boolean(LocalGridDataTable, uniqueId, FIELDNAME_FIXED, FixedFlag)
+                    clsDataTable.CellPutByUniqueId_Boolean(LocalGridDataTable, uniqueId, FIELDNAME_FIXED, FixedFlag, 0)
                 Case Else
                     Exit Sub
             End Select

@@ -102,6 +102,10 @@ Namespace dao
 
         Private ReadOnly mName As String
         Friend Cn As SqliteConnection
+        ''' <summary>
+        ''' Counts the statements run on any database, so an open recordset knows when to read its rows again.
+        ''' </summary>
+        Friend Shared Version As Integer
 
         Friend Sub New(ByVal Name As String, ByVal IsReadOnly As Boolean, ByVal Create As Boolean)
             mName = Name
@@ -223,6 +227,7 @@ Namespace dao
         ''' Bound parameters are @p0, @p1, ... in the order given.
         ''' </summary>
         Friend Sub Run(ByVal Sql As String, ByVal ParamArray Args() As Object)
+            Threading.Interlocked.Increment(Version)
             Try
                 Using Cmd As SqliteCommand = MakeCommand(Sql, Args)
                     Cmd.ExecuteNonQuery()

@@ -1,7 +1,9 @@
 ' Part of the DAO 3.6 stand-in: Recordset. All rows are read at open (the program's tables are small),
 ' so RecordCount is always the full count. A SELECT of plain columns from one table (or a table
 ' opened by name) can be changed through Edit/AddNew/Update/Delete; joins and computed columns are
-' read only.
+' read only. As in DAO, an updatable recordset sees later changes made elsewhere: a row is read
+' again when touched after any write, one deleted elsewhere throws 3167, and a table-type recordset
+' also takes rows added elsewhere (and drops deleted ones) at MoveFirst/MoveLast/FindFirst/Seek.
 Imports System.Text.RegularExpressions
 
 Namespace dao
@@ -17,6 +19,13 @@ Namespace dao
         ''' the hidden rowid; TableName is Nothing for a read-only one.
         ''' </summary>
         Private ReadOnly TableName, Columns As String
+        ''' <summary>
+        ''' All rows of the table in the layout of Sql; Stamps holds the Database.Version each row
+        ''' was read at, Synced the one of the last Sync.
+        ''' </summary>
+        Private ReadOnly Whole As String
+        Private Stamps As List(Of Integer)
+        Private Synced As Integer
         Private ReadOnly Offset As Integer
         ''' <summary>
         ''' A deleted row stays as Nothing so the position of the others doesn't change.
@@ -49,7 +58,8 @@ Namespace dao
                 TableName = Unquote(m.Groups(2).Value)
                 Columns = m.Groups(1).Value
                 Offset = 1
-                s = "SELECT _rowid_ AS DaoRowId, " & Columns & " FROM " & Q(TableName) & m.Groups(3).Value
+                Whole = "SELECT _rowid_ AS DaoRowId, " & Columns & " FROM " & Q(TableName)
+                s = Whole & m.Groups(3).Value
             End If
             Sql = s
             Load()
@@ -66,6 +76,8 @@ Namespace dao
         Private Sub Load()
             Dim Names() As String = Nothing, Decls() As String = Nothing
             Rows = Db.Query(Sql, Names, Decls)
+            Synced = Database.Version
+            Stamps = Enumerable.Repeat(Synced, Rows.Count).ToList
             mRecordCount = Rows.Count
             Pos = 0
             EditMode = 0
@@ -126,11 +138,13 @@ Namespace dao
         End Property
 
         Public Sub MoveFirst()
+            Sync()
             Pos = 0
             Settle(1, True)
         End Sub
 
         Public Sub MoveLast(Optional ByVal Options As Object = Nothing)
+            Sync()
             Pos = Rows.Count - 1
             Settle(-1, True)
         End Sub
@@ -153,10 +167,52 @@ Namespace dao
             If MustLand AndAlso EOF Then Throw Fail(3021, "No current record.")
         End Sub
 
+        ''' <summary>
+        ''' The current row, read again if anything was written since it was read.
+        ''' </summary>
         Private Function Current() As Object()
             If Pos >= Rows.Count OrElse Rows(Pos) Is Nothing Then Throw Fail(3021, "No current record.")
+            If Stale(Pos) Then
+                Dim Found As List(Of Object()) = Db.QueryRows(Whole & " WHERE _rowid_ = @p0", Rows(Pos)(0))
+                If Found.Count = 0 Then Throw Fail(3167, "Record is deleted.")
+                Rows(Pos) = Found(0)
+                Stamps(Pos) = Database.Version
+            End If
             Return Rows(Pos)
         End Function
+
+        Private Function Stale(ByVal i As Integer) As Boolean
+            Return TableName IsNot Nothing AndAlso Stamps(i) <> Database.Version
+        End Function
+
+        ''' <summary>
+        ''' Reads every row again if anything was written since the last time. A row deleted elsewhere
+        ''' stays stale in a dynaset and leaves a table-type recordset, which also takes new rows.
+        ''' </summary>
+        Private Sub Sync()
+            If TableName Is Nothing OrElse Synced = Database.Version Then Return
+            Synced = Database.Version
+            Dim All As List(Of Object()) = Db.QueryRows(Whole)
+            Dim ById As Dictionary(Of Integer, Object()) = All.ToDictionary(Function(Row) CInt(Row(0)))
+            For i As Integer = 0 To Rows.Count - 1
+                If Rows(i) Is Nothing Then Continue For
+                Dim Row As Object() = Nothing
+                If ById.TryGetValue(CInt(Rows(i)(0)), Row) Then
+                    Rows(i) = Row
+                    Stamps(i) = Synced
+                    ById.Remove(CInt(Row(0)))
+                ElseIf IsTableType Then
+                    Rows(i) = Nothing
+                    mRecordCount -= 1
+                End If
+            Next
+            If Not IsTableType Then Return
+            For Each Row As Object() In All.Where(Function(r) ById.ContainsKey(CInt(r(0))))
+                Rows.Add(Row)
+                Stamps.Add(Synced)
+                mRecordCount += 1
+            Next
+        End Sub
 
         Private Sub CheckUpdatable()
             If TableName Is Nothing Then Throw Fail(3027, "Cannot update. Database or object is read-only.")
@@ -215,7 +271,8 @@ Namespace dao
                 Db.Run("INSERT INTO " & Q(TableName) & If(Changed.Count = 0, " DEFAULT VALUES",
                        " (" & String.Join(", ", Changed.Select(Function(f) Q(f.Name))) & ") VALUES (" &
                        String.Join(", ", Changed.Select(Function(f, i) "@p" & i)) & ")"), Values)
-                Rows.AddRange(Db.QueryRows("SELECT _rowid_ AS DaoRowId, " & Columns & " FROM " & Q(TableName) & " WHERE _rowid_ = last_insert_rowid()"))
+                Rows.AddRange(Db.QueryRows(Whole & " WHERE _rowid_ = last_insert_rowid()"))
+                Stamps.Add(Database.Version)
                 mRecordCount += 1
             ElseIf Changed.Count > 0 Then
                 Db.Run("UPDATE " & Q(TableName) & " SET " & String.Join(", ", Changed.Select(Function(f, i) Q(f.Name) & " = @p" & i)) &
@@ -265,8 +322,9 @@ Namespace dao
 
         Private Function Locate(ByVal Test As Func(Of Object(), Boolean)) As Boolean
             EditMode = 0
+            Sync()
             For i As Integer = 0 To Rows.Count - 1
-                If Rows(i) IsNot Nothing AndAlso Test(Rows(i)) Then
+                If Rows(i) IsNot Nothing AndAlso Not Stale(i) AndAlso Test(Rows(i)) Then
                     Pos = i
                     Return True
                 End If

@@ -218,7 +218,7 @@ Namespace DevExpress.Stub.Internal
             mScroll.LargeChange = Math.Max(1, ClientSize.Height)
             mScroll.SmallChange = CardSize().Height + mView.CardInterval
             mScroll.Maximum = Math.Max(0, total - 1)
-            mScroll.Value = Math.Max(0, Math.Min(mScroll.Value, total - ClientSize.Height))
+            ScrollTo(mScroll.Value)
         End Sub
 
         Friend Sub Rebuild() Implements IViewControl.Rebuild

@@ -63,7 +63,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         ''' <summary>Rows: data and group rows shown (those under collapsed groups not counted).</summary>
         Public Overrides ReadOnly Property RowCount As Integer
             Get
-                Return Display.Count - If(Display.Contains(GridControl.AutoFilterRowHandle), 1, 0)
+                Return Display.Count - If(DisplayIndexOf.ContainsKey(GridControl.AutoFilterRowHandle), 1, 0)
             End Get
         End Property
 

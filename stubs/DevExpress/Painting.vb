@@ -54,10 +54,6 @@ Namespace DevExpress.Stub.Internal
             End Get
         End Property
 
-        Private Function ShowsFocus() As Boolean
-            Return ContainsFocus
-        End Function
-
         Protected Overrides Sub OnRowPrePaint(e As DataGridViewRowPrePaintEventArgs)
             MyBase.OnRowPrePaint(e)
             mRowStyle = Nothing
@@ -76,7 +72,7 @@ Namespace DevExpress.Stub.Internal
         Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
             MyBase.OnRowPostPaint(e)
             Dim gv = GView
-            If gv Is Nothing OrElse CurrentCell Is Nothing OrElse CurrentCell.RowIndex <> e.RowIndex OrElse Not ShowsFocus() Then Return
+            If gv Is Nothing OrElse CurrentCell Is Nothing OrElse CurrentCell.RowIndex <> e.RowIndex OrElse Not ContainsFocus Then Return
             If gv.FocusRectStyle <> DrawFocusRectStyle.RowFocus AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.RowFullFocus Then Return
             Dim x = If(RowHeadersVisible, RowHeadersWidth, 0)
             Dim r As New Rectangle(x, e.RowBounds.Y, Math.Min(e.RowBounds.Right, Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + x - HorizontalScrollingOffset) - x - 1, e.RowBounds.Height - 1)
@@ -123,7 +119,7 @@ Namespace DevExpress.Stub.Internal
                 End If
             End If
             If gv.FocusRectStyle = DrawFocusRectStyle.CellFocus AndAlso CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso
-               CurrentCell.ColumnIndex = e.ColumnIndex AndAlso ShowsFocus() Then
+               CurrentCell.ColumnIndex = e.ColumnIndex AndAlso ContainsFocus Then
                 DevExpress.Utils.Paint.XPaint.Current.DrawFocusRectangle(g, bounds, a.ForeColor, a.BackColor)
             End If
             e.Handled = True
@@ -177,7 +173,7 @@ Namespace DevExpress.Stub.Internal
             If Not gv.GetRowExpanded(h) Then e.Graphics.DrawLine(SystemPens.ControlText, box.X + box.Width \ 2, box.Y + 2, box.X + box.Width \ 2, box.Bottom - 2)
             Dim tr = Rectangle.FromLTRB(box.Right + 6, r.Top, r.Right, r.Bottom)
             DrawText(e.Graphics, gv.GroupRowText(h), a, tr, False)
-            If CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso ShowsFocus() AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.None Then
+            If CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso ContainsFocus AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.None Then
                 DevExpress.Utils.Paint.XPaint.Current.DrawFocusRectangle(e.Graphics, r, a.ForeColor, a.BackColor)
             End If
         End Sub

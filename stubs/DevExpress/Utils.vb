@@ -50,10 +50,16 @@ Namespace DevExpress.Utils
             mTextOptions = New TextOptions(Me)
         End Sub
 
-        Public Shared ReadOnly Property DefaultFont As Font
+        Private Shared mDefaultFont As Font
+
+        ''' <summary>The font of every appearance that has none of its own.</summary>
+        Public Shared Property DefaultFont As Font
             Get
-                Return Control.DefaultFont
+                Return If(mDefaultFont, Control.DefaultFont)
             End Get
+            Set(value As Font)
+                mDefaultFont = value
+            End Set
         End Property
 
         Public Property BackColor As Color
