@@ -6,7 +6,7 @@ export MONO_IOMAP=all
 dotnet build tests/App.Tests.vbproj -v q -nologo
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/App.Tests.dll -noshadow "$@" | tee /tmp/sqrot-tests.log
+HOME=$(mktemp -d) xvfb-run -a mono "$runner" tests/bin/Debug/net48/App.Tests.dll -noshadow "$@" | tee /tmp/sqrot-tests.log
 rc=${PIPESTATUS[0]}
 set -e
 total=$(grep -o 'Total: [0-9]*' /tmp/sqrot-tests.log | awk '{s+=$2} END {print s+0}')

@@ -21,7 +21,7 @@ Partial Friend Class frmDancerInfo
 
             With Data
                 If .HasPartnerFlag Then
-                    lblPartner.Text = .PartnerName & If(.CoupleName.Length > 0, "  (" & .CoupleName & ")", "")
+                    lblPartner.Text = .PartnerName & If(String.IsNullOrEmpty(.CoupleName), "", "  (" & .CoupleName & ")")
                     RowAdd("Partner", New Control() {lblPartner, cmdSwapWithPartner, cmdCoupleName})
                 End If
                 RowAdd("Status", Choices({"Ready", "Sitout", "Absent", "Must dance"}, {.StatusReady, .StatusSitout, .StatusAbsent, .StatusMustDance}, _

@@ -290,7 +290,7 @@ Partial Friend Class frmRotation
     End Sub
 
     Private Sub mnuScanCodeLF_Click(sender As Object, e As EventArgs) Handles mnuScanCodeCtrlJ.Click
-        ScannerTerminationCode(3)
+        ScannerTerminationCode(1)
     End Sub
 
     Private Sub popupScanner_Opening(sender As Object, e As CancelEventArgs) Handles popupScanner.Opening

@@ -168,7 +168,7 @@ Partial Friend Class frmRotation
 
     Private Sub Me_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
         MeResize()
-        PanelTipPositionXX()
+        PanelTipPosition()
     End Sub
 
     ''' <summary>

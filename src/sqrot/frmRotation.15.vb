@@ -30,7 +30,7 @@ Partial Friend Class frmRotation
                 .ColumnAdd(FIELDNAME_STAR_TIP_C, 60, -1, "", 2, "")
                 .ColumnAdd(FIELDNAME_PARTNER_ID, 0, -1, "", 129, "")
             End With
-            XtraGridRout1X.XtraGridInitGridView(GridControl1, GRID_SAVE, 70, 67)
+            XtraGridRout1X.XtraGridInitGridView(GridControl1, GRID_SAVE, 6, 3)
             GridDataTable = XtraGridRout1X.XtraGridCreateFromGridInfo(GridControl1, MeGridInfo, SQROTX.GifImageList, FIELDNAME_DANCERID)
             XtraGridRout1X.XtraGridColumnHeadersMultiLine(GridControl1)
             XtraGridRout1X.XtraGridRegistryReadSettings(GridControl1, GRID_SAVE, FIELDNAME_NAME, XtraGridRout1X.XtraGridSort.Ascending)

@@ -60,8 +60,12 @@ Partial Friend Class frmScannerEmulator
         ScanSend(BarCodeTextFromFunctionIndex(ComboBoxGetSelectedItemId(comboFunction)))
     End Sub
 
+    ''' <summary>
+    ''' The code is typed without its "/": while the scanner is on, a "/" typed into the box would
+    ''' start a scan of its own.
+    ''' </summary>
     Private Sub cmdScanCode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdScanCode.Click
-        ScanSend(txtCode.Text.Trim)
+        ScanSend(BARCODE_START_ONE & txtCode.Text.Trim.TrimStart("/"c))
     End Sub
 
     ''' <summary>

@@ -72,6 +72,7 @@ Namespace DevExpress.Stub.Internal
         Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
             MyBase.OnRowPostPaint(e)
             Dim gv = GView
+            Console.WriteLine("RPP " & e.RowIndex & " cur " & If(CurrentCell Is Nothing, -9, CurrentCell.RowIndex) & " f " & ContainsFocus & " gv " & (gv IsNot Nothing))
             If gv Is Nothing OrElse CurrentCell Is Nothing OrElse CurrentCell.RowIndex <> e.RowIndex OrElse Not ContainsFocus Then Return
             If gv.FocusRectStyle <> DrawFocusRectStyle.RowFocus AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.RowFullFocus Then Return
             Dim x = If(RowHeadersVisible, RowHeadersWidth, 0)

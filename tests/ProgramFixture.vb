@@ -1,0 +1,75 @@
+Imports System.Windows.Forms
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Begins behind the licence check: a temporary application data folder, the program's registry
+''' section, the folders SqrotInit makes, then the steps SqrotInit takes after the check.
+''' It never creates userinfo.mdb or a key. Modal boxes that a job raises are answered with their
+''' default (closed) and recorded in Dialogs, so a test can see them and never hangs.
+''' </summary>
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public Shared ReadOnly Dialogs As New List(Of String)
+    Private Shared Started As Boolean
+    Private Shared Watcher As Threading.Timer
+
+    Public Sub New()
+        If Started Then Return
+        Started = True
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "sqrot-tests-" & Guid.NewGuid.ToString("N")) & "\"
+        Directory.CreateDirectory(Folder)
+        RegistryX.RegistryInitialize("SQROT2", "Startup")
+        AppDataFolder = Folder
+        For I = 1 To MAX_NUMBER_OF_TIPS
+            TipDataRec(I).Initialize()
+        Next
+        DatabaseFolder = FolderAndFilename(AppDataFolder, PROGRAM_NAME) & "\"
+        FolderCreate(DatabaseFolder)
+        MdbFolder = FolderAndFilename(AppDataFolder, "MDB\")
+        FolderCreate(MdbFolder)
+        FaqDatabase = New clsFaqDatabase
+        FaqDatabase.DatabaseOpen(FolderAndFilename(MdbFolder, FAQ_DATABASE_FILENAME))
+        ExceptionLogFileInitialize(FolderAndFilename(AppDataFolder, "SqrotErrorLog.txt"))
+        BarCodeInitData()
+        CardPathname = FolderAndFilename(AppDataFolder, CARD_FILENAME)
+        DateFormatGrid = "MM/dd/yyyy"
+        TimeFormatGrid = "HH:mm"
+        GenTipMaxOptimizationNumberOfSeconds = 3
+        RotationDatabaseOpen("")
+        DancerFlags = New clsDancerFlags
+        Watcher = New Threading.Timer(AddressOf CloseModalBoxes, Nothing, 300, 300)
+    End Sub
+
+    ''' <summary>Closes each modal box a job opened, keeping its caption and text.</summary>
+    Private Shared Sub CloseModalBoxes(State As Object)
+        Try
+            For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If F.Modal AndAlso F.Visible Then
+                    Dim Text As String = F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text))
+                    SyncLock Dialogs
+                        Dialogs.Add(Text)
+                    End SyncLock
+                    F.BeginInvoke(New MethodInvoker(Sub() F.Close()))
+                End If
+            Next
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>The error log the program writes through ExceptionMessage.</summary>
+    Public Shared Function ErrorLog() As String
+        Dim P As String = FolderAndFilename(AppDataFolder, "SqrotErrorLog.txt")
+        Return If(File.Exists(P), File.ReadAllText(P), "")
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+End Class
+
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
