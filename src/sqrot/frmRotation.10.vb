@@ -43,6 +43,7 @@ Partial Class frmRotation
 		Try
 
 			TimerRemoteAccessUpload.Stop()
+			If Not RemoteAccessOnFlag Then Exit Try
 
 
 			Dim SBX As StringBuilder
@@ -171,6 +172,7 @@ Partial Class frmRotation
 		Try
 
 
+			If Not RemoteAccessOnFlag Then TimerRemoteAccessDownload.Stop() : Exit Try
 			Url = "https://www.ellavan.net/rotation/sqrot_get_status_changes.php?r=" & CurRotationRec.WebRotationId
 			Response = GetUrlContentsText(Url, ErrorFlag, 8, 10, "", "")
 
@@ -682,6 +684,7 @@ NextI:
 			End If
 
 
+			If FormQrCode Is Nothing OrElse FormQrCode.IsDisposed Then FormQrCode = New frmQrCode
 			Dim TempForm As frmQrCode = FormQrCode
 			TempForm.URL = Url
 			TempForm.pictQr.Image = ResultImage
