@@ -142,6 +142,7 @@ Namespace DevExpress.Stub.Internal
     Friend Class CardPanel : Inherits Control : Implements IViewControl
         Private ReadOnly mView As CardView
         Private WithEvents mScroll As New VScrollBar With {.Dock = DockStyle.Right}
+        Private mBoldFont As Font
 
         Friend Sub New(view As CardView)
             mView = view
@@ -163,7 +164,7 @@ Namespace DevExpress.Stub.Internal
 
         Private Function CaptionFont() As Font
             Dim a = mView.Appearance.CardCaption
-            Return If(a.Options.UseFont, a.Font, New Font(mView.ViewFont(), FontStyle.Bold))
+            Return If(a.Options.UseFont, a.Font, InnerGrid.Bold(mView.ViewFont(), mBoldFont))
         End Function
 
         Private Function CaptionHeight() As Integer

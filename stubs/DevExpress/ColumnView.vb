@@ -814,8 +814,8 @@ Namespace DevExpress.XtraGrid.Views.Base
             Dim r = RowOf(mFocused)
             Dim before = SelRows.Count + SelCells.Count + SelGroups.Count
             SelRows.Clear() : SelCells.Clear() : SelGroups.Clear()
-            If r Is Nothing AndAlso mFocused < 0 AndAlso IsValidRowHandle(mFocused) Then
-                SelGroups.Add(mFocused) : mSelVersion += 1
+            If mFocused < 0 AndAlso IsValidRowHandle(mFocused) Then
+                SelGroups.Add(mFocused)
             ElseIf r IsNot Nothing Then
                 If IsCellSelect Then
                     If mFocusedColumn IsNot Nothing Then SelCells.Add(Tuple.Create(r, mFocusedColumn))
@@ -823,7 +823,7 @@ Namespace DevExpress.XtraGrid.Views.Base
                     SelRows.Add(r)
                 End If
             End If
-            If before > 0 OrElse r IsNot Nothing Then mSelVersion += 1
+            If before > 0 OrElse SelRows.Count + SelCells.Count + SelGroups.Count > 0 Then mSelVersion += 1
         End Sub
 
         ''' <summary>Starts a change: the first call remembers focus, count and selection.</summary>

@@ -47,6 +47,7 @@ Namespace DevExpress.Stub.Internal
         Private mDragStart As Point
         ''' <summary>True when the last header press ended on the group panel (it then does not sort).</summary>
         Private mDropped As Boolean
+        Private mBoldFont As Font
 
         Private ReadOnly Property GView As GridView
             Get
@@ -72,11 +73,10 @@ Namespace DevExpress.Stub.Internal
         Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
             MyBase.OnRowPostPaint(e)
             Dim gv = GView
-            Console.WriteLine("RPP " & e.RowIndex & " cur " & If(CurrentCell Is Nothing, -9, CurrentCell.RowIndex) & " f " & ContainsFocus & " gv " & (gv IsNot Nothing))
             If gv Is Nothing OrElse CurrentCell Is Nothing OrElse CurrentCell.RowIndex <> e.RowIndex OrElse Not ContainsFocus Then Return
             If gv.FocusRectStyle <> DrawFocusRectStyle.RowFocus AndAlso gv.FocusRectStyle <> DrawFocusRectStyle.RowFullFocus Then Return
             Dim x = If(RowHeadersVisible, RowHeadersWidth, 0)
-            Dim r As New Rectangle(x, e.RowBounds.Y, Math.Min(e.RowBounds.Right, Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + x - HorizontalScrollingOffset) - x - 1, e.RowBounds.Height - 1)
+            Dim r As New Rectangle(x, e.RowBounds.Y, Math.Min(e.RowBounds.Right, Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width) + x - HorizontalScrollingOffset) - x - 1, e.RowBounds.Height - 1)
             DevExpress.Utils.Paint.XPaint.Current.DrawFocusRectangle(e.Graphics, r, DefaultCellStyle.SelectionForeColor, DefaultCellStyle.SelectionBackColor)
         End Sub
 
@@ -126,6 +126,12 @@ Namespace DevExpress.Stub.Internal
             e.Handled = True
         End Sub
 
+        ''' <summary>The bold form of a font, kept in cache until the font changes.</summary>
+        Friend Shared Function Bold(f As Font, ByRef cache As Font) As Font
+            If cache Is Nothing OrElse cache.Name <> f.Name OrElse cache.Size <> f.Size Then cache = New Font(f, FontStyle.Bold)
+            Return cache
+        End Function
+
         Friend Shared Sub Fill(g As Graphics, r As Rectangle, color As Color)
             Using b As New SolidBrush(color)
                 g.FillRectangle(b, r)
@@ -155,7 +161,7 @@ Namespace DevExpress.Stub.Internal
         ''' <summary>A group row across the grid: level indent, expand box, "Caption: value".</summary>
         Private Sub PaintGroupRow(gv As GridView, e As DataGridViewRowPrePaintEventArgs, h As Integer)
             Dim node = gv.GroupOf(h)
-            Dim a As New AppearanceObject With {.BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Font = New Font(DefaultCellStyle.Font, FontStyle.Bold)}
+            Dim a As New AppearanceObject With {.BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Font = Bold(DefaultCellStyle.Font, mBoldFont)}
             For Each s In {gv.Appearance.GroupRow, If(node.Level < gv.LevelStyles.Count, gv.LevelStyles(node.Level), Nothing)}
                 If s Is Nothing Then Continue For
                 If s.Options.UseBackColor Then a.BackColor = s.BackColor

@@ -43,7 +43,7 @@ Namespace DevExpress.XtraGrid
         ''' <summary>The view shown. Read while none is set, it makes a GridView the main view.</summary>
         Public Property MainView As BaseView
             Get
-                If mMainView Is Nothing Then MainView = New GridView(Me)
+                If mMainView Is Nothing Then Me.MainView = New GridView(Me)
                 Return mMainView
             End Get
             Set(value As BaseView)
@@ -333,7 +333,7 @@ Namespace DevExpress.XtraGrid.Columns
         Private mCaption As String = ""
         Private mWidth As Integer = 75
         Private mFixed As FixedStyle
-        Private mGroupIndex As Integer = -1
+        Private mPendingGroupIndex As Integer = -1
         Private mPendingVisibleIndex As Integer = -1
         Private mColumnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
 
@@ -445,11 +445,11 @@ Namespace DevExpress.XtraGrid.Columns
         ''' <summary>Place among the grouping columns, -1 when the rows are not grouped by this column.</summary>
         Public Property GroupIndex As Integer
             Get
-                If View Is Nothing Then Return mGroupIndex
+                If View Is Nothing Then Return mPendingGroupIndex
                 Return View.GroupList.IndexOf(Me)
             End Get
             Set(value As Integer)
-                If View Is Nothing Then mGroupIndex = value Else View.SetGroupIndex(Me, value)
+                If View Is Nothing Then mPendingGroupIndex = value Else View.SetGroupIndex(Me, value)
             End Set
         End Property
 
@@ -508,8 +508,8 @@ Namespace DevExpress.XtraGrid.Columns
         Friend Sub Attach(view As ColumnView)
             Me.View = view
             If mPendingVisibleIndex >= 0 Then view.SetVisibleIndex(Me, mPendingVisibleIndex)
-            If mGroupIndex >= 0 Then view.SetGroupIndex(Me, mGroupIndex)
-            mPendingVisibleIndex = -1
+            If mPendingGroupIndex >= 0 Then view.SetGroupIndex(Me, mPendingGroupIndex)
+            mPendingVisibleIndex = -1 : mPendingGroupIndex = -1
         End Sub
 
         Friend Sub Detach()
