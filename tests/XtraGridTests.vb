@@ -3,6 +3,7 @@ Imports DevExpress.XtraGrid
 ''' <summary>
 ''' Rules the grid forms rest on, through a GridControl on a DataTable built as the forms build it.
 ''' </summary>
+<Collection("Program")>
 Public Class XtraGridTests
 
     ''' <summary>
@@ -72,7 +73,6 @@ Public Class XtraGridTests
 
     <Fact>
     Public Sub GridSettingsComeBackFromTheRegistry()
-        If RegistryX.RegistryAppName() = "Unknown" Then RegistryX.RegistryInitialize("SqrotTests", "XtraGrid")
         Const KEY As String = "XtraGridTestsGrid"
         Try
             Dim Grid As GridControl = NewGrid("Carol", "Alice", "Bob")

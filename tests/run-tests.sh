@@ -3,6 +3,7 @@
 set -eo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
+dotnet build stubs/WebServer -v q -nologo
 dotnet build tests/App.Tests.vbproj -v q -nologo
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 set +e

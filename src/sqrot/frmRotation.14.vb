@@ -74,10 +74,11 @@ Partial Friend Class frmRotation
     End Sub
 
     ''' <summary>
-    ''' The first activation reads the rotation named by the registry (DynamicRotationId) and fills
-    ''' both grids; later activations change nothing.
+    ''' The first activation, or the first showing where the window manager activates nothing, reads
+    ''' the rotation named by the registry (DynamicRotationId) and fills both grids; later ones
+    ''' change nothing.
     ''' </summary>
-    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
         If Not ThisFormFtt Then Exit Sub
         ThisFormFtt = False
         LoadIpFlag = True
@@ -308,6 +309,7 @@ Partial Friend Class frmRotation
                 StatusStripRout.StatusStripItemCreate(StatusStrip1, ItemName, 0)
             Next
             CType(StatusStrip1.Items(SB_BLANK), ToolStripStatusLabel).Spring = True
+            If MasterImageList Is Nothing Then Exit Try
             StatusStripRout.StatusStripItemAddIcon(StatusStrip1, SB_SCANNER, MasterImageList, MIL.SCANNER)
             StatusStripRout.StatusStripItemAddIcon(StatusStrip1, SB_REMOTE_ACCESS, MasterImageList, MIL.REMOTE_ACCESS)
         Catch ex As Exception

@@ -301,6 +301,8 @@ Namespace DevExpress.Stub.Internal
             Finally
                 mInput -= 1
             End Try
+            ' Mono's check box keeps a click or Space as an open edit (no dirty state) until the next mouse down: saved now.
+            If mInput = 0 AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso CType(CurrentCell, DataGridViewCheckBoxCell).EditingCellValueChanged Then EndEdit()
             If mInput = 0 AndAlso mPending Then ReportState()
             Return r
         End Function
