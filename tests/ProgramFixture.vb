@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Threading
+Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -15,10 +16,12 @@ Public Class ProgramFixture
     Public Shared ReadOnly Dialogs As New List(Of String)
     Private Shared Started As Boolean
     Private Shared Watcher As Threading.Timer
+    Private Shared SeenLastTick As New List(Of Form)
 
     Public Sub New()
         If Started Then Return
         Started = True
+        Watcher = New Threading.Timer(AddressOf CloseModalBoxes, Nothing, 300, 300)
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "sqrot-tests-" & Guid.NewGuid.ToString("N")) & "\"
         Directory.CreateDirectory(Folder)
         RegistryX.RegistryInitialize("SQROT2", "Startup")
@@ -38,16 +41,27 @@ Public Class ProgramFixture
         DateFormatGrid = "MM/dd/yyyy"
         TimeFormatGrid = "HH:mm"
         GenTipMaxOptimizationNumberOfSeconds = 3
+        ' The main window is loaded (not shown, so SqrotInit never runs) before the database opens, as at start.
+        GetType(Form).GetMethod("OnLoad", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(MainWindow(), {EventArgs.Empty})
         RotationDatabaseOpen("")
         DancerFlags = New clsDancerFlags
-        Watcher = New Threading.Timer(AddressOf CloseModalBoxes, Nothing, 300, 300)
     End Sub
+
+    ''' <summary>The program's own main window (the default frmMain that RotationDatabaseOpen updates).</summary>
+    Friend Shared Function MainWindow() As frmMain
+        Dim Forms As Object = GetType(frmMain).Assembly.GetType("My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return CType(Forms.GetType().GetProperty("frmMain").GetValue(Forms), frmMain)
+    End Function
 
     ''' <summary>Closes each modal box a job opened, keeping its caption and text.</summary>
     Private Shared Sub CloseModalBoxes(State As Object)
         Try
+            Dim Current As New List(Of Form)
             For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If F.Modal AndAlso F.Visible Then
+                    Current.Add(F)
+                    ' A box is left up for one tick first, so a test's own answer comes before this one.
+                    If Not SeenLastTick.Contains(F) Then Continue For
                     Dim Text As String = F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text))
                     SyncLock Dialogs
                         Dialogs.Add(Text)
@@ -55,6 +69,7 @@ Public Class ProgramFixture
                     F.BeginInvoke(New MethodInvoker(Sub() F.Close()))
                 End If
             Next
+            SeenLastTick = Current
         Catch
         End Try
     End Sub

@@ -1,0 +1,145 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' The prompts and message boxes through their module routines, answered as a user would; a
+''' dialog left alone is closed by the fixture's watcher, as a user's Cancel.
+''' </summary>
+<Collection("Program")>
+Public Class PromptTests
+
+    Public Sub New(Fixture As ProgramFixture)
+    End Sub
+
+    ''' <summary>
+    ''' Calls Routine while a timer on the test thread (run by the dialog's own loop) does Act on
+    ''' the first visible T. Should the fixture's watcher (every 300 ms) close the dialog before
+    ''' the timer sees it, Routine is called again, at most three times.
+    ''' </summary>
+    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T), ByVal Routine As Action)
+        For Attempt As Integer = 1 To 3
+            Dim Acted As Boolean = False
+            Using Tmr As New Timer With {.Interval = 10}
+                AddHandler Tmr.Tick, Sub()
+                                         Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(X) X.Visible)
+                                         If F Is Nothing OrElse Acted Then Exit Sub
+                                         Acted = True
+                                         Act(F)
+                                     End Sub
+                Tmr.Start()
+                Routine()
+            End Using
+            If Acted Then Exit Sub
+        Next
+    End Sub
+
+    Private Shared Function Btn(ByVal F As Form, ByVal Text As String) As Button
+        Return F.Controls.OfType(Of Button).First(Function(B) B.Text = Text)
+    End Function
+
+    <Fact>
+    Public Sub AskInt32TakesAValueInRangeAndRefusesOneOutside()
+        Dim Value As Integer = 4
+        Dim OkFlag As Boolean
+        Dim Ask As Action = Sub() AskInt32("Square", "Number of squares:", Value, OkFlag, 1, 10, 0)
+        Answer(Of frmAskIntNew)(Sub(F)
+                                    F.Text1.Text = "7"
+                                    F.cmdOK.PerformClick()
+                                End Sub, Ask)
+        Assert.True(OkFlag)
+        Assert.Equal(7, Value)
+
+        ' 99 is refused with a message and the dialog stays until it is cancelled.
+        Dim DialogsBefore As Integer = ProgramFixture.Dialogs.Count
+        Answer(Of frmAskIntNew)(Sub(F)
+                                    F.Text1.Text = "99"
+                                    F.cmdOK.PerformClick()
+                                End Sub, Ask)
+        Assert.False(OkFlag)
+        Assert.Equal(7, Value)
+        ' The refusal is a MsgBox captioned as the prompt (Mono draws its text, so only the button is seen).
+        Assert.Contains("Square: OK", ProgramFixture.Dialogs.Skip(DialogsBefore))
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorPasswordIsComparedWithoutRegardToCase()
+        Using Main As New frmMain
+            If AdministratorModeFlag Then Main.mnuAdministratorMode.PerformClick()
+            Answer(Of frmEditText)(Sub(F)
+                                       F.Text1.Text = "vdcTFX"
+                                       F.cmdOK.PerformClick()
+                                   End Sub, AddressOf Main.mnuAdministratorMode.PerformClick)
+            Assert.False(AdministratorModeFlag)
+            Assert.Contains(ProgramFixture.Dialogs, Function(D) D.Contains("Incorrect Password"))
+
+            Answer(Of frmEditText)(Sub(F)
+                                       F.Text1.Text = "vdcTfa"
+                                       F.cmdOK.PerformClick()
+                                   End Sub, AddressOf Main.mnuAdministratorMode.PerformClick)
+            Assert.True(AdministratorModeFlag)
+            Main.mnuAdministratorMode.PerformClick()
+            Assert.False(AdministratorModeFlag)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ButtonBoxReturnsPressedButtonNumber()
+        Dim Selected As Integer = 1
+        Dim Ask As Action = Sub() ButtonBox(Nothing, "Import", "Duplicate found", 3, {Nothing, "Replace this record", "Skip this record", "Abort"}, Selected, MMB2.NONE, 0)
+        Answer(Of frmButtonBox)(Sub(F) Btn(F, "Skip this record").PerformClick(), Ask)
+        Assert.Equal(2, Selected)
+        Ask()
+        Assert.Equal(-1, Selected)
+    End Sub
+
+    <Fact>
+    Public Sub MyMsgBox2ReturnsAnswerAndCheckBox()
+        Dim Checked As Boolean = False
+        Dim Result As MsgBoxResult
+        Answer(Of frmMyMsgBox2)(Sub(F)
+                                    F.chkBox.Checked = True
+                                    Btn(F, "&No").PerformClick()
+                                End Sub, Sub() Result = MyMsgBox2Checkbox("Go on?", MsgBoxStyle.YesNo, "", "Don't ask again", Checked))
+        Assert.Equal(MsgBoxResult.No, Result)
+        Assert.True(Checked)
+        Answer(Of frmMyMsgBox2)(Sub(F) Btn(F, "&Yes").PerformClick(), Sub() Result = MyMsgBox2("Go on?", MsgBoxStyle.YesNo))
+        Assert.Equal(MsgBoxResult.Yes, Result)
+    End Sub
+
+    <Fact>
+    Public Sub BigEditReturnsEditedText()
+        Dim Text As String = "before"
+        Dim Modified As Boolean
+        Dim Edit As Action = Sub() BigEditString("Notes", Text, -1, BigEditX.EnumBigEditIconIndex.ADD_NOTE, Modified, 16)
+        Answer(Of frmBigEdit)(Sub(F)
+                                  F.txtEdit.Text = "after"
+                                  F.cmdOK.PerformClick()
+                              End Sub, Edit)
+        Assert.True(Modified)
+        Assert.Equal("after", Text)
+        Edit()
+        Assert.False(Modified)
+        Assert.Equal("after", Text)
+    End Sub
+
+    ''' <summary>
+    ''' A loop as the program's (frmCards) runs under clsInProgress; the user clicks Cancel on the
+    ''' third pass and answers Yes to "Cancel processing?".
+    ''' </summary>
+    <Fact>
+    Public Sub InProgressCancelStopsTheLoop()
+        Dim Ip As New clsInProgress
+        Ip.FormCaption = "Cards"
+        Ip.CancelButtonVisible = True
+        Ip.BeginForm()
+        Dim Window As Form = Application.OpenForms.Cast(Of Form).First(Function(F) F.Text = "Cards")
+        Dim Passes As Integer = 0
+        Do While Not Ip.IsCancelled AndAlso Passes < 100
+            Ip.TryDoEvents()
+            Passes += 1
+            If Passes = 3 Then Answer(Of frmMyMsgBox2)(Sub(F) Btn(F, "&Yes").PerformClick(), AddressOf Window.Controls.OfType(Of InProgressControl).First.cmdCancel.PerformClick)
+        Loop
+        Ip.EndForm()
+        Assert.Equal(3, Passes)
+        Assert.True(Window.IsDisposed)
+    End Sub
+End Class
