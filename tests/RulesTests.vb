@@ -25,4 +25,19 @@ Public Class RulesTests
         Assert.Equal(1, RangeLimitX.RangeLimitInt32(-3, 1, 5))
         Assert.Equal(3, RangeLimitX.RangeLimitInt32(3, 1, 5))
     End Sub
+
+    ''' <summary>The couple name import and joining give two dancers: numbered placeholders become "Couple n".</summary>
+    <Theory>
+    <InlineData("Boy", "3", "Girl", "3", "Couple 3")>
+    <InlineData("boy", "3", "Girl", "4", "boy 3 + Girl 4")>
+    <InlineData("Ann", "Lee", "Girl", "Lee", "Ann + Girl Lee")>
+    Public Sub DefaultCoupleNameJoinsFirstNamesOrNumbersTheCouple(F1 As String, L1 As String, F2 As String, L2 As String, Expected As String)
+        Dim Saved As String = CoupleDelimiter
+        CoupleDelimiter = " + "
+        Try
+            Assert.Equal(Expected, DefaultCoupleName(F1, L1, F2, L2))
+        Finally
+            CoupleDelimiter = Saved
+        End Try
+    End Sub
 End Class

@@ -59,6 +59,8 @@ Module FileListX
                 ' Returns an array holding only the empty element 0.
                 GoTo AbortExit
             End If
+            ' Where "\" is no separator (Mono on Linux) Directory would add its own after it.
+            FolderPathname = FolderPathname.Replace("\"c, Path.DirectorySeparatorChar)
 
             Dim LoopFilesCnt As Integer
             Dim TmpFolderStack() As String
