@@ -50,9 +50,9 @@ Module LaunchFileViewerX
 					MyMsgBox2NoReturn(sReport.ToString, MsgBoxStyle.Information, MsgTitle, MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
 					Exit Sub
 			End Select
-			' Stays -1 when there is no Delete button, so the delete case can never match a
-			' returned index.
-			Dim ButtonDeleteIndex As Integer = -1
+			' Stays 0 when there is no Delete button, so the delete case can never match a
+			' returned index (buttons count from 1; a box closed without a button gives -1).
+			Dim ButtonDeleteIndex As Integer = 0
 			' Slot 0 is unused; buttons are numbered from 1.
 			Dim ButtonList(4) As String
 			ButtonList(1) = "Open with " & ViewerDescription

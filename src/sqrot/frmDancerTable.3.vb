@@ -457,7 +457,7 @@ Partial Friend Class frmDancerTable
                 Else
                     ARow(FIELDNAME_COUNTRY) = DBNull.Value
                 End If
-                ARow(FIELDNAME_TLM) = RsGet_TextOrEmpty(MainRecordSet, "TLM")
+                ARow(FIELDNAME_TLM) = If(RsGet_TextOrEmpty(MainRecordSet, "TLM").Length > 0, CObj(RsGet_TextOrEmpty(MainRecordSet, "TLM")), DBNull.Value)
             End If
             '+v4.54
             GlobalId = RsGet_Int32OrNegOne(MainRecordSet, FIELDNAME_GLOBAL_ID)
