@@ -52,7 +52,7 @@ Public Class OutsideTests
         Dim Label As frmBarcodeIndividual = OpenForm(Of frmBarcodeIndividual)()
         Try
             Assert.Equal("Barcode - Ada Barcode", Label.Text)
-            Dim Reader As New ZXing.BarcodeReader With {.Options = New ZXing.Common.DecodingOptions With {.TryHarder = True}}
+            Dim Reader As New ZXing.BarcodeReader With {.Options = New ZXing.Common.DecodingOptions With {.TryHarder = True, .UseCode39ExtendedMode = False}}
             Dim Result As ZXing.Result = Reader.Decode(CType(Label.picBarcode.Image, Bitmap))
             Assert.NotNull(Result)
             Assert.Equal(If(BarcodeType = BarcodeImageRout.BC_39, ZXing.BarcodeFormat.CODE_39, ZXing.BarcodeFormat.CODE_128), Result.BarcodeFormat)
@@ -67,10 +67,7 @@ Public Class OutsideTests
     Public Sub ShortcutOnTheDesktopStartsTheProgram()
         Dim Desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         Directory.CreateDirectory(Desktop)
-        Using Main As New frmMain
-            Main.PictureSqrot32.Image = New Bitmap(32, 32)
-            CreateShortcutWithIcon(Main.PictureSqrot32, 1)
-        End Using
+        CreateShortcutWithIcon(ProgramFixture.MainWindow().PictureSqrot32, 1)
         Dim Link As String = Directory.GetFiles(Desktop, "*.lnk").Single()
         Dim Entry As String() = File.ReadAllLines(Link)
         Assert.Contains("Exec=env MONO_IOMAP=all mono """ & GetType(frmMain).Assembly.Location & """", Entry)
@@ -82,24 +79,23 @@ Public Class OutsideTests
     <Fact>
     Public Sub HelpTopicOfTheMainWindowOpensInTheViewer()
         Dim HelpFile As String = FolderAndFilename(MdbFolder, "sqrot_help.mdb")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/WebServer/www/sqrot_help.mdb"), HelpFile, True)
+        File.Copy(Path.Combine(WebStandInFixture.Www, "sqrot_help.mdb"), HelpFile, True) ' as the start downloads it
         HelpDatabase = New clsHelpDatabase
         HelpDatabase.DatabaseOpen(2, HelpFile, 1)
         HelpDatabase.FormCaption = "SQROT Help"
-        Using Main As New frmMain
-            Main.mnuHelpHowToUseScanner.PerformClick()
-            Dim Viewer As frmHelpDatabaseView = OpenForm(Of frmHelpDatabaseView)()
-            Assert.Equal(300, Viewer.CurrentUniqueId)
-            Assert.Equal("SQROT Help - " & HelpTitle(HelpFile, 300), Viewer.Text)
-            Assert.Contains(HelpTitle(HelpFile, 300), Viewer.WebBrowser1.Text)
-            ' An open viewer moves to the topic asked; after closing, Help - Database opens the last one.
-            HelpDatabase.ShowUniqueId(14, 0)
-            Assert.Same(Viewer, OpenForm(Of frmHelpDatabaseView)())
-            Assert.Contains(HelpTitle(HelpFile, 14), Viewer.WebBrowser1.Text)
-            Viewer.Close()
-            Main.mnuHelpDatabase.PerformClick()
-            Assert.Equal(14, OpenForm(Of frmHelpDatabaseView)().CurrentUniqueId)
-        End Using
+        Dim Main As frmMain = ProgramFixture.MainWindow()
+        Main.mnuHelpHowToUseScanner.PerformClick()
+        Dim Viewer As frmHelpDatabaseView = OpenForm(Of frmHelpDatabaseView)()
+        Assert.Equal(300, Viewer.CurrentUniqueId)
+        Assert.Equal("SQROT Help - " & HelpTitle(HelpFile, 300), Viewer.Text)
+        Assert.Contains(HelpTitle(HelpFile, 300), Viewer.WebBrowser1.Text)
+        ' An open viewer moves to the topic asked; after closing, Help - Database opens the last one.
+        HelpDatabase.ShowUniqueId(14, 0)
+        Assert.Same(Viewer, OpenForm(Of frmHelpDatabaseView)())
+        Assert.Contains(HelpTitle(HelpFile, 14), Viewer.WebBrowser1.Text)
+        Viewer.Close()
+        Main.mnuHelpDatabase.PerformClick()
+        Assert.Equal(14, OpenForm(Of frmHelpDatabaseView)().CurrentUniqueId)
         HelpDatabase.DatabaseClose()
         Assert.Empty(Application.OpenForms.OfType(Of frmHelpDatabaseView))
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
@@ -109,9 +105,7 @@ Public Class OutsideTests
     Public Sub FaqOpenedAtStartListsEveryQuestion()
         Dim FaqFile As String = FolderAndFilename(MdbFolder, FAQ_DATABASE_FILENAME)
         Assert.True(File.Exists(FaqFile))
-        Using Main As New frmMain
-            Main.mnuFaqDatabase.PerformClick()
-        End Using
+        ProgramFixture.MainWindow().mnuFaqDatabase.PerformClick()
         Dim Page As frmMyWebBrowser = OpenForm(Of frmMyWebBrowser)()
         Try
             Dim Db As dao.Database = New dao.DBEngine().OpenDatabase(FaqFile, False, False)
