@@ -19,9 +19,19 @@ Friend Class clsInProgress
     Private EndingFlag As Boolean = False
 
     Public Sub New()
-        IpWindow = New Form
         IpControl = New InProgressControl
+        WindowCreate()
+    End Sub
+
+    ''' <summary>
+    ''' The window around IpControl. EndForm closes it and keeps the control, as callers set the
+    ''' properties again and call BeginForm, which then makes a new window.
+    ''' </summary>
+    Private Sub WindowCreate()
+        IpWindow = New Form
+        EndingFlag = False
         With IpWindow
+            .Text = IpControl.Text
             .FormBorderStyle = FormBorderStyle.FixedDialog
             .MaximizeBox = False
             .MinimizeBox = False
@@ -162,6 +172,7 @@ Friend Class clsInProgress
 
     Public Sub BeginForm()
         Try
+            If IpWindow.IsDisposed Then WindowCreate()
             IpControl.BeginControl()
             If CallingForm Is Nothing Then
                 IpWindow.StartPosition = FormStartPosition.CenterScreen
@@ -206,6 +217,7 @@ Friend Class clsInProgress
             If LocalParentHourglassCursor AndAlso CallingForm IsNot Nothing AndAlso Not CallingForm.IsDisposed Then CallingForm.UseWaitCursor = False
             If Not IpWindow.IsDisposed Then
                 EndingFlag = True
+                IpWindow.Controls.Remove(IpControl)
                 IpWindow.Close()
                 IpWindow.Dispose()
             End If
@@ -215,7 +227,7 @@ Friend Class clsInProgress
     End Sub
 
     Private Sub IpControl_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles IpControl.Resize
-        IpWindow.ClientSize = IpControl.Size
+        If Not IpWindow.IsDisposed Then IpWindow.ClientSize = IpControl.Size
     End Sub
 
     ''' <summary>

@@ -46,6 +46,8 @@ Partial Friend Class frmMyMsgBox2
             picIcon.Visible = picIcon.Image IsNot Nothing
             Dim LeftText As Integer = If(picIcon.Visible, picIcon.Right + 12, 12)
 
+            ' A message written as RTF (the rotation window's partner prompt) shows as its text.
+            If MsgStr.StartsWith("{\rtf") Then MsgStr = New RichTextBox With {.Rtf = MsgStr}.Text
             lblMessage.Text = MsgStr
             lblMessage.Location = New Point(LeftText, 12)
             lblMessage.Size = TextRenderer.MeasureText(MsgStr, lblMessage.Font, New Size(MAX_MESSAGE_WIDTH, 0), TextFormatFlags.WordBreak)

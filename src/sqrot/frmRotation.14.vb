@@ -11,6 +11,7 @@ Partial Friend Class frmRotation
         LoadIpFlag = True
         Try
             SQROTX.FormRotation = Me
+            FunctionBarCodeDataRout.BarcodeCallingForm = Me
             RotationLoadedFlag = True
             SetPictureRout.FormSetIcon(Me, MIL.DYNAMIC)
 
