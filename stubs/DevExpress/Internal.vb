@@ -264,19 +264,17 @@ Namespace DevExpress.Stub.Internal
 
         ' Mono's grid moves its current cell to the first cell on these; the view's state is shown again.
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
-            Syncing = True
-            Try
-                MyBase.OnHandleCreated(e)
-            Finally
-                Syncing = False
-            End Try
-            mView.PushToGrid()
+            Resync(Sub() MyBase.OnHandleCreated(e))
         End Sub
 
         Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+            Resync(Sub() MyBase.OnBindingContextChanged(e))
+        End Sub
+
+        Private Sub Resync(baseHandler As Action)
             Syncing = True
             Try
-                MyBase.OnBindingContextChanged(e)
+                baseHandler()
             Finally
                 Syncing = False
             End Try
@@ -376,36 +374,27 @@ Namespace DevExpress.Stub.Internal
             End Try
         End Sub
 
-        ''' <summary>A mouse event in GridControl coordinates.</summary>
-        Private Function ToGrid(e As MouseEventArgs) As MouseEventArgs
-            Return New MouseEventArgs(e.Button, e.Clicks, e.X + Left, e.Y + Top, e.Delta)
-        End Function
-
         ''' <summary>A right click leaves focus and selection as they are (for the context menu).</summary>
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             StartHeaderDrag(e)
             If e.Button <> MouseButtons.Right Then MyBase.OnMouseDown(e)
-            mView.RaiseMouseDown(ToGrid(e))
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseDown(ToGrid(e))
+            mView.RaiseMouseDown(Me, e)
         End Sub
 
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             DropHeader(e)
             MyBase.OnMouseUp(e)
-            mView.RaiseMouseUp(ToGrid(e))
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseUp(ToGrid(e))
+            mView.RaiseMouseUp(Me, e)
         End Sub
 
         Protected Overrides Sub OnClick(e As EventArgs)
             MyBase.OnClick(e)
             mView.RaiseClick(e)
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardClick(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(e As EventArgs)
             MyBase.OnDoubleClick(e)
             mView.RaiseDoubleClick(e)
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardDoubleClick(e)
         End Sub
     End Class
 
