@@ -332,16 +332,23 @@ DoneNow:
     End Function
 
     ''' <summary>
-    ''' DefaultValue for no row, an empty cell or an error. Val reads the leading number of text.
+    ''' The cell's value made a T by Converter; DefaultValue for no row, an empty cell or an error.
     ''' </summary>
-    Private Function CellInteger(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String, ByVal DefaultValue As Integer) As Integer
+    Private Function CellConverted(Of T)(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String, ByVal Converter As Func(Of Object, T), ByVal DefaultValue As T) As T
         Try
             Dim Value As Object = CellValue(GridControl, RowHandle, FieldName)
-            If Not IsNothing(Value) Then Return Convert.ToInt32(Val(Value))
+            If Not IsNothing(Value) Then Return Converter(Value)
         Catch ex As Exception
             ExceptionMessage(ex, "FieldName = " & FieldName)
         End Try
         Return DefaultValue
+    End Function
+
+    ''' <summary>
+    ''' Val reads the leading number of text.
+    ''' </summary>
+    Private Function CellInteger(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String, ByVal DefaultValue As Integer) As Integer
+        Return CellConverted(GridControl, RowHandle, FieldName, Function(V) Convert.ToInt32(Val(V)), DefaultValue)
     End Function
 
     Private Function CellString(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String) As String
@@ -351,13 +358,7 @@ DoneNow:
     End Function
 
     Private Function CellBoolean(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String) As Boolean
-        Try
-            Dim Value As Object = CellValue(GridControl, RowHandle, FieldName)
-            If Not IsNothing(Value) Then Return Convert.ToBoolean(Value)
-        Catch ex As Exception
-            ExceptionMessage(ex, "FieldName = " & FieldName)
-        End Try
-        Return False
+        Return CellConverted(GridControl, RowHandle, FieldName, Function(V) Convert.ToBoolean(V), False)
     End Function
 
     Public Function XtraGridGetCellValueIntegerByRowHandle(ByVal GridControl As GridControl, ByVal RowHandle As Integer, ByVal FieldName As String) As Integer
@@ -396,13 +397,7 @@ DoneNow:
     ''' Date.MinValue when nothing is selected or the cell is empty.
     ''' </summary>
     Public Function XtraGridGetCellValueDateFromFirstSelectedRow(ByVal GridControl As GridControl, ByVal FieldName As String) As Date
-        Try
-            Dim Value As Object = CellValue(GridControl, NthSelectedHandle(GridControl, 0), FieldName)
-            If Not IsNothing(Value) Then Return Convert.ToDateTime(Value)
-        Catch ex As Exception
-            ExceptionMessage(ex, "FieldName = " & FieldName)
-        End Try
-        Return Date.MinValue
+        Return CellConverted(GridControl, NthSelectedHandle(GridControl, 0), FieldName, Function(V) Convert.ToDateTime(V), Date.MinValue)
     End Function
 
     ''' <summary>
@@ -1259,14 +1254,39 @@ DoneNow:
 #Region "Fonts"
 
     ''' <summary>
+    ''' The font size of the part of a grid view's appearance that Part picks (card views have none
+    ''' of these parts).
+    ''' </summary>
+    Private Function GridViewFontSizeGet(ByVal GridControl As GridControl, ByVal Part As Func(Of GridView, DevExpress.Utils.AppearanceObject)) As Single
+        Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
+        If IsNothing(LocalGridView) Then Return DevExpress.Utils.AppearanceObject.DefaultFont.Size
+        Return Part(LocalGridView).Font.Size
+    End Function
+
+    Private Sub GridViewFontSizePut(ByVal GridControl As GridControl, ByVal Part As Func(Of GridView, DevExpress.Utils.AppearanceObject), ByVal FontSize As Single)
+        Try
+            Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
+            If Not IsNothing(LocalGridView) Then FontSizePut(Part(LocalGridView), FontSize)
+        Catch ex As Exception
+            ExceptionMessage(ex, "FontSize = " & FontSize)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The appearance's font in another size, its family and style kept.
+    ''' </summary>
+    Private Sub FontSizePut(ByVal Appearance As DevExpress.Utils.AppearanceObject, ByVal FontSize As Single)
+        Appearance.Font = New System.Drawing.Font(Appearance.Font.FontFamily, FontSize, Appearance.Font.Style)
+    End Sub
+
+    ''' <summary>
     ''' The size of the data rows' font (card views: of the field values).
     ''' </summary>
     Public Function XtraGridFontSizeGet(ByVal GridControl As GridControl) As Single
         Try
             Dim LocalCardView As CardView = XtraGridViewGetCardView(GridControl)
             If Not IsNothing(LocalCardView) Then Return LocalCardView.Appearance.FieldValue.Font.Size
-            Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-            If Not IsNothing(LocalGridView) Then Return LocalGridView.Appearance.Row.Font.Size
+            Return GridViewFontSizeGet(GridControl, Function(V) V.Appearance.Row)
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
@@ -1277,56 +1297,30 @@ DoneNow:
         Try
             Dim LocalCardView As CardView = XtraGridViewGetCardView(GridControl)
             If Not IsNothing(LocalCardView) Then
-                With LocalCardView.Appearance
-                    .FieldValue.Font = New System.Drawing.Font(.FieldValue.Font.FontFamily, FontSize, .FieldValue.Font.Style)
-                    .FieldCaption.Font = New System.Drawing.Font(.FieldCaption.Font.FontFamily, FontSize, .FieldCaption.Font.Style)
-                End With
+                FontSizePut(LocalCardView.Appearance.FieldValue, FontSize)
+                FontSizePut(LocalCardView.Appearance.FieldCaption, FontSize)
             End If
             Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-            If Not IsNothing(LocalGridView) Then
-                With LocalGridView.Appearance.Row
-                    .Font = New System.Drawing.Font(.Font.FontFamily, FontSize, .Font.Style)
-                End With
-            End If
+            If Not IsNothing(LocalGridView) Then FontSizePut(LocalGridView.Appearance.Row, FontSize)
         Catch ex As Exception
             ExceptionMessage(ex, "FontSize = " & FontSize)
         End Try
     End Sub
 
     Public Function XtraGridHeaderFontSizeGet(ByVal GridControl As GridControl) As Single
-        Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-        If IsNothing(LocalGridView) Then Return DevExpress.Utils.AppearanceObject.DefaultFont.Size
-        Return LocalGridView.Appearance.HeaderPanel.Font.Size
+        Return GridViewFontSizeGet(GridControl, Function(V) V.Appearance.HeaderPanel)
     End Function
 
     Public Sub XtraGridHeaderFontSizePut(ByVal GridControl As GridControl, ByVal FontSize As Single)
-        Try
-            Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-            If IsNothing(LocalGridView) Then Exit Sub
-            With LocalGridView.Appearance.HeaderPanel
-                .Font = New System.Drawing.Font(.Font.FontFamily, FontSize, .Font.Style)
-            End With
-        Catch ex As Exception
-            ExceptionMessage(ex, "FontSize = " & FontSize)
-        End Try
+        GridViewFontSizePut(GridControl, Function(V) V.Appearance.HeaderPanel, FontSize)
     End Sub
 
     Public Function XtraGridGroupRowFontSizeGet(ByVal GridControl As GridControl) As Single
-        Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-        If IsNothing(LocalGridView) Then Return DevExpress.Utils.AppearanceObject.DefaultFont.Size
-        Return LocalGridView.Appearance.GroupRow.Font.Size
+        Return GridViewFontSizeGet(GridControl, Function(V) V.Appearance.GroupRow)
     End Function
 
     Public Sub XtraGridGroupRowFontSizePut(ByVal GridControl As GridControl, ByVal FontSize As Single)
-        Try
-            Dim LocalGridView As GridView = XtraGridViewGetGridView(GridControl)
-            If IsNothing(LocalGridView) Then Exit Sub
-            With LocalGridView.Appearance.GroupRow
-                .Font = New System.Drawing.Font(.Font.FontFamily, FontSize, .Font.Style)
-            End With
-        Catch ex As Exception
-            ExceptionMessage(ex, "FontSize = " & FontSize)
-        End Try
+        GridViewFontSizePut(GridControl, Function(V) V.Appearance.GroupRow, FontSize)
     End Sub
 
     ''' <summary>

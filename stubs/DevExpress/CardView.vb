@@ -48,6 +48,7 @@ Namespace DevExpress.XtraGrid.Views.Card
         Public Event CustomDrawCardFieldValue As RowCellCustomDrawEventHandler
 
         Public Sub New()
+            MyBase.New(New CardOptionsView, New CardOptionsBehavior)
             mAppearance = New CardViewAppearances(AddressOf LayoutChanged)
         End Sub
 
@@ -55,14 +56,6 @@ Namespace DevExpress.XtraGrid.Views.Card
             Me.New()
             GridControl = grid
         End Sub
-
-        Friend Overrides Function CreateOptionsView() As ColumnViewOptionsView
-            Return New CardOptionsView
-        End Function
-
-        Friend Overrides Function CreateOptionsBehavior() As ColumnViewOptionsBehavior
-            Return New CardOptionsBehavior
-        End Function
 
         Friend Overrides Function NewViewControl() As Control
             Return New DevExpress.Stub.Internal.CardPanel(Me)
@@ -327,10 +320,6 @@ Namespace DevExpress.Stub.Internal
             mView.PushToGrid()
         End Sub
 
-        Private Function ToGrid(e As MouseEventArgs) As MouseEventArgs
-            Return New MouseEventArgs(e.Button, e.Clicks, e.X + Left, e.Y + Top, e.Delta)
-        End Function
-
         ''' <summary>A left press focuses the card and field under the mouse (a right press leaves them, for the context menu).</summary>
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
@@ -338,26 +327,22 @@ Namespace DevExpress.Stub.Internal
             Dim column As GridColumn = Nothing
             Dim h = HitAt(e.Location, column)
             If e.Button = MouseButtons.Left AndAlso mView.IsDataRow(h) Then FocusCard(h, column)
-            mView.RaiseMouseDown(ToGrid(e))
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseDown(ToGrid(e))
+            mView.RaiseMouseDown(Me, e)
         End Sub
 
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             MyBase.OnMouseUp(e)
-            mView.RaiseMouseUp(ToGrid(e))
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardMouseUp(ToGrid(e))
+            mView.RaiseMouseUp(Me, e)
         End Sub
 
         Protected Overrides Sub OnClick(e As EventArgs)
             MyBase.OnClick(e)
             mView.RaiseClick(e)
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardClick(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(e As EventArgs)
             MyBase.OnDoubleClick(e)
             mView.RaiseDoubleClick(e)
-            If mView.GridControl IsNot Nothing Then mView.GridControl.ForwardDoubleClick(e)
         End Sub
 
         Protected Overrides Sub OnGotFocus(e As EventArgs)

@@ -267,21 +267,33 @@ Namespace DevExpress.XtraGrid.Views.Base
         Friend Overridable Sub OnArranged()
         End Sub
 
+        ' The view control's clicks and mouse events, raised on the view and then on its grid.
         Friend Sub RaiseDoubleClick(e As EventArgs)
             RaiseEvent DoubleClick(Me, e)
+            If GridControl IsNot Nothing Then GridControl.ForwardDoubleClick(e)
         End Sub
 
         Friend Sub RaiseClick(e As EventArgs)
             RaiseEvent Click(Me, e)
+            If GridControl IsNot Nothing Then GridControl.ForwardClick(e)
         End Sub
 
-        Friend Sub RaiseMouseDown(e As MouseEventArgs)
+        Friend Sub RaiseMouseDown(source As Control, e As MouseEventArgs)
+            e = ToGrid(source, e)
             RaiseEvent MouseDown(Me, e)
+            If GridControl IsNot Nothing Then GridControl.ForwardMouseDown(e)
         End Sub
 
-        Friend Sub RaiseMouseUp(e As MouseEventArgs)
+        Friend Sub RaiseMouseUp(source As Control, e As MouseEventArgs)
+            e = ToGrid(source, e)
             RaiseEvent MouseUp(Me, e)
+            If GridControl IsNot Nothing Then GridControl.ForwardMouseUp(e)
         End Sub
+
+        ''' <summary>A mouse event of the view control (source) in GridControl coordinates.</summary>
+        Private Shared Function ToGrid(source As Control, e As MouseEventArgs) As MouseEventArgs
+            Return New MouseEventArgs(e.Button, e.Clicks, e.X + source.Left, e.Y + source.Top, e.Delta)
+        End Function
     End Class
 
     Public Class ColumnView : Inherits BaseView
@@ -335,11 +347,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         Public Event EndSorting As EventHandler
 
         Public Sub New()
-            mColumns = New GridColumnCollection(Me)
-            mOptionsView = CreateOptionsView()
-            mOptionsBehavior = CreateOptionsBehavior()
-            mOptionsView.Owner = Me : mOptionsBehavior.Owner = Me : mOptionsFind.Owner = Me
-            mFilter.Changed = AddressOf OnFilterChanged
+            Me.New(New ColumnViewOptionsView, New ColumnViewOptionsBehavior)
         End Sub
 
         Public Sub New(grid As GridControl)
@@ -347,13 +355,14 @@ Namespace DevExpress.XtraGrid.Views.Base
             GridControl = grid
         End Sub
 
-        Friend Overridable Function CreateOptionsView() As ColumnViewOptionsView
-            Return New ColumnViewOptionsView
-        End Function
-
-        Friend Overridable Function CreateOptionsBehavior() As ColumnViewOptionsBehavior
-            Return New ColumnViewOptionsBehavior
-        End Function
+        ''' <summary>A derived view gives the option classes of its kind.</summary>
+        Friend Sub New(optionsView As ColumnViewOptionsView, optionsBehavior As ColumnViewOptionsBehavior)
+            mColumns = New GridColumnCollection(Me)
+            mOptionsView = optionsView
+            mOptionsBehavior = optionsBehavior
+            mOptionsView.Owner = Me : mOptionsBehavior.Owner = Me : mOptionsFind.Owner = Me
+            mFilter.Changed = AddressOf OnFilterChanged
+        End Sub
 
 #Region "Properties"
 

@@ -242,6 +242,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Event CustomDrawFilterPanel As CustomDrawObjectEventHandler
 
         Public Sub New()
+            MyBase.New(New GridOptionsView, New GridOptionsBehavior)
             mSelection.Owner = Me : mCustomization.Owner = Me
             mAppearance = New GridViewAppearances(AddressOf LayoutChanged)
         End Sub
@@ -250,14 +251,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Me.New()
             GridControl = grid
         End Sub
-
-        Friend Overrides Function CreateOptionsView() As ColumnViewOptionsView
-            Return New GridOptionsView
-        End Function
-
-        Friend Overrides Function CreateOptionsBehavior() As ColumnViewOptionsBehavior
-            Return New GridOptionsBehavior
-        End Function
 
         Public Shadows ReadOnly Property OptionsView As GridOptionsView
             Get
