@@ -386,15 +386,12 @@ Module DataStructuresX
             QrTempShow(True)
 
             ' On the delete path NewRotationId becomes -1, which tells the caller no rotation was
-            ' created. Only the RotationTable row is deleted here.
+            ' created. The DynamicTable row DynamicRecRead inserted goes with the RotationTable row.
             If Not Bcancel Then
                 Dim S As String = "DELETE FROM RotationTable WHERE RotationId = " & NewRotationId
                 Call DatabaseRout2X.SqlExecute(RotationDatabase, S, 0)
+                RotationDatabaseX.RotationDeleteByRotationId(NewRotationId)
                 NewRotationId = -1
-            Else
-                ' RotationRecordAddNew always appends a DynamicTable row for the id, built from
-                ' the registry values.
-                RotationRecordAddNew(NewRotationId)
             End If
 
         Catch ex As Exception

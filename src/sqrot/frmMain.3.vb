@@ -649,7 +649,7 @@ ExitProc:
 
             '----- Update menu options
             If RotationId <= 0 Then
-                ChildDesc = "Preferencds - this Rotation"
+                ChildDesc = "Preferences - this Rotation"
             Else
                 ChildDesc = "Preferences  -  " & Description
             End If
