@@ -56,6 +56,8 @@ Partial Friend Class frmRotation
                 JustGeneratedFlag = FormTipDisplay.JustGeneratedFlag
                 FormTipDisplay = Nothing
             End If
+            ' The display generated its tips on its own copy of the rotation record.
+            CurRotationRec.NumTips = NumberOfTips
             If MasterModeFlag Then MasterDataChanged(-1, enumMS.TipDisplayClose, "")
             If MeCloseIpFlag Then Exit Try
             If WindowState = FormWindowState.Minimized Then WindowState = FormWindowState.Normal

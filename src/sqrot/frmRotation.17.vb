@@ -151,7 +151,7 @@ Partial Friend Class frmRotation
         OperatorUpdateStarTip(Params(I \ 2), I Mod 2 = 0)
     End Sub
 
-    Private Sub mnuAllReady_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAllReady.Click, mnuAllAbsent.Click
+    Private Sub mnuAllStatus_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAllReady.Click, mnuAllAbsent.Click
         Dim NewStatus As Integer = If(sender Is mnuAllReady, STATUS_READY, STATUS_ABSENT)
         If MyMsgBox2Owner(Me, "Set all dancers to " & StatusStr(NewStatus) & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Confirm", MMB2.NONE, 514, 0, 0, "", "", "") <> MsgBoxResult.Yes Then Exit Sub
         MarkAllWithStatus(NewStatus)

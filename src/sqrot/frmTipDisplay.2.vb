@@ -49,16 +49,16 @@ Partial Friend Class frmTipDisplay
         MeSwapTwoSquares()
     End Sub
 
-    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
         '^^^^^ A Reentrancy Toggle ^^^
         Static TmeRtnTableRunning As Boolean = False
 
         If TmeRtnTableRunning Then Exit Sub
         TmeRtnTableRunning = True
         Try
-            ' Activated fires each time the window gets focus. Me_Load sets ThisFormFtt, so this
-            ' setup runs only once. While SQROTX.TipNextIpFlag is set, the setup waits for a later
-            ' activation.
+            ' Activated fires each time the window gets focus (Shown too, for when no window manager
+            ' activates it). Me_Load sets ThisFormFtt, so this setup runs only once. While
+            ' SQROTX.TipNextIpFlag is set, the setup waits for a later activation.
             If ThisFormFtt And Not SQROTX.TipNextIpFlag Then
                 ThisFormFtt = False
                 ' The form stays hidden while it is laid out and filled. It is shown again at the

@@ -145,21 +145,19 @@ Partial Friend Class frmTipDisplay
     Dim PopupDancerTwo As Integer
 
     ''' <summary>
-    ''' Arrays declared without bounds are Nothing until they are sized with ReDim. Indexing one
-    ''' before that throws NullReferenceException, and UBound on it throws as well. ReDim a(n)
-    ''' creates n + 1 elements, indices 0 through n.
+    ''' The choices of the font-size boxes (6 to 72, as frmTipDispCustomize allows) and of the
+    ''' column boxes (1 to 20).
     ''' </summary>
-    Dim FontSizeArray() As Integer
-    Dim ColumnArray() As Integer
+    Dim FontSizeArray() As Integer = {6, 7, 8, 9, 10, 11, 12, 14, 16, 18, 20, 22, 24, 26, 28, 36, 48, 72}
+    Dim ColumnArray() As Integer = Enumerable.Range(1, 20).ToArray
 
     ''' <summary>
-    ''' These strings start as Nothing. The &amp; operator treats Nothing as an empty string, but
-    ''' calling a member such as Length on it throws NullReferenceException.
+    ''' These strings start as Nothing until InitTopAndBot sets them; the tip type starts empty.
     ''' </summary>
     Dim BotStr As String
     Dim MiddleStr As String
     Dim TopStr As String
-    Dim TipTypeStr As String
+    Dim TipTypeStr As String = String.Empty
 
     ''' <summary>
     ''' This starts as FormWindowState.Normal, the enum's zero value, until it is first assigned.
@@ -210,10 +208,10 @@ Partial Friend Class frmTipDisplay
     Dim SquareSaveHtml As String
 
     ''' <summary>
-    ''' These are also Nothing until a ReDim gives them storage.
+    ''' The button indexes of the three toolbars (ToolbarInitialize), sized to the highest slot used.
     ''' </summary>
-    Dim TB() As Integer
-    Dim TD() As Integer
-    Dim TC() As Integer
+    Dim TB(15) As Integer
+    Dim TD(4) As Integer
+    Dim TC(0) As Integer
 End Class
 End Namespace

@@ -17,7 +17,7 @@ Public Class HtmlDocument
     Friend ReadOnly Browser As WebBrowser
     Friend Html As String = String.Empty
     ''' <summary>True from OpenNew or a first Write until the next page loads; a Write into a loaded page starts a new one.</summary>
-    Private Writing As Boolean
+    Friend Writing As Boolean
     Private Elements As HtmlElementCollection
     ''' <summary>Start, end (in the shown text) and address of each link.</summary>
     Private ReadOnly Links As New List(Of Tuple(Of Integer, Integer, String))

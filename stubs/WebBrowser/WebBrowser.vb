@@ -153,14 +153,22 @@ Public Class WebBrowser
     Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
         MyBase.OnMouseClick(e)
         If e.Button <> MouseButtons.Left OrElse SelectionLength > 0 Then Exit Sub
-        Dim Href As String = mDocument.LinkAt(GetCharIndexFromPosition(e.Location))
+        Dim Href As String = mDocument.LinkAt(CharAt(e.Location))
         If Href IsNot Nothing Then FollowLink(Href)
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         MyBase.OnMouseMove(e)
-        Cursor = If(mDocument.LinkAt(GetCharIndexFromPosition(e.Location)) Is Nothing, Cursors.IBeam, Cursors.Hand)
+        Cursor = If(mDocument.LinkAt(CharAt(e.Location)) Is Nothing, Cursors.IBeam, Cursors.Hand)
     End Sub
+
+    ''' <summary>The character under a point, or -1 where the point is past the text (the TextBox gives the nearest one).</summary>
+    Private Function CharAt(ByVal Point As Point) As Integer
+        Dim I As Integer = Math.Min(GetCharIndexFromPosition(Point), TextLength - 1)
+        If I < 0 Then Return -1
+        Dim P As Point = GetPositionFromCharIndex(I)
+        Return If(Point.Y < P.Y + Font.Height AndAlso Point.X < P.X + Font.Height, I, -1)
+    End Function
 
     Public Function GoBack() As Boolean
         If HistoryIndex <= 0 OrElse Not Open(History(HistoryIndex - 1)) Then Return False
@@ -191,7 +199,7 @@ Public Class WebBrowser
 
     ''' <summary>Reads the page again, unless it was written by the program.</summary>
     Public Overrides Sub Refresh()
-        If mUrl.Scheme <> "about" Then Open(mUrl)
+        If mUrl.Scheme <> "about" AndAlso Not mDocument.Writing Then Open(mUrl)
         MyBase.Refresh()
     End Sub
 
