@@ -318,4 +318,70 @@ Public Class TipDisplayTests
         End Try
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
+
+    <Fact>
+    Public Sub BarcodeSheetOfTheRotationPrintsOneLabelPerDancer()
+        NewRotation(2)
+        Dim Home As String = File.ReadLines("/etc/passwd").First(Function(L) L.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
+        Dim PdfFolder As String = Path.Combine(Home, "PDF")
+        Dim Before As String() = If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf"), {})
+        ' Once the preview has made its pages (the program pumps messages while it makes them, so
+        ' a timer waits for them), it shows how many, prints and closes.
+        Dim PreviewPages As Integer = 0, Until As Date = Now.AddSeconds(20)
+        Dim PrintFromPreview As Action(Of Form) =
+            Sub(S)
+                Dim Preview As PrintPreviewControl = CType(S.Controls(0), PrintPreviewControl)
+                Dim Wait As New Timer With {.Interval = 50}
+                AddHandler Wait.Tick, Sub()
+                                          Preview.StartPage = Integer.MaxValue
+                                          If Preview.StartPage = Integer.MaxValue AndAlso Now < Until Then Exit Sub
+                                          Wait.Dispose()
+                                          If Preview.StartPage < Integer.MaxValue Then
+                                              PreviewPages = Preview.StartPage + 1
+                                              CType(S.Controls(1), ToolStrip).Items(0).PerformClick() ' Print
+                                          End If
+                                          S.Close()
+                                      End Sub
+                Wait.Start()
+            End Sub
+        Dim F As New frmRotation
+        F.Show()
+        Pump(1500)
+        Try
+            Answering(Sub() F.mnuBarcodes.PerformClick(),
+                      New Dictionary(Of String, Action(Of Form)) From {
+                          {"frmBarcodes", Sub(S)
+                                              CType(S, frmBarcodes).cmdRotationAll.PerformClick()
+                                              S.Close()
+                                          End Sub},
+                          {"frmCollectionSelectItem", Sub(S) CType(S, frmCollectionSelectItem).cmdOK.PerformClick()},
+                          {"CoolPrintPreviewDialog", PrintFromPreview},
+                          {"DialogForm", Sub(S) S.AcceptButton.PerformClick()}})
+        Finally
+            CloseAll(F)
+        End Try
+        Assert.Equal(1, PreviewPages)
+        ' The new PDF of this sheet (other jobs may print meanwhile), once the printer has written it.
+        Dim PdfText = Function(P As String) Process.Start(New ProcessStartInfo("pdftotext", P & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+        Until = Now.AddSeconds(60)
+        Dim Pdf As String = Nothing
+        Do While Pdf Is Nothing AndAlso Now < Until
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(PdfFolder) Then Pdf = Directory.GetFiles(PdfFolder, "*.pdf").Except(Before).FirstOrDefault(Function(P) PdfText(P).Contains(Tag))
+        Loop
+        Assert.NotNull(Pdf)
+        Threading.Thread.Sleep(1000)
+        ' One page of labels, each with its "ID:" line: 16, one for each dancer, absent ones too.
+        ' Mono prints text about 1.4 times too far from the page's corner, so the third column's
+        ' names and numbers fall off the page; those seen must be dancers of the rotation, once each.
+        Dim Text As String = PdfText(Pdf)
+        Assert.Equal(1, Text.Count(Function(C) C = ChrW(12)))
+        Assert.Equal(16, Regex.Matches(Text, "ID:").Count)
+        Dim Names As Dictionary(Of Integer, String) = DancerNames()
+        Dim Seen = Regex.Matches(Text, "ID: (\d+)").Cast(Of Match).Select(Function(M) CInt(M.Groups(1).Value)).ToList
+        Assert.True(Seen.Count >= 10 AndAlso Seen.Distinct.Count = Seen.Count AndAlso Seen.All(Function(Id) Names.ContainsKey(Id)), String.Join(" ", Seen))
+        Dim SeenNames = Regex.Matches(Text, "(Boy|Girl) " & Tag & "\d\d").Cast(Of Match).Select(Function(M) M.Value).ToList
+        Assert.True(SeenNames.Count >= 10 AndAlso SeenNames.Distinct.Count = SeenNames.Count AndAlso SeenNames.All(Function(N) Names.ContainsValue(N)), String.Join(" ", SeenNames))
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
 End Class
