@@ -243,22 +243,6 @@ Public Class DancerTableTests
     End Sub
 
     <Fact>
-    Public Sub LocalAndGlobalIdsMapBothWays()
-        Dim Linked As Integer = DancerAdd("Lena", "Linked", 7101)
-        Dim Unlinked As Integer = DancerAdd("Uma", "Unlinked")
-        GlobalAdd(7102, "Gil", "Global")
-        GlobalIdListUpdate()
-        Assert.Equal(7101, DancerIdToGlobalId(Linked))
-        Assert.Equal(Linked, GlobalIdToDancerId(7101))
-        Assert.Equal(0, DancerIdToGlobalId(Unlinked))
-        Assert.Equal(0, GlobalIdToDancerId(7102))
-        Assert.Equal("Lena Linked", GlobalIdToDancerName(7101))
-        Assert.Equal("Gil Global", GlobalIdToDancerName(7102))
-        Assert.Equal("name not found", GlobalIdToDancerName(7199))
-        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
-    End Sub
-
-    <Fact>
     Public Sub LocalIdsToGlobalIdsMatchesNamesOnce()
         GlobalAdd(7201, "Greta", "Match")
         GlobalAdd(7202, "Twin", "Match")

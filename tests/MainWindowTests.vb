@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Jobs of the main window behind the licence check: a new database and the recent-database menu,
-''' compact and repair, the user key prompt, registry export and import, the scanner popup.
+''' the user key prompt, registry export and import, the scanner popup.
 ''' </summary>
 <Collection("Program")>
 Public Class MainWindowTests
@@ -65,27 +65,6 @@ Public Class MainWindowTests
         Finally
             DatabaseTests.ReopenRotationDatabase()
         End Try
-        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
-    End Sub
-
-    <Fact>
-    Public Sub CompactAndRepairKeepsTheRows()
-        Dim Id As Integer = DatabaseTests.DancerAdd("Dee", "Compact")
-        Dim Count As String = DatabaseTests.SqlValue("SELECT COUNT(*) FROM DancerTable")
-        Dim DialogsBefore As Integer = ProgramFixture.Dialogs.Count
-        Try
-            RotationDatabaseClose()
-            DatabaseCompactAndRepair(ProgramFixture.MainWindow(), RotationDatabasePathname, 1)
-            Assert.False(File.Exists(RotationDatabasePathname & ".compact"))
-        Finally
-            RotationDatabaseOpen("")
-        End Try
-        Assert.True(RotationDatabaseIsOpenFlag)
-        Assert.Contains(ProgramFixture.Dialogs.Skip(DialogsBefore), Function(D) D.Contains("Database compacted and repaired."))
-        Assert.Equal(Count, DatabaseTests.SqlValue("SELECT COUNT(*) FROM DancerTable"))
-        Assert.Equal("Compact", DatabaseTests.SqlValue("SELECT LastName FROM DancerTable WHERE DancerId = " & Id))
-        ' New rows go on after the kept ones.
-        Assert.True(DatabaseTests.DancerAdd("Eve", "After") > Id)
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
 

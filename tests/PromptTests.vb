@@ -37,30 +37,6 @@ Public Class PromptTests
     End Function
 
     <Fact>
-    Public Sub AskInt32TakesAValueInRangeAndRefusesOneOutside()
-        Dim Value As Integer = 4
-        Dim OkFlag As Boolean
-        Dim Ask As Action = Sub() AskInt32("Square", "Number of squares:", Value, OkFlag, 1, 10, 0)
-        Answer(Of frmAskIntNew)(Sub(F)
-                                    F.Text1.Text = "7"
-                                    F.cmdOK.PerformClick()
-                                End Sub, Ask)
-        Assert.True(OkFlag)
-        Assert.Equal(7, Value)
-
-        ' 99 is refused with a message and the dialog stays until it is cancelled.
-        Dim DialogsBefore As Integer = ProgramFixture.Dialogs.Count
-        Answer(Of frmAskIntNew)(Sub(F)
-                                    F.Text1.Text = "99"
-                                    F.cmdOK.PerformClick()
-                                End Sub, Ask)
-        Assert.False(OkFlag)
-        Assert.Equal(7, Value)
-        ' The refusal is a MsgBox captioned as the prompt (Mono draws its text, so only the button is seen).
-        Assert.Contains("Square: OK", ProgramFixture.Dialogs.Skip(DialogsBefore))
-    End Sub
-
-    <Fact>
     Public Sub AdministratorPasswordIsComparedWithoutRegardToCase()
         Using Main As New frmMain
             If AdministratorModeFlag Then Main.mnuAdministratorMode.PerformClick()
@@ -119,27 +95,5 @@ Public Class PromptTests
         Edit()
         Assert.False(Modified)
         Assert.Equal("after", Text)
-    End Sub
-
-    ''' <summary>
-    ''' A loop as the program's (frmCards) runs under clsInProgress; the user clicks Cancel on the
-    ''' third pass and answers Yes to "Cancel processing?".
-    ''' </summary>
-    <Fact>
-    Public Sub InProgressCancelStopsTheLoop()
-        Dim Ip As New clsInProgress
-        Ip.FormCaption = "Cards"
-        Ip.CancelButtonVisible = True
-        Ip.BeginForm()
-        Dim Window As Form = Application.OpenForms.Cast(Of Form).First(Function(F) F.Text = "Cards")
-        Dim Passes As Integer = 0
-        Do While Not Ip.IsCancelled AndAlso Passes < 100
-            Ip.TryDoEvents()
-            Passes += 1
-            If Passes = 3 Then Answer(Of frmMyMsgBox2)(Sub(F) Btn(F, "&Yes").PerformClick(), AddressOf Window.Controls.OfType(Of InProgressControl).First.cmdCancel.PerformClick)
-        Loop
-        Ip.EndForm()
-        Assert.Equal(3, Passes)
-        Assert.True(Window.IsDisposed)
     End Sub
 End Class

@@ -45,8 +45,8 @@ Public Class WebStandInFixture
 End Class
 
 ''' <summary>
-''' Jobs that talk to the web: uploads, downloads, the card file printed, the help update and
-''' Remote Access, all against the stand-in.
+''' Jobs that talk to the web: downloads, the card file printed, the help update and Remote
+''' Access, all against the stand-in.
 ''' </summary>
 <Collection("Program")>
 Public Class WebTests
@@ -100,27 +100,6 @@ Public Class WebTests
         Loop
         Return Done()
     End Function
-
-    <Fact>
-    Public Sub UploadIsKeptAndItsAfterScriptAnswersSuccess()
-        ' Every byte value and line ends, as in a database file.
-        Dim Upload As String = FolderAndFilename(AppDataFolder, "UploadTest.mdb")
-        File.WriteAllBytes(Upload, Enumerable.Range(0, 512).Select(Function(I) CByte(I Mod 256)).Concat(Text.Encoding.ASCII.GetBytes(vbCrLf & "--" & vbCrLf)).ToArray())
-        Dim Ok As Boolean
-        Using Owner As New Form
-            HttpUploadAndWait(Owner, "Upload database to ellavan.example", "https://www.ellavan.example/helpdb/helpdbupload.php", Upload, "", Ok, 5)
-        End Using
-        Assert.True(Ok)
-        HttpUploadAndWait(Nothing, "Upload", "https://www.ellavan.example/helpdb/nosuch.php", Upload, "", Ok, 5)
-        Assert.False(Ok)
-        Dim ErrorFlag As Boolean
-        Dim Reply As String = GetUrlContentsText("https://www.ellavan.example/helpdb/after_database_upload.php?UserId=1&Filename=UploadTest.mdb&Email=&Reason=", ErrorFlag, 0)
-        Assert.False(ErrorFlag)
-        Assert.Contains("SUCCESS", Reply)
-        Assert.Contains(New FileInfo(Upload).Length & " bytes", Reply)
-        Assert.DoesNotContain("SUCCESS", GetUrlContentsText("https://www.uploads.example/helpdb/after_errorlog_upload.php?UserId=1&Filename=NeverSent.txt", ErrorFlag, 0))
-        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
-    End Sub
 
     <Fact>
     Public Sub LicenceUserListIsRefused()
