@@ -588,7 +588,7 @@ Public Module FunctionBarCodeDataRout
                 ' Passes option 1 so the dropped-scan check is not repeated; it was already done
                 ' above or deliberately skipped by the caller.
                 BarcodeDancerScanned(DancerId, 1)
-            Else        'Option to add Dancer to Rotation - used by frmGlobal when Global Dancer is Selected for Rotation
+            ElseIf FormRotation IsNot Nothing Then        'Option to add Dancer to the open Rotation - used by frmGlobal when Global Dancer is Selected for Rotation
                 Dim Rot As dao.Recordset
                 Dim NoFile As Boolean
                 Dim DancerChangeFlag As Boolean

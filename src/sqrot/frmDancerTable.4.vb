@@ -220,9 +220,8 @@ Partial Friend Class frmDancerTable
                     '***************************
                     '*initialize
                     '***************************
-                    If InfoStr.Length > 0 Then
-                        ' These defaults apply when an InfoStr is present but shorter than four
-                        ' characters. Couples start with roles 1 and 2 and singles with 3,
+                        ' These defaults apply when there is no InfoStr or it is shorter than
+                        ' four characters. Couples start with roles 1 and 2 and singles with 3,
                         ' matching B, G and A in the codes below. OK w/Single starts true and
                         ' Vaccinated starts false.
                         If GotCoupleFlag = True Then
@@ -241,6 +240,7 @@ Partial Friend Class frmDancerTable
                         Vaccinated1 = False
                         Vaccinated2 = False
 
+                    If InfoStr.Length > 0 Then
                         '*give bad role something wacky and one message about it
                         If VariableRoleInfoStr.Length >= 1 Then
                             Dim TempString As String

@@ -27,6 +27,8 @@ Partial Friend Class frmDancerTable
     Private Sub MeAddFromGlobal(ByVal GlobalIds() As Integer, ByVal NIds As Integer)
         Dim NErr, NWarn, NInfo As Integer
         Try
+            ' Requery picks up dancers added since the recordset was opened (BarcodeGlobalScanned).
+            MainRecordSet.Requery()
             GlobalDatabaseX.GlobalAddSelectedToDancerTable(MainRecordSet, GlobalIds, NIds, NErr, NWarn, NInfo)
             GlobalIdListUpdate()
             LoadData(GlobalIdToDancerId(GlobalIds(NIds)))

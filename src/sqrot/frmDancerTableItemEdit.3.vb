@@ -95,10 +95,11 @@ Partial Friend Class frmDancerTableItemEdit
         UpdateCurrentNameStr()
         SetDirtyFlag(True)
 
-        ' During a load the stored short name is kept. Otherwise every edit to either name
-        ' rebuilds the short name and overwrites any hand edit.
+        ' During a load the stored short and single names are kept. Otherwise every edit to
+        ' either name rebuilds them and overwrites any hand edit.
         If LoadIpFlag = False Then
             txtShortName.Text = ShortNameFromFirstAndLast(txtFirstName.Text.Trim, txtLastName.Text.Trim)
+            txtLongName.Text = GetCurrentName()
         End If
 
     End Sub

@@ -138,8 +138,9 @@ Partial Friend Class frmDancerTableItemEdit
     End Function
 
     ''' <summary>
-    ''' Checks the entries and writes them to this dancer's DancerTable row. A new partner is
-    ''' pointed back at this dancer with the same couple name; a former partner becomes single.
+    ''' Checks the entries and writes them to this dancer's DancerTable row, and the names to the
+    ''' dancer's RotDancerTable rows. A new partner is pointed back at this dancer with the same
+    ''' couple name; a former partner becomes single.
     ''' SavedFlag is True when the row was written.
     ''' </summary>
     Private Sub SaveCurrentRecord(ByRef SavedFlag As Boolean)
@@ -216,6 +217,24 @@ Partial Friend Class frmDancerTableItemEdit
                 RsUpdate_Text(Rs, "Notes", txtNotes.Text)
                 RsUpdate_Text(Rs, "TLM", GetTlmStr())
                 Rs.Update()
+
+                ' The rotations keep their own copy of the names, which the callers read back.
+                Dim Rot As dao.Recordset = RecordsetOpenTable(RotationDatabase, "RotDancerTable", OpenErrorFlag, 0)
+                If Not OpenErrorFlag Then
+                    If Rot.RecordCount > 0 Then Rot.MoveFirst()
+                    Do While Not Rot.EOF
+                        If RsGet_Int32OrNegOne(Rot, "DancerId") = DancerId Then
+                            Rot.Edit()
+                            RsUpdate_Text(Rot, "FirstName", FirstName)
+                            RsUpdate_Text(Rot, "LastName", LastName)
+                            RsUpdate_Text(Rot, "SingleName", txtLongName.Text.Trim)
+                            RsUpdate_Text(Rot, "ShortName", txtShortName.Text.Trim)
+                            Rot.Update()
+                        End If
+                        Rot.MoveNext()
+                    Loop
+                    RecordsetClose(Rot)
+                End If
 
                 If PartnerId <> OrigPartnerId AndAlso OrigPartnerId > 0 Then MePartnerWrite(Rs, OrigPartnerId, -1, "")
                 If PartnerId > 0 AndAlso (PartnerId <> OrigPartnerId OrElse CoupleName <> OrigCoupleName) Then

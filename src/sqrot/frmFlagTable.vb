@@ -36,6 +36,7 @@ Friend Class frmFlagTable
             ListBoxClear(lstFlags)
             Dim Rs As dao.Recordset = RecordsetOpenTable(RotationDatabase, TableName, OpenErrorFlag, 0)
             If OpenErrorFlag Then Exit Sub
+            If Rs.RecordCount > 0 Then Rs.MoveFirst()
             Do While Not Rs.EOF
                 ListBoxAddItem(lstFlags, RsGet_TextOrEmpty(Rs, GENRE_FLAG_PROSE_NAME), RsGet_Int32OrNegOne(Rs, GENRE_FLAG_GENRE_FLAG_ID))
                 Rs.MoveNext()
