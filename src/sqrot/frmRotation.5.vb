@@ -695,8 +695,9 @@ Partial Class frmRotation
             Dim RsFile As dao.Recordset
             Dim FoundFlag As Boolean
             RsFile = DatabaseRout2X.RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "RotationTable", FoundFlag)
-            ' If RotationTable cannot be opened, the history list and menu are left unchanged.
-            If Not FoundFlag Then Exit Sub
+            ' FoundFlag is RecordsetOpenTable's error flag: True when RotationTable cannot be opened,
+            ' and the history list and menu are then left unchanged.
+            If FoundFlag Then Exit Sub
 
             With RsFile
                 If .RecordCount > 0 Then
