@@ -2040,7 +2040,7 @@ cleanup:
          If ErrorFlag = True Then GoTo get_out
          With Rs
             If .RecordCount > 0 Then
-               .MoveFirst()
+               .MoveLast()
                RotationRec = RotationRecFromRecordset(Rs)
                Ptr = RotationRec.RotationId
             End If
