@@ -1243,21 +1243,20 @@ Module SQROTX
       '  Sets the output pathname (ensures it exists)
       '
       Dim SelectedDrive, CurDir As String
-      Dim DriveStart, Response As Int32
+      Dim Response As Int32
       '
       '   Error trapping
       '
       Try
          '
-         '   Get the drive letter from the current folder
+         '   Get the root of the current folder ("D:\" on Windows, "/" where a path has no drive letter)
          '
          CurDir = My.Computer.FileSystem.CurrentDirectory()
-         DriveStart = InStr(CurDir, ":")
-         SelectedDrive = Mid(CurDir, 1, DriveStart - 1)
+         SelectedDrive = IO.Path.GetPathRoot(CurDir)
          If OutputFolder.Length <= 0 Then
-            OutputFolder = SelectedDrive + ":\"
+            OutputFolder = SelectedDrive
          Else
-            If OutputFolder.Substring(0, 1) = "\" Then OutputFolder = SelectedDrive + ":" + OutputFolder   '  Add drive letter at beginning if necessary
+            If OutputFolder.Substring(0, 1) = "\" Then OutputFolder = SelectedDrive + OutputFolder.Substring(1)   '  Add drive letter at beginning if necessary
             If ExistFolder(OutputFolder) = False Then
                Response = MyMsgBox2(OutputFolder + vbCrLf + vbCrLf + "Default output folder specified in" + vbCrLf + "'SQROT | Settings | Folders' not found." + vbCrLf + vbCrLf + "Do you want to create this folder?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Folder not found", MMB2.ME, 2, 0, 0, "", "", "")
                ' If the user answers No, the pathname is still built on the missing folder.
