@@ -6,7 +6,7 @@
 ' The download folder is served as /csds2/<file>. The help database sqrot_help.mdb belongs there
 ' too; it comes from the help-database job. Uploads, the Remote Access store and the Web SQL tables
 ' live in the data folder (uploads\, web.sqlite). The licence user list userinfo.mdb is always refused.
-' The program offered for upgrade is sqrot.exe in the download folder; sqrot_version.php gives its version.
+' The program offered for upgrade is sqrot.exe in the download folder; the page sqrot_version.php there gives its version.
 Imports System.IO
 Imports System.Net
 Imports System.Text
@@ -127,9 +127,6 @@ Module WebServer
                 Reply(Context, 200, Changes.Count & ";" & String.Join(";", Changes))
             Case "dancer.php"
                 DancerPage(Context, Q)
-            Case "sqrot_version.php"
-                Dim Exe As String = Path.Combine(WwwFolder, "sqrot.exe")
-                If File.Exists(Exe) Then Reply(Context, 200, Reflection.AssemblyName.GetAssemblyName(Exe).Version.ToString) Else Reply(Context, 404, "Not Found")
             Case "web_exec_sql.php"
                 Reply(Context, 200, WebExecSql(Context.Request))
             Case "qrcode.php"
