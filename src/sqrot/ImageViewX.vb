@@ -8,7 +8,9 @@ Module ImageViewX
     Public Sub ImageView(ByVal Owner As Form, ByVal Img As Image, ByVal Caption As String, ByVal PathnameForSave As String, ByVal OptionMask As Integer)
         Try
             Using Frm As New frmImageView
-                Frm.PictureBox1.Image = Img
+                ' A 32bpp copy: Mono's PictureBox (double-buffered) paints nothing of a 24bpp image
+                ' shown at its own size, such as the QR code's PNG.
+                Frm.PictureBox1.Image = New Bitmap(Img)
                 Frm.FormCaption = Caption
                 Frm.PathnameForSave = PathnameForSave
                 Frm.OptionMask = CShort(OptionMask)
