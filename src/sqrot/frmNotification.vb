@@ -93,7 +93,9 @@ Public Class frmNotification
 
     '================================================================================
     Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        Me.Close()
+        ' Only a notice still shown is closed. Under Mono, destroying the window of a closed notice
+        ' raises LostFocus again, and a Close then would destroy it twice (X11 BadWindow).
+        If Me.Visible Then Me.Close()
     End Sub
 
     '================================================================================

@@ -426,6 +426,8 @@ Partial Friend Class frmRotation
 
         Try
             If Not (SQROTX.ScannerOnFlag) Then
+                ' A half-read scan is dropped while the scanner is off, and so by Scanner > Reset.
+                KeyDebugState = 1
                 Exit Try
             End If
 

@@ -460,6 +460,8 @@ Partial Friend Class frmRotation
     Private Sub ScannerOnOff(ByVal OnFlag As Boolean)
         Try
             ScannerOnFlag = OnFlag
+            ' Off tells KeysHook_KeyDown at once, so a reset (off, then on) drops a half-read scan.
+            If Not OnFlag Then KeysHook_KeyDown(Keys.None, False)
             RegistryWriteBoolean(REG_SCANNER_ON_FLAG, OnFlag)
             ScannerBufferLastFilled = 0
             ScannerBufferLastProcessed = 0
