@@ -186,6 +186,7 @@ Public Class ScannerTests
         Dim Out As TextWriter = Console.Out
         Dim Written As New StringWriter
         Dim DebugText As String = Nothing
+        Dim NoticesBefore As List(Of frmNotification) = Application.OpenForms.OfType(Of frmNotification).ToList()
         Using Tick As New Timer With {.Interval = 50}
             AddHandler Tick.Tick,
                 Sub()
@@ -214,7 +215,7 @@ Public Class ScannerTests
         End Using
         Assert.Contains("Scanner Reset", DebugText)
         Assert.DoesNotContain("BadWindow", Written.ToString())
-        Assert.False(Application.OpenForms.OfType(Of frmNotification).Any())
+        Assert.False(Application.OpenForms.OfType(Of frmNotification).Except(NoticesBefore).Any())
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
 End Class

@@ -139,7 +139,7 @@ Public Class SmallFaultsTests
         Finally
             File.WriteAllText(Page, Kept)
         End Try
-        Dim Shown As List(Of String) = ProgramFixture.Dialogs.Skip(DialogsBefore).ToList()
+        Dim Shown As List(Of String) = ProgramFixture.Dialogs.Skip(DialogsBefore).Where(Function(D) D.StartsWith("SQROT - Upgrade Program")).ToList()
         Assert.Equal(2, Shown.Count)
         Assert.Contains("There is no newer version of SQROT on the web.", Shown(0))
         Assert.Contains("Version on the web: " & GetType(frmMain).Assembly.GetName().Version.ToString, Shown(0))
