@@ -17,15 +17,16 @@ Public Class RotationListTests
     End Sub
 
     ''' <summary>
-    ''' Runs Job; each modal window it opens gets the next of Answers, from a timer on the test
-    ''' thread (before the fixture's watcher closes it). A failed answer closes its window.
+    ''' Runs Job; each modal window it opens, and the rotation window (shown as a dialog, not modal)
+    ''' once loaded, gets the next of Answers, from a timer on the test thread (before the fixture's
+    ''' watcher closes it). A failed answer closes its window.
     ''' </summary>
     Private Shared Sub Answering(Job As Action, ParamArray Answers() As Action(Of Form))
         Dim Seen As New List(Of Form), Failed As New List(Of String)
         Using Tick As New Timer With {.Interval = 10}
             AddHandler Tick.Tick,
                 Sub()
-                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso X.Visible AndAlso Not Seen.Contains(X)).ToList()
+                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) (X.Modal OrElse (TypeOf X Is frmRotation AndAlso CType(X, frmRotation).TimerStatusBar.Enabled)) AndAlso X.Visible AndAlso Not Seen.Contains(X)).ToList()
                         Seen.Add(F)
                         If Seen.Count > Answers.Length Then Continue For
                         Dim Answer As Action(Of Form) = Answers(Seen.Count - 1)

@@ -1360,7 +1360,7 @@ Module SQROTX
          FormDancerTable.DesiredSelectId = -1
          FormDancerTable.SelectForAddFlag = False        '  Do not select a new dancer
          FormDancerTable.IgnoreRotationId = -1     '  No dancers ignored
-         FormDancerTable.ShowDialog()
+         WindowShowAsDialog(FormDancerTable, frmMain)
          FormDancerTable = Nothing
          QrTempShow(True)
       Catch ex As Exception

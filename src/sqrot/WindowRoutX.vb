@@ -64,6 +64,70 @@ Module WindowRoutX
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Shows Frm as ShowDialog does (Owner disabled, back once Frm has closed) but not modal: under
+    ''' Mono, while a modal form is the active window, Close() of every other form does nothing and
+    ''' the window manager keeps the modal form above the windows it opened.
+    ''' </summary>
+    Public Sub WindowShowAsDialog(ByVal Frm As Form, ByVal Owner As Form)
+        ' As under a dialog, the disabled owner hands an activation on to the newest window open.
+        Dim HandOn As EventHandler = Sub() Application.OpenForms.Cast(Of Form).Last(Function(F) F.Visible).Activate()
+        Try
+            If PumpDepth = 0 Then Application.AddMessageFilter(Pump)
+            PumpDepth += 1
+            Owner.Enabled = False
+            AddHandler Owner.Activated, HandOn
+            Frm.Show()
+            Do Until Frm.IsDisposed
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+        Catch ex As Exception
+            ExceptionMessage(ex, "")
+        End Try
+        RemoveHandler Owner.Activated, HandOn
+        PumpDepth -= 1
+        If PumpDepth = 0 Then Application.RemoveMessageFilter(Pump)
+        Owner.Enabled = True
+        Owner.Activate()
+    End Sub
+
+    Private ReadOnly Pump As New ModelessLoopFilter
+    Private PumpDepth As Integer
+
+    ''' <summary>
+    ''' What a form's message loop does and DoEvents leaves out, for the forms no modal loop serves:
+    ''' keys go to an open menu, else through the form's key handling (shortcuts, Tab, Enter,
+    ''' Escape); a click outside an open menu closes it.
+    ''' </summary>
+    Private Class ModelessLoopFilter
+        Implements IMessageFilter
+        Private ReadOnly Menus As New List(Of ToolStripDropDown)
+
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            Dim C As Control = Control.FromHandle(m.HWnd)
+            If TypeOf C Is ToolStripDropDown AndAlso Not Menus.Contains(C) Then
+                Menus.RemoveAll(Function(D) D.IsDisposed)
+                Menus.Add(CType(C, ToolStripDropDown))
+            End If
+            If C Is Nothing OrElse TypeOf C Is ToolStrip OrElse TypeOf C.TopLevelControl IsNot Form OrElse CType(C.TopLevelControl, Form).Modal Then Return False
+            Select Case m.Msg
+                Case &H201, &H204, &H207
+                    For Each Open As ToolStripDropDown In Menus.Where(Function(D) D.Visible).Reverse().ToList()
+                        Open.Close(ToolStripDropDownCloseReason.AppClicked)
+                    Next
+                Case &H100 To &H108
+                    Dim Menu As ToolStripDropDown = Menus.LastOrDefault(Function(D) D.Visible)
+                    If Menu Is Nothing Then Return C.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
+                    Dim ToMenu As Message = m
+                    ToMenu.HWnd = Menu.Handle
+                    Menu.PreProcessControlMessage(ToMenu)
+                    Return True
+            End Select
+            Return False
+        End Function
+    End Class
+
 End Module
 
 ''' <summary>

@@ -11,7 +11,8 @@ Partial Friend Class frmBarcodeIndividual
                 components.Dispose()
             End If
         Finally
-            MyBase.Dispose(disposing)
+            ' Not from the finalizer: Form.Dispose takes the form from its owner, whose window may be gone.
+            If disposing Then MyBase.Dispose(disposing)
         End Try
     End Sub
 

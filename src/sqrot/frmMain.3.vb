@@ -119,8 +119,8 @@ ExitProc:
             ' to the front instead of opening a second one.
             FormRotation = New frmRotation
             With FormRotation
-                .ShowDialog()
-                ' The id is read after ShowDialog returns. The rotation is therefore only deleted
+                WindowShowAsDialog(FormRotation, Me)
+                ' The id is read after WindowShowAsDialog returns. The rotation is therefore only deleted
                 ' once its window has closed.
                 RotationIdToDelete = .RotationIdToDelete
             End With ' FormRotation
@@ -1273,10 +1273,7 @@ ExitProc:
 
     Private Sub mnuGlobalDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGlobalDatabase.Click
 
-        With New frmGlobalDatabase
-            ' Passing Me as the owner keeps the dialog on top of the main window.
-            Call .ShowDialog(CType(Me, System.Windows.Forms.IWin32Window))
-        End With ' frmGlobalDatabase
+        Call WindowShowAsDialog(New frmGlobalDatabase, Me)
 
     End Sub
 

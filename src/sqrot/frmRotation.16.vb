@@ -31,12 +31,11 @@ Partial Friend Class frmRotation
     End Sub
 
     ''' <summary>
-    ''' Called by the tip display once it is shown. This window is shown modally by frmMain, and
-    ''' hiding a modal window would end it, so it is minimized instead.
+    ''' Called by the tip display once it is shown; TipDisplayClose shows this window again.
     ''' </summary>
     Friend Sub RotationWindowHide()
         Try
-            WindowState = FormWindowState.Minimized
+            Hide()
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
@@ -60,7 +59,7 @@ Partial Friend Class frmRotation
             CurRotationRec.NumTips = NumberOfTips
             If MasterModeFlag Then MasterDataChanged(-1, enumMS.TipDisplayClose, "")
             If MeCloseIpFlag Then Exit Try
-            If WindowState = FormWindowState.Minimized Then WindowState = FormWindowState.Normal
+            Show()
             FormSetFocus(Me)
 
             If Command = ReturnCommandEnum.UndoLastTip Then

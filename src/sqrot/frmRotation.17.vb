@@ -295,7 +295,7 @@ Partial Friend Class frmRotation
             F.DesiredSelectId = -1
             F.SelectForAddFlag = True
             F.IgnoreRotationId = CurRotationRec.RotationId
-            F.ShowDialog(Me)
+            WindowShowAsDialog(F, Me)
             If F.DancersAddedToRotationFlag Then
                 MeAfterDancersAdded()
                 If F.NUniqueId > 0 Then XtraGridRout1X.XtraGridSelectByArrayUniqueId(GridControl1, GetListIntArray(F.UniqueIdList), 1, 1, -1)

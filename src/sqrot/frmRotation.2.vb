@@ -9,8 +9,7 @@ Partial Friend Class frmRotation
     End Sub
 
     ''' <summary>
-    ''' KeysHook sees the keys of every window of the program, so it ends with this window (shown
-    ''' by ShowDialog, which does not dispose it).
+    ''' KeysHook sees the keys of every window of the program, so it ends with this window.
     ''' </summary>
     Private Sub KeysHookEnd(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         KeysHook.Dispose()
@@ -25,8 +24,9 @@ Partial Friend Class frmRotation
                 components.Dispose()
             End If
         End If
-        ' The base form is released on both paths.
-        MyBase.Dispose(Disposing)
+        ' Not from the finalizer either: Form.Dispose takes the forms it owns (label windows, the scanner
+        ' debugger) from it, which touches windows that may be gone by then.
+        If Disposing Then MyBase.Dispose(Disposing)
     End Sub
 
     'Required by the Windows Form Designer

@@ -1,0 +1,273 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Windows opened from the rotation window and the dancer table (issue 27): the rotation window as
+''' frmMain opens it and the dancer table as its menu opens it, under the window manager of the
+''' README's start, and the tip display, label and scanner debugger windows they open, each closed
+''' through its own path.
+''' </summary>
+<Collection("Program")>
+Public Class ModalWindowsTests
+    Private RotationId As Integer
+    Private ReadOnly Tag As String = "W" & Guid.NewGuid.ToString("N").Substring(0, 6)
+    Private ReadOnly LogBefore As String
+    ''' <summary>The message boxes a job raised that no step answered.</summary>
+    Private Shared ReadOnly Boxes As New List(Of String)
+
+    Public Sub New(Fixture As ProgramFixture)
+        If MasterImageList Is Nothing Then MasterImageList = New ImageList
+        If GifImageList Is Nothing Then GifImageList = New ImageList
+        For I = MasterImageList.Images.Count To 200
+            MasterImageList.Images.Add(New Drawing.Bitmap(16, 16))
+        Next
+        For I = GifImageList.Images.Count To 40
+            GifImageList.Images.Add(New Drawing.Bitmap(16, 16))
+        Next
+        LogBefore = ProgramFixture.ErrorLog()
+        Boxes.Clear()
+        NewRotation()
+    End Sub
+
+    ''' <summary>A rotation of eight boys and eight girls, all ready, the first eight dancing star tip A; it becomes the current one.</summary>
+    Private Sub NewRotation()
+        Dim Err As Boolean
+        Dim Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotationTable", Err, 0)
+        Rs.AddNew()
+        RsUpdate_Text(Rs, "Description", Tag)
+        For Each F In {"TipOffset", "NumDancers", "NumTips"}
+            RsUpdate_Int32(Rs, F, 0)
+        Next
+        For Each F In {"SaveDancerId", "WebRotationId"}
+            RsUpdate_Int32(Rs, F, -1)
+        Next
+        RsUpdate_Int32(Rs, "SquareN", 1)
+        RsUpdate_Text(Rs, "WebPassword", "")
+        RotationId = RsGet_Int32OrNegOne(Rs, "RotationId")
+        Rs.Update()
+        DatabaseRout2X.RecordsetClose(Rs)
+        Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "DancerTable", Err, 0)
+        Dim Rd = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotDancerTable", Err, 0)
+        For I = 1 To 16
+            Dim Name As String = If(I Mod 2 = 1, "Boy ", "Girl ") & Tag & I.ToString("00")
+            Rs.AddNew()
+            RsUpdate_Text(Rs, "FirstName", Name.Split(" "c)(0))
+            RsUpdate_Text(Rs, "LastName", Name.Split(" "c)(1))
+            Rd.AddNew()
+            RsUpdate_Int32(Rd, "DancerId", RsGet_Int32OrNegOne(Rs, "DancerId"))
+            Rs.Update()
+            RsUpdate_Int32(Rd, "RotationId", RotationId)
+            RsUpdate_Int32(Rd, "Status", STATUS_READY)
+            RsUpdate_Int32(Rd, "PartnerDancerId", -1)
+            RsUpdate_Boolean(Rd, "WillDanceWithSingle", True)
+            RsUpdate_Boolean(Rd, "DancesStarTipA", I <= 8)
+            RsUpdate_Text(Rd, "SingleName", Name)
+            RsUpdate_Int32(Rd, "Role", If(I Mod 2 = 1, ROLE_BOY, ROLE_GIRL))
+            Rd.Update()
+        Next
+        DatabaseRout2X.RecordsetClose(Rs)
+        DatabaseRout2X.RecordsetClose(Rd)
+        RegistryWriteInt32("DynamicRotationId", RotationId)
+    End Sub
+
+    ''' <summary>A step of a job: once Ready holds, Act runs (and may open a window that a later step answers).</summary>
+    Private Structure JobStep
+        Dim Ready As Func(Of Boolean)
+        Dim Act As Action
+    End Structure
+
+    Private Shared Function [Step](Ready As Func(Of Boolean), Act As Action) As JobStep
+        Return New JobStep With {.Ready = Ready, .Act = Act}
+    End Function
+
+    ''' <summary>
+    ''' Runs Job (which returns once its window has closed) under the README's window manager and
+    ''' takes Steps in turn while it runs, each once its Ready holds; the last step closes the
+    ''' window. A message box the step due doesn't answer is recorded in Boxes and closed. Steps not
+    ''' reached within a minute fail the test, and the job's windows are then disposed so Job
+    ''' returns. Holding the Dialogs lock keeps the fixture's watcher off the boxes.
+    ''' </summary>
+    Private Shared Sub Run(Job As Action, ParamArray Steps() As JobStep)
+        Dim Wm As Process = Process.Start(New ProcessStartInfo("matchbox-window-manager", "-use_titlebar no") With {.UseShellExecute = False})
+        Dim Done As Integer = 0, Until As Date = Now.AddSeconds(60), Seen As New Dictionary(Of Form, Integer)
+        Dim Windows As String = "", Still As Integer = 0
+        Dim Poster As New Control
+        Poster.CreateControl()
+        Dim Tick As New Timer With {.Interval = 50}
+        AddHandler Tick.Tick,
+            Sub()
+                ' A step waits until the windows have stayed the same for half a second.
+                Dim Visible As String = String.Join(",", Application.OpenForms.Cast(Of Form).Where(Function(F) F.Visible).Select(Function(F) F.Text))
+                Still = If(Visible = Windows, Still + 1, 0)
+                Windows = Visible
+                If Done < Steps.Length AndAlso Still >= 10 AndAlso Steps(Done).Ready() Then
+                    Done += 1
+                    ' Posted, so a window the step opens doesn't hold up this timer.
+                    Poster.BeginInvoke(Steps(Done - 1).Act)
+                ElseIf Now > Until Then
+                    Tick.Stop()
+                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) Not TypeOf X Is frmMain).ToList()
+                        F.Dispose()
+                    Next
+                Else
+                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Visible AndAlso (TypeOf X Is frmMyMsgBox2 OrElse TypeOf X Is frmButtonBox)).ToList()
+                        Seen(F) = If(Seen.ContainsKey(F), Seen(F), 0) + 1
+                        If Seen(F) < 30 Then Continue For
+                        Boxes.Add(F.Text)
+                        F.Close()
+                    Next
+                End If
+            End Sub
+        Try
+            Threading.Thread.Sleep(500)
+            SyncLock ProgramFixture.Dialogs
+                Tick.Start()
+                Job()
+            End SyncLock
+        Finally
+            Tick.Dispose()
+            Poster.Dispose()
+            Wm.Kill()
+            Wm.WaitForExit(3000)
+        End Try
+        Assert.Equal(Steps.Length, Done)
+    End Sub
+
+    ''' <summary>The rotation window opened as frmMain opens it, once it has loaded the rotation.</summary>
+    Private Shared Sub InRotationWindow(ParamArray Steps() As JobStep)
+        Run(Sub() ProgramFixture.MainWindow().OpenRotationWindow(), Steps)
+    End Sub
+
+    Private Shared Function Shown(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).LastOrDefault(Function(F) F.Visible)
+    End Function
+
+    Private Shared Function Box(Title As String) As frmMyMsgBox2
+        Return Application.OpenForms.OfType(Of frmMyMsgBox2).LastOrDefault(Function(F) F.Visible AndAlso F.Text = Title)
+    End Function
+
+    Private Shared Function Rotation() As frmRotation
+        Return Application.OpenForms.OfType(Of frmRotation).FirstOrDefault()
+    End Function
+
+    ''' <summary>No message box is up.</summary>
+    Private Shared Function NoBox() As Boolean
+        Return Shown(Of frmMyMsgBox2)() Is Nothing AndAlso Shown(Of frmButtonBox)() Is Nothing
+    End Function
+
+    Private Shared Function RotationLoaded() As Boolean
+        Return Rotation() IsNot Nothing AndAlso Rotation().Visible AndAlso Rotation().TimerStatusBar.Enabled AndAlso Shown(Of frmTipDisplay)() Is Nothing AndAlso NoBox()
+    End Function
+
+    Private Shared Function DisplayLoaded() As Boolean
+        Return TipDisplayLoadedFlag AndAlso Shown(Of frmTipDisplay)() IsNot Nothing AndAlso NoBox()
+    End Function
+
+    Private Function NumTipsInDatabase() As Integer
+        Return CInt(DatabaseTests.SqlValue("SELECT NumTips FROM RotationTable WHERE RotationId = " & RotationId))
+    End Function
+
+    <Fact>
+    Public Sub UndoInTheTipDisplayRemovesTheTip()
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuTipGenerate.PerformClick()),
+                         [Step](AddressOf DisplayLoaded, Sub() Shown(Of frmTipDisplay)().mnuUndoLastTip.PerformClick()),
+                         [Step](Function() Box("Confirm Undo Tip") IsNot Nothing, Sub() Box("Confirm Undo Tip").cmdButton1.PerformClick()),
+                         [Step](AddressOf RotationLoaded, Sub() Rotation().Close()))
+        Assert.Equal(0, NumberOfTips)
+        Assert.Equal(0, NumTipsInDatabase())
+        Assert.Equal("0", DatabaseTests.SqlValue("SELECT COUNT(*) FROM NameTipRecTable WHERE RotationId = " & RotationId))
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub NextTipOpenFromTheTipDisplayShowsTheOpenTipWindow()
+        Dim Title As String = Nothing
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuTipGenerate.PerformClick()),
+                         [Step](AddressOf DisplayLoaded, Sub() Shown(Of frmTipDisplay)().mnuNextTipOpen.PerformClick()),
+                         [Step](Function() Shown(Of frmTextList)() IsNot Nothing, Sub() Shown(Of frmTextList)().cmdOK.PerformClick()),
+                         [Step](Function() Shown(Of frmTipOpen)() IsNot Nothing, Sub()
+                                                                                   Title = Shown(Of frmTipOpen)().TitleStr
+                                                                                   Shown(Of frmTipOpen)().cmdClose.PerformClick()
+                                                                               End Sub),
+                         [Step](AddressOf RotationLoaded, Sub() Rotation().Close()))
+        Assert.Equal("Open Tip", Title)
+        Assert.False(TipDisplayLoadedFlag)
+    End Sub
+
+    <Fact>
+    Public Sub StarTipSitoutsAreReadyAgainOnceItsDisplayCloses()
+        Dim Statuses As New List(Of Integer)
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuGenerateStarTipA.PerformClick()),
+                         [Step](Function() Shown(Of frmButtonBox)() IsNot Nothing, Sub() Shown(Of frmButtonBox)().Controls.OfType(Of Button).First(Function(B) B.Text.StartsWith("Generate")).PerformClick()),
+                         [Step](AddressOf DisplayLoaded, Sub() Shown(Of frmTipDisplay)().mnuClose.PerformClick()),
+                         [Step](AddressOf RotationLoaded, Sub()
+                                                              Statuses.AddRange(DancerInfoRec.Skip(1).Take(NumberOfDancers).Select(Function(D) D.Status))
+                                                              Rotation().mnuTipGenerate.PerformClick()
+                                                          End Sub),
+                         [Step](AddressOf DisplayLoaded, Sub() Shown(Of frmTipDisplay)().mnuClose.PerformClick()),
+                         [Step](AddressOf RotationLoaded, Sub() Rotation().Close()))
+        Assert.Equal(Enumerable.Repeat(STATUS_READY, 16), Statuses)
+        Assert.DoesNotContain(Boxes, Function(B) B.StartsWith("Generate Next Tip"))
+        Assert.Equal(2, NumTipsInDatabase())
+    End Sub
+
+    <Fact>
+    Public Sub TipsMadeInTheDisplayAreCountedAndTheNextOneGeneratedIsShown()
+        Dim NumTips As Integer, TipShown As String = Nothing
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuTipGenerate.PerformClick()),
+                         [Step](AddressOf DisplayLoaded, Sub() Shown(Of frmTipDisplay)().mnuGenerateNextTip.PerformClick()),
+                         [Step](Function() NumberOfTips = 2 AndAlso NoBox(), Sub() Shown(Of frmTipDisplay)().mnuClose.PerformClick()),
+                         [Step](AddressOf RotationLoaded, Sub()
+                                                              NumTips = Rotation().CurRotationRec.NumTips
+                                                              Rotation().mnuTipGenerate.PerformClick()
+                                                          End Sub),
+                         [Step](AddressOf DisplayLoaded, Sub()
+                                                             TipShown = Shown(Of frmTipDisplay)().lblTipNumber.Text.Trim()
+                                                             Shown(Of frmTipDisplay)().mnuClose.PerformClick()
+                                                         End Sub),
+                         [Step](AddressOf RotationLoaded, Sub() Rotation().Close()))
+        Assert.Equal(2, NumTips)
+        Assert.Equal("Tip 3", TipShown)
+        Assert.Equal(3, NumTipsInDatabase())
+    End Sub
+
+    <Fact>
+    Public Sub ScannerDebuggerOffClosesItAndOnAgainShowsOne()
+        Dim Left As Integer = -1, Debuggers As Integer = -1
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuScannerDebuggerOn.PerformClick()),
+                         [Step](Function() Shown(Of frmScannerDebug)() IsNot Nothing, Sub() Rotation().Activate()),
+                         [Step](Function() Form.ActiveForm Is Rotation(), Sub() Rotation().mnuScannerDebuggerOff.PerformClick()),
+                         [Step](Function() True, Sub()
+                                                     Left = Application.OpenForms.OfType(Of frmScannerDebug).Count
+                                                     Rotation().mnuScannerDebuggerOn.PerformClick()
+                                                 End Sub),
+                         [Step](Function() Shown(Of frmScannerDebug)() IsNot Nothing, Sub()
+                                                                                         Debuggers = Application.OpenForms.OfType(Of frmScannerDebug).Count
+                                                                                         Rotation().Close()
+                                                                                     End Sub))
+        Assert.Equal(0, Left)
+        Assert.Equal(1, Debuggers)
+        Assert.Empty(Application.OpenForms.OfType(Of frmScannerDebug))
+    End Sub
+
+    <Fact>
+    Public Sub LabelWindowOfTheDancerTablePrintsAndClosesAfterItsPreview()
+        Dim Label As frmBarcodeIndividual = Nothing, Previewed As String = Nothing
+        Run(AddressOf DancerTableShow,
+            [Step](Function() Shown(Of frmDancerTable)() IsNot Nothing AndAlso Shown(Of frmDancerTable)().GridView1.SelectedRowsCount > 0, Sub() Shown(Of frmDancerTable)().mnuBarcodeForSelectedDancer.PerformClick()),
+            [Step](Function() Shown(Of frmBarcodeIndividual)() IsNot Nothing, Sub()
+                                                                                  Label = Shown(Of frmBarcodeIndividual)()
+                                                                                  Label.cmdPrint.PerformClick()
+                                                                              End Sub),
+            [Step](Function()
+                       If Shown(Of frmCollectionSelectItem)() IsNot Nothing Then Shown(Of frmCollectionSelectItem)().cmdOK.PerformClick()
+                       Return Shown(Of CoolPrintPreviewDialog)() IsNot Nothing
+                   End Function, Sub()
+                                     Previewed = Shown(Of CoolPrintPreviewDialog)().Text
+                                     Shown(Of CoolPrintPreviewDialog)().Close()
+                                 End Sub),
+            [Step](Function() Shown(Of CoolPrintPreviewDialog)() Is Nothing, Sub() Label.cmdClose.PerformClick()),
+            [Step](Function() Label.IsDisposed, Sub() Shown(Of frmDancerTable)().Close()))
+        Assert.Equal(Label.Text, Previewed)
+        Assert.StartsWith("Barcode - ", Previewed)
+    End Sub
+End Class
