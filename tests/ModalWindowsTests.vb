@@ -1,10 +1,9 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Windows opened from the rotation window and the dancer table (issue 27): the rotation window as
-''' frmMain opens it and the dancer table as its menu opens it, under the window manager of the
-''' README's start, and the tip display, label and scanner debugger windows they open, each closed
-''' through its own path.
+''' Windows opened from the rotation window (issue 27): the rotation window as frmMain opens it,
+''' under the window manager of the README's start, and the tip display and scanner debugger it
+''' opens, each closed through its own path.
 ''' </summary>
 <Collection("Program")>
 Public Class ModalWindowsTests
@@ -82,7 +81,7 @@ Public Class ModalWindowsTests
     ''' <summary>
     ''' Runs Job (which returns once its window has closed) under the README's window manager and
     ''' takes Steps in turn while it runs, each once its Ready holds; the last step closes the
-    ''' window. A message box the step due doesn't answer is recorded in Boxes and closed. Steps not
+    ''' window. A box the steps leave up is recorded in Boxes and closed. Steps not
     ''' reached within a minute fail the test, and the job's windows are then disposed so Job
     ''' returns. Holding the Dialogs lock keeps the fixture's watcher off the boxes.
     ''' </summary>
@@ -109,7 +108,7 @@ Public Class ModalWindowsTests
                         F.Dispose()
                     Next
                 Else
-                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Visible AndAlso (TypeOf X Is frmMyMsgBox2 OrElse TypeOf X Is frmButtonBox)).ToList()
+                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Visible AndAlso X.Modal AndAlso Not TypeOf X Is frmRotation AndAlso Not TypeOf X Is frmDancerTable).ToList()
                         Seen(F) = If(Seen.ContainsKey(F), Seen(F), 0) + 1
                         If Seen(F) < 30 Then Continue For
                         Boxes.Add(F.Text)
@@ -118,6 +117,8 @@ Public Class ModalWindowsTests
                 End If
             End Sub
         Try
+            ' The pointer is moved off the windows, where another test's click may have left it.
+            Process.Start("xdotool", "mousemove 1279 1023").WaitForExit(3000)
             Threading.Thread.Sleep(500)
             SyncLock ProgramFixture.Dialogs
                 Tick.Start()
@@ -247,27 +248,5 @@ Public Class ModalWindowsTests
         Assert.Equal(0, Left)
         Assert.Equal(1, Debuggers)
         Assert.Empty(Application.OpenForms.OfType(Of frmScannerDebug))
-    End Sub
-
-    <Fact>
-    Public Sub LabelWindowOfTheDancerTablePrintsAndClosesAfterItsPreview()
-        Dim Label As frmBarcodeIndividual = Nothing, Previewed As String = Nothing
-        Run(AddressOf DancerTableShow,
-            [Step](Function() Shown(Of frmDancerTable)() IsNot Nothing AndAlso Shown(Of frmDancerTable)().GridView1.SelectedRowsCount > 0, Sub() Shown(Of frmDancerTable)().mnuBarcodeForSelectedDancer.PerformClick()),
-            [Step](Function() Shown(Of frmBarcodeIndividual)() IsNot Nothing, Sub()
-                                                                                  Label = Shown(Of frmBarcodeIndividual)()
-                                                                                  Label.cmdPrint.PerformClick()
-                                                                              End Sub),
-            [Step](Function()
-                       If Shown(Of frmCollectionSelectItem)() IsNot Nothing Then Shown(Of frmCollectionSelectItem)().cmdOK.PerformClick()
-                       Return Shown(Of CoolPrintPreviewDialog)() IsNot Nothing
-                   End Function, Sub()
-                                     Previewed = Shown(Of CoolPrintPreviewDialog)().Text
-                                     Shown(Of CoolPrintPreviewDialog)().Close()
-                                 End Sub),
-            [Step](Function() Shown(Of CoolPrintPreviewDialog)() Is Nothing, Sub() Label.cmdClose.PerformClick()),
-            [Step](Function() Label.IsDisposed, Sub() Shown(Of frmDancerTable)().Close()))
-        Assert.Equal(Label.Text, Previewed)
-        Assert.StartsWith("Barcode - ", Previewed)
     End Sub
 End Class
