@@ -2,8 +2,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Windows opened from the rotation window (issue 27): the rotation window as frmMain opens it,
-''' under the window manager of the README's start, and the tip display and scanner debugger it
-''' opens, each closed through its own path.
+''' under the window manager of the README's start, and the windows it
+''' opens (tip display, scanner debugger, label window), each closed through its own path.
 ''' </summary>
 <Collection("Program")>
 Public Class ModalWindowsTests
@@ -248,5 +248,28 @@ Public Class ModalWindowsTests
         Assert.Equal(0, Left)
         Assert.Equal(1, Debuggers)
         Assert.Empty(Application.OpenForms.OfType(Of frmScannerDebug))
+    End Sub
+    <Fact>
+    Public Sub LabelWindowPrintsAndClosesAfterItsPreview()
+        Dim Label As frmBarcodeIndividual = Nothing, Previewed As String = Nothing
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub()
+                                                              XtraGridRout1X.XtraGridSelectByArrayUniqueId(Rotation().GridControl1, {0, DancerInfoRec(1).DancerId}, 1, 1, -1)
+                                                              Rotation().mnuToolsPrintBarcode.PerformClick()
+                                                          End Sub),
+                         [Step](Function() Shown(Of frmBarcodeIndividual)() IsNot Nothing, Sub()
+                                                                                              Label = Shown(Of frmBarcodeIndividual)()
+                                                                                              Label.cmdPrint.PerformClick()
+                                                                                          End Sub),
+                         [Step](Function()
+                                    ' The printer is asked for once, where none was chosen before.
+                                    If Shown(Of frmCollectionSelectItem)() IsNot Nothing Then Shown(Of frmCollectionSelectItem)().cmdOK.PerformClick()
+                                    Return Shown(Of CoolPrintPreviewDialog)() IsNot Nothing
+                                End Function, Sub()
+                                                                                                Previewed = Shown(Of CoolPrintPreviewDialog)().Text
+                                                                                                Shown(Of CoolPrintPreviewDialog)().Close()
+                                                                                            End Sub),
+                         [Step](Function() Shown(Of CoolPrintPreviewDialog)() Is Nothing, Sub() Label.cmdClose.PerformClick()),
+                         [Step](Function() Label.IsDisposed, Sub() Rotation().Close()))
+        Assert.Equal(Label.Text, Previewed)
     End Sub
 End Class
