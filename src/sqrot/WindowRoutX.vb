@@ -113,8 +113,15 @@ Module WindowRoutX
             If C Is Nothing OrElse TypeOf C Is ToolStrip OrElse TypeOf C.TopLevelControl IsNot Form OrElse CType(C.TopLevelControl, Form).Modal Then Return False
             Select Case m.Msg
                 Case &H201, &H204, &H207
+                    ' Closed as Escape closes them, and once more on the menu bar, so that it leaves its menu mode.
                     For Each Open As ToolStripDropDown In Menus.Where(Function(D) D.Visible).Reverse().ToList()
-                        Open.Close(ToolStripDropDownCloseReason.AppClicked)
+                        Dim Bar As ToolStrip = Open
+                        Do While TypeOf Bar Is ToolStripDropDown AndAlso CType(Bar, ToolStripDropDown).OwnerItem IsNot Nothing
+                            Bar = CType(Bar, ToolStripDropDown).OwnerItem.Owner
+                        Loop
+                        For Each Target As ToolStrip In {Open, Bar}
+                            Target.PreProcessControlMessage(Message.Create(Target.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+                        Next
                     Next
                 Case &H100 To &H108
                     Dim Menu As ToolStripDropDown = Menus.LastOrDefault(Function(D) D.Visible)
