@@ -26,7 +26,7 @@ Public Class DancerTableTests
     End Function
 
     ''' <summary>The dancer table as SQROTX.DancerTableShow opens it; its first load (on a timer) ends by showing the selection.</summary>
-    Private Shared Function DancerTable() As frmDancerTable
+    Friend Shared Function DancerTable() As frmDancerTable
         Dim Frm As frmDancerTable = Opened(New frmDancerTable With {.DesiredSelectId = -1, .SelectForAddFlag = False, .IgnoreRotationId = -1})
         Dim Until As Date = Now.AddSeconds(5)
         Do While Frm.lblUniqueId.Text.Length = 0 AndAlso Now < Until
@@ -35,7 +35,7 @@ Public Class DancerTableTests
         Return Frm
     End Function
 
-    Private Shared Sub Pump(ByVal Ms As Integer)
+    Friend Shared Sub Pump(ByVal Ms As Integer)
         Dim Until As Date = Now.AddMilliseconds(Ms)
         Do While Now < Until
             Application.DoEvents()
@@ -47,7 +47,7 @@ Public Class DancerTableTests
     ''' Runs Job, giving each modal box it opens to Answer, NBoxes boxes in all; the fixture's
     ''' watcher leaves a box up one tick for this, and closes the others.
     ''' </summary>
-    Private Shared Sub Answering(ByVal NBoxes As Integer, ByVal Answer As Action(Of Form), ByVal Job As Action)
+    Friend Shared Sub Answering(ByVal NBoxes As Integer, ByVal Answer As Action(Of Form), ByVal Job As Action)
         Dim Seen As New List(Of Form)
         Dim Tick As New Timer With {.Interval = 1}
         AddHandler Tick.Tick,
@@ -70,13 +70,13 @@ Public Class DancerTableTests
     End Sub
 
     ''' <summary>Types Text into the box's empty text field (if given), then clicks the button Caption.</summary>
-    Private Shared Sub Reply(ByVal Box As Form, ByVal Caption As String, Optional ByVal Text As String = Nothing)
+    Friend Shared Sub Reply(ByVal Box As Form, ByVal Caption As String, Optional ByVal Text As String = Nothing)
         Dim Controls As List(Of Control) = All(Box).ToList()
         If Text IsNot Nothing Then Controls.First(Function(C) (TypeOf C Is ComboBox OrElse TypeOf C Is TextBox) AndAlso C.Text = "").Text = Text
         CType(Controls.First(Function(C) TypeOf C Is Button AndAlso C.Text.Replace("&", "").Trim = Caption), Button).PerformClick()
     End Sub
 
-    Private Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
+    Friend Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
         Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All(X)))
     End Function
 
@@ -85,7 +85,7 @@ Public Class DancerTableTests
     End Sub
 
     ''' <summary>Field of the rows of Table that match Where, in key order.</summary>
-    Private Shared Function Column(ByVal Field As String, ByVal Where As String, Optional ByVal Table As String = "DancerTable") As String()
+    Friend Shared Function Column(ByVal Field As String, ByVal Where As String, Optional ByVal Table As String = "DancerTable") As String()
         Dim Err As Boolean
         Dim Values As New List(Of String)
         Dim Rs As dao.Recordset = RecordsetOpenSql(RotationDatabase, "SELECT * FROM " & Table & " WHERE " & Where & " ORDER BY 1", Err, 0)

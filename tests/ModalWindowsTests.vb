@@ -7,65 +7,18 @@ Imports System.Windows.Forms
 ''' </summary>
 <Collection("Program")>
 Public Class ModalWindowsTests
-    Private RotationId As Integer
+    Private ReadOnly RotationId As Integer
     Private ReadOnly Tag As String = "W" & Guid.NewGuid.ToString("N").Substring(0, 6)
     Private ReadOnly LogBefore As String
     ''' <summary>The message boxes a job raised that no step answered.</summary>
     Private Shared ReadOnly Boxes As New List(Of String)
 
     Public Sub New(Fixture As ProgramFixture)
-        If MasterImageList Is Nothing Then MasterImageList = New ImageList
-        If GifImageList Is Nothing Then GifImageList = New ImageList
-        For I = MasterImageList.Images.Count To 200
-            MasterImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
-        For I = GifImageList.Images.Count To 40
-            GifImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
+        RotationTests.BlankImageLists()
         LogBefore = ProgramFixture.ErrorLog()
         Boxes.Clear()
-        NewRotation()
-    End Sub
-
-    ''' <summary>A rotation of eight boys and eight girls, all ready, the first eight dancing star tip A; it becomes the current one.</summary>
-    Private Sub NewRotation()
-        Dim Err As Boolean
-        Dim Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotationTable", Err, 0)
-        Rs.AddNew()
-        RsUpdate_Text(Rs, "Description", Tag)
-        For Each F In {"TipOffset", "NumDancers", "NumTips"}
-            RsUpdate_Int32(Rs, F, 0)
-        Next
-        For Each F In {"SaveDancerId", "WebRotationId"}
-            RsUpdate_Int32(Rs, F, -1)
-        Next
-        RsUpdate_Int32(Rs, "SquareN", 1)
-        RsUpdate_Text(Rs, "WebPassword", "")
-        RotationId = RsGet_Int32OrNegOne(Rs, "RotationId")
-        Rs.Update()
-        DatabaseRout2X.RecordsetClose(Rs)
-        Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "DancerTable", Err, 0)
-        Dim Rd = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotDancerTable", Err, 0)
-        For I = 1 To 16
-            Dim Name As String = If(I Mod 2 = 1, "Boy ", "Girl ") & Tag & I.ToString("00")
-            Rs.AddNew()
-            RsUpdate_Text(Rs, "FirstName", Name.Split(" "c)(0))
-            RsUpdate_Text(Rs, "LastName", Name.Split(" "c)(1))
-            Rd.AddNew()
-            RsUpdate_Int32(Rd, "DancerId", RsGet_Int32OrNegOne(Rs, "DancerId"))
-            Rs.Update()
-            RsUpdate_Int32(Rd, "RotationId", RotationId)
-            RsUpdate_Int32(Rd, "Status", STATUS_READY)
-            RsUpdate_Int32(Rd, "PartnerDancerId", -1)
-            RsUpdate_Boolean(Rd, "WillDanceWithSingle", True)
-            RsUpdate_Boolean(Rd, "DancesStarTipA", I <= 8)
-            RsUpdate_Text(Rd, "SingleName", Name)
-            RsUpdate_Int32(Rd, "Role", If(I Mod 2 = 1, ROLE_BOY, ROLE_GIRL))
-            Rd.Update()
-        Next
-        DatabaseRout2X.RecordsetClose(Rs)
-        DatabaseRout2X.RecordsetClose(Rd)
-        RegistryWriteInt32("DynamicRotationId", RotationId)
+        ' All ready, the first eight dancing star tip A.
+        RotationId = TipDisplayTests.NewRotation(Tag, 0, 8)
     End Sub
 
     ''' <summary>A step of a job: once Ready holds, Act runs (and may open a window that a later step answers).</summary>

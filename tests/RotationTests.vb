@@ -11,15 +11,7 @@ Public Class RotationTests
     Private ReadOnly DancerIds(16) As Integer
 
     Public Sub New(Fixture As ProgramFixture)
-        ' The image lists frmMain hands over, if its loading has not set them (blank images).
-        If MasterImageList Is Nothing Then MasterImageList = New ImageList
-        If GifImageList Is Nothing Then GifImageList = New ImageList
-        For I = MasterImageList.Images.Count To 200
-            MasterImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
-        For I = GifImageList.Images.Count To 40
-            GifImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
+        BlankImageLists()
         Dim Err As Boolean
         Dim Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotationTable", Err, 0)
         Rs.AddNew()
@@ -59,7 +51,19 @@ Public Class RotationTests
         RegistryWriteInt32("DynamicRotationId", RotationId)
     End Sub
 
-    Private Shared Sub Pump(Milliseconds As Integer)
+    ''' <summary>The image lists frmMain hands over, if its loading has not set them (blank images).</summary>
+    Friend Shared Sub BlankImageLists()
+        If MasterImageList Is Nothing Then MasterImageList = New ImageList
+        If GifImageList Is Nothing Then GifImageList = New ImageList
+        For I = MasterImageList.Images.Count To 200
+            MasterImageList.Images.Add(New Drawing.Bitmap(16, 16))
+        Next
+        For I = GifImageList.Images.Count To 40
+            GifImageList.Images.Add(New Drawing.Bitmap(16, 16))
+        Next
+    End Sub
+
+    Friend Shared Sub Pump(Milliseconds As Integer)
         Dim Until As Date = Date.Now.AddMilliseconds(Milliseconds)
         While Date.Now < Until
             Application.DoEvents()

@@ -59,7 +59,7 @@ Public Class RotationToolsTests
     End Function
 
     ''' <summary>Pumps messages until Done, for at most Seconds.</summary>
-    Private Shared Function WaitFor(Done As Func(Of Boolean), Optional Seconds As Integer = 10) As Boolean
+    Friend Shared Function WaitFor(Done As Func(Of Boolean), Optional Seconds As Integer = 10) As Boolean
         Dim Until As Date = Now.AddSeconds(Seconds)
         Do Until Done() OrElse Now > Until
             Application.DoEvents()

@@ -50,16 +50,6 @@ Public Class ScannerTests
         Return SqrotDatabaseX.DancerGetStatus(CInt(RegistryReadInt32("DynamicRotationId", -1)), DancerId)
     End Function
 
-    ''' <summary>Pumps messages until Done, for at most Seconds.</summary>
-    Private Shared Function WaitFor(Done As Func(Of Boolean), Optional Seconds As Integer = 10) As Boolean
-        Dim Until As Date = Now.AddSeconds(Seconds)
-        Do Until Done() OrElse Now > Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return Done()
-    End Function
-
     ''' <summary>
     ''' Types Text ("^" is Ctrl+J, vbCr is Enter) as Mono hands an X keyboard's keys to the message
     ''' filters: WM_KEYDOWN then WM_KEYUP, the Windows key code in wParam, the X key code in lParam,
@@ -90,7 +80,7 @@ Public Class ScannerTests
         FormScannerPopup.Show()
         Dim F As New frmRotation
         F.Show()
-        Assert.True(WaitFor(Function() NumberOfDancers = 4 AndAlso DancerInfoRec(1).DancerId = Ids(1)), "the rotation did not load")
+        Assert.True(RotationToolsTests.WaitFor(Function() NumberOfDancers = 4 AndAlso DancerInfoRec(1).DancerId = Ids(1)), "the rotation did not load")
         CType(If(Terminator = 1, F.mnuScanCodeCtrlJ, F.mnuScanCodeCR), ToolStripMenuItem).PerformClick()
         F.mnuScannerReadyAbsent.PerformClick()
         F.mnuScannerOn.PerformClick()
@@ -100,7 +90,7 @@ Public Class ScannerTests
     Private Sub Close(F As frmRotation)
         F.mnuScannerOff.PerformClick()
         F.Close()
-        WaitFor(Function() F.IsDisposed, 5)
+        RotationToolsTests.WaitFor(Function() F.IsDisposed, 5)
         FormScannerPopup.Dispose()
         FormScannerPopup = Nothing
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
@@ -119,13 +109,13 @@ Public Class ScannerTests
         Dim F As frmRotation = Opened(1)
         Try
             Typed(F, Card(1))
-            Assert.True(WaitFor(Function() StatusOf(Ids(1)) = STATUS_ABSENT), "the card did not mark the dancer absent")
-            Assert.True(WaitFor(Function() FormScannerPopup.RichTextBox1.Text.Contains("Scan1 Dancer  -->  Absent")), FormScannerPopup.RichTextBox1.Text)
+            Assert.True(RotationToolsTests.WaitFor(Function() StatusOf(Ids(1)) = STATUS_ABSENT), "the card did not mark the dancer absent")
+            Assert.True(RotationToolsTests.WaitFor(Function() FormScannerPopup.RichTextBox1.Text.Contains("Scan1 Dancer  -->  Absent")), FormScannerPopup.RichTextBox1.Text)
             ' "Sitout" (Z115), then the dancer it is for.
             Typed(F, "/Z115^")
             Typed(F, Card(3))
-            Assert.True(WaitFor(Function() StatusOf(Ids(3)) = STATUS_SITOUT_BY_REQUEST), "the function code did not set the next scanned dancer")
-            Assert.True(WaitFor(Function() FormScannerPopup.RichTextBox1.Text.Contains("Scan3 Dancer  -->  Sitout by Request")), FormScannerPopup.RichTextBox1.Text)
+            Assert.True(RotationToolsTests.WaitFor(Function() StatusOf(Ids(3)) = STATUS_SITOUT_BY_REQUEST), "the function code did not set the next scanned dancer")
+            Assert.True(RotationToolsTests.WaitFor(Function() FormScannerPopup.RichTextBox1.Text.Contains("Scan3 Dancer  -->  Sitout by Request")), FormScannerPopup.RichTextBox1.Text)
             Assert.Equal({STATUS_ABSENT, STATUS_READY, STATUS_SITOUT_BY_REQUEST, STATUS_READY}, Ids.Skip(1).Select(AddressOf StatusOf))
         Finally
             Close(F)
@@ -153,7 +143,7 @@ Public Class ScannerTests
                     Tick.Start()
                     ' Global ID 255: GGGG 00FF and its check digits.
                     Typed(F, "/Z300FF00255" & vbCr)
-                    Assert.True(WaitFor(Function() Seen.Count >= 3 AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(X) X.Modal)), String.Join(" | ", Texts))
+                    Assert.True(RotationToolsTests.WaitFor(Function() Seen.Count >= 3 AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(X) X.Modal)), String.Join(" | ", Texts))
                 End SyncLock
             End Using
             Assert.Equal({"Global dancer not found", "Global Database - Add Dancer - GID: 255", "Global dancer not found"}, Texts)
@@ -170,7 +160,7 @@ Public Class ScannerTests
             Typed(F, Card(2).TrimEnd("^"c) & vbCr)
             F.mnuScannerReset.PerformClick()
             Typed(F, Card(4))
-            Assert.True(WaitFor(Function() StatusOf(Ids(4)) = STATUS_ABSENT), "the card after the reset was not read")
+            Assert.True(RotationToolsTests.WaitFor(Function() StatusOf(Ids(4)) = STATUS_ABSENT), "the card after the reset was not read")
             Assert.Equal(STATUS_READY, StatusOf(Ids(2)))
         Finally
             Close(F)
@@ -196,10 +186,10 @@ Public Class ScannerTests
                     Try
                         F.mnuScannerOn.PerformClick()
                         F.mnuScannerDebuggerOn.PerformClick()
-                        WaitFor(Function() False, 1)
+                        RotationToolsTests.WaitFor(Function() False, 1)
                         Console.SetOut(Written)
                         F.mnuScannerReset.PerformClick()
-                        WaitFor(Function() False, 1)
+                        RotationToolsTests.WaitFor(Function() False, 1)
                         DebugText = Application.OpenForms.OfType(Of frmScannerDebug).Single().RichTextBox1.Text
                     Finally
                         Console.SetOut(Out)

@@ -17,14 +17,6 @@ Public Class SmallFaultsTests
         LogBefore = ProgramFixture.ErrorLog()
     End Sub
 
-    Private Shared Sub Pump(ByVal Milliseconds As Integer)
-        Dim Until As Date = Date.Now.AddMilliseconds(Milliseconds)
-        While Date.Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     ''' <summary>A rotation written as the program writes one (RotationRecWrite, key from the table).</summary>
     Private Shared Function RotationAdd(ByVal Description As String) As Integer
         DataStructuresX.RotationRecWrite(New DataStructuresX.RotationRecord With {.RotationId = -1, .Description = Description,
@@ -64,7 +56,7 @@ Public Class SmallFaultsTests
         RegistryWriteInt32("DynamicRotationId", Friday)
         Dim F As New frmRotation
         F.Show()
-        Pump(1500)
+        RotationTests.Pump(1500)
         Try
             ' Another rotation opened (as File > Open rotation does) goes first.
             GetType(frmRotation).GetMethod("MeRotationSwitch", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, {Saturday})
@@ -74,7 +66,7 @@ Public Class SmallFaultsTests
             Assert.Equal(Friday, F.CurRotationRec.RotationId)
         Finally
             F.Close()
-            Pump(300)
+            RotationTests.Pump(300)
         End Try
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
@@ -130,12 +122,12 @@ Public Class SmallFaultsTests
         Dim Kept As String = File.ReadAllText(Page)
         Dim DialogsBefore As Integer = ProgramFixture.Dialogs.Count
         ProgramFixture.MainWindow().mnuUpgradeProgramFromWeb.PerformClick()
-        Pump(1000)
+        RotationTests.Pump(1000)
         File.WriteAllText(Page, "10.0.1")
         Try
             ' The offer is declined (its box closed), so nothing is downloaded.
             ProgramFixture.MainWindow().mnuUpgradeProgramFromWeb.PerformClick()
-            Pump(1000)
+            RotationTests.Pump(1000)
         Finally
             File.WriteAllText(Page, Kept)
         End Try

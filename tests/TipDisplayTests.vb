@@ -13,19 +13,17 @@ Public Class TipDisplayTests
     Private ReadOnly LogBefore As String
 
     Public Sub New(Fixture As ProgramFixture)
-        If MasterImageList Is Nothing Then MasterImageList = New ImageList
-        If GifImageList Is Nothing Then GifImageList = New ImageList
-        For I = MasterImageList.Images.Count To 200
-            MasterImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
-        For I = GifImageList.Images.Count To 40
-            GifImageList.Images.Add(New Drawing.Bitmap(16, 16))
-        Next
+        RotationTests.BlankImageLists()
         LogBefore = ProgramFixture.ErrorLog()
     End Sub
 
-    ''' <summary>A rotation of eight boys and eight girls without partners, the last NAbsent dancers absent; it becomes the current one.</summary>
-    Private Sub NewRotation(NAbsent As Integer)
+    ''' <summary>
+    ''' A rotation of eight boys and eight girls without partners, the last NAbsent dancers absent;
+    ''' it becomes the current one and its id is returned. With NStarTipA given, the first NStarTipA
+    ''' dancers dance star tip A and the others don't.
+    ''' </summary>
+    Friend Shared Function NewRotation(Tag As String, NAbsent As Integer, Optional NStarTipA As Integer = -1) As Integer
+        Dim RotationId As Integer
         Dim Err As Boolean
         Dim Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "RotationTable", Err, 0)
         Rs.AddNew()
@@ -55,6 +53,7 @@ Public Class TipDisplayTests
             RsUpdate_Int32(Rd, "Status", If(I > 16 - NAbsent, STATUS_ABSENT, STATUS_READY))
             RsUpdate_Int32(Rd, "PartnerDancerId", -1)
             RsUpdate_Boolean(Rd, "WillDanceWithSingle", True)
+            If NStarTipA >= 0 Then RsUpdate_Boolean(Rd, "DancesStarTipA", I <= NStarTipA)
             RsUpdate_Text(Rd, "SingleName", Name)
             RsUpdate_Int32(Rd, "Role", If(I Mod 2 = 1, ROLE_BOY, ROLE_GIRL))
             Rd.Update()
@@ -62,30 +61,23 @@ Public Class TipDisplayTests
         DatabaseRout2X.RecordsetClose(Rs)
         DatabaseRout2X.RecordsetClose(Rd)
         RegistryWriteInt32("DynamicRotationId", RotationId)
-    End Sub
-
-    Private Shared Sub Pump(Milliseconds As Integer)
-        Dim Until As Date = Date.Now.AddMilliseconds(Milliseconds)
-        While Date.Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
+        Return RotationId
+    End Function
 
     ''' <summary>The rotation window of the current rotation, shown, with its first tip generated.</summary>
     Private Function RotationWithTip(NAbsent As Integer) As frmRotation
-        NewRotation(NAbsent)
+        RotationId = NewRotation(Tag, NAbsent)
         Dim F As New frmRotation
         F.Show()
-        Pump(1500)
+        RotationTests.Pump(1500)
         F.mnuTipGenerate.PerformClick()
-        Pump(500)
+        RotationTests.Pump(500)
         Return F
     End Function
 
     Private Shared Sub CloseAll(F As Form)
         F.Close()
-        Pump(300)
+        RotationTests.Pump(300)
         F.Dispose()
     End Sub
 
@@ -190,7 +182,7 @@ Public Class TipDisplayTests
             Dim D As frmTipDisplay = Application.OpenForms.OfType(Of frmTipDisplay).Single
             AssertShows(D, 1)
             D.TipDispGenerateNextTip(0)
-            Pump(500)
+            RotationTests.Pump(500)
             Assert.Equal(2, NumberOfTips)
             AssertShows(D, 2)
             D.mnuTipChangePrevious.PerformClick()
@@ -241,7 +233,7 @@ Public Class TipDisplayTests
         Try
             ' Back in the rotation window, as when the tip display is closed.
             Application.OpenForms.OfType(Of frmTipDisplay).Single.mnuClose.PerformClick()
-            Pump(300)
+            RotationTests.Pump(300)
             Dim Late = TipInDatabase(1).Where(Function(P) P.Value(0) = -2).Select(Function(P) P.Key).ToList
             Assert.Equal(8, Late.Count)
             Answering(Sub() F.mnuAddASquareToATip.PerformClick(),
@@ -274,7 +266,7 @@ Public Class TipDisplayTests
             Dim D As frmTipDisplay = Application.OpenForms.OfType(Of frmTipDisplay).Single
             D.TipDispGenerateNextTip(0)
             D.mnuClose.PerformClick()
-            Pump(300)
+            RotationTests.Pump(300)
             Dim Tips = {TipInDatabase(1), TipInDatabase(2)}
             Dim Names As Dictionary(Of Integer, String) = DancerNames()
             Dim Together = Function(A As Integer, B As Integer, What As Integer) Tips.Count(Function(T) T(A)(0) > 0 AndAlso T(A)(0) = T(B)(0) AndAlso (What = 0 OrElse T(A)(1) = B))
@@ -321,7 +313,7 @@ Public Class TipDisplayTests
 
     <Fact>
     Public Sub BarcodeSheetOfTheRotationPrintsOneLabelPerDancer()
-        NewRotation(2)
+        RotationId = NewRotation(Tag, 2)
         Dim Home As String = File.ReadLines("/etc/passwd").First(Function(L) L.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
         Dim PdfFolder As String = Path.Combine(Home, "PDF")
         Dim Before As String() = If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf"), {})
@@ -346,7 +338,7 @@ Public Class TipDisplayTests
             End Sub
         Dim F As New frmRotation
         F.Show()
-        Pump(1500)
+        RotationTests.Pump(1500)
         Try
             Answering(Sub() F.mnuBarcodes.PerformClick(),
                       New Dictionary(Of String, Action(Of Form)) From {
