@@ -80,7 +80,14 @@ Public Class ProgramFixture
         Return If(File.Exists(P), File.ReadAllText(P), "")
     End Function
 
+    ''' <summary>
+    ''' At the end of the run the watcher ticks once more and stops, and the registry's pending
+    ''' flushes are let run, so the timer thread has no re-sort left: Mono aborting it mid-sort as
+    ''' the test domain unloads hangs the run.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        Watcher.Change(0, Timeout.Infinite)
+        Thread.Sleep(3500)
     End Sub
 End Class
 
