@@ -35,7 +35,7 @@ Public Class DancerTableTests
         Return Frm
     End Function
 
-    Friend Shared Sub Pump(ByVal Ms As Integer)
+    Private Shared Sub Pump(ByVal Ms As Integer)
         Dim Until As Date = Now.AddMilliseconds(Ms)
         Do While Now < Until
             Application.DoEvents()
@@ -76,7 +76,7 @@ Public Class DancerTableTests
         CType(Controls.First(Function(C) TypeOf C Is Button AndAlso C.Text.Replace("&", "").Trim = Caption), Button).PerformClick()
     End Sub
 
-    Friend Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
+    Private Shared Function All(ByVal C As Control) As IEnumerable(Of Control)
         Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All(X)))
     End Function
 

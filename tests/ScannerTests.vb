@@ -186,10 +186,10 @@ Public Class ScannerTests
                     Try
                         F.mnuScannerOn.PerformClick()
                         F.mnuScannerDebuggerOn.PerformClick()
-                        RotationToolsTests.WaitFor(Function() False, 1)
+                        RotationTests.Pump(1000)
                         Console.SetOut(Written)
                         F.mnuScannerReset.PerformClick()
-                        RotationToolsTests.WaitFor(Function() False, 1)
+                        RotationTests.Pump(1000)
                         DebugText = Application.OpenForms.OfType(Of frmScannerDebug).Single().RichTextBox1.Text
                     Finally
                         Console.SetOut(Out)

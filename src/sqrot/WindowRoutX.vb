@@ -79,7 +79,7 @@ Module WindowRoutX
             AddHandler Owner.Activated, HandOn
             Frm.Show()
             Do Until Frm.IsDisposed
-                Application.DoEvents()
+                DoEvents()
                 Threading.Thread.Sleep(10)
             Loop
         Catch ex As Exception

@@ -18,15 +18,15 @@ Partial Friend Class frmRotation
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal Disposing As Boolean)
-        ' The component list is released only on an explicit Dispose, not from the finalizer.
+        ' The component list and the base form are released only on an explicit Dispose, not from the
+        ' finalizer: Form.Dispose takes the forms it owns (label windows, the scanner debugger) from it,
+        ' which touches windows that may be gone by then.
         If Disposing Then
             If components IsNot Nothing Then
                 components.Dispose()
             End If
+            MyBase.Dispose(Disposing)
         End If
-        ' Not from the finalizer either: Form.Dispose takes the forms it owns (label windows, the scanner
-        ' debugger) from it, which touches windows that may be gone by then.
-        If Disposing Then MyBase.Dispose(Disposing)
     End Sub
 
     'Required by the Windows Form Designer
