@@ -184,6 +184,25 @@ Public Class ModalWindowsTests
         Assert.Equal(3, NumTipsInDatabase())
     End Sub
 
+    ''' <summary>Issue 35: a notice from a window shown as a dialog is modal and stays until it is closed.</summary>
+    <Fact>
+    Public Sub ANoticeFromTheRotationWindowStaysUntilItIsClosed()
+        Dim Modal As Boolean, Left As Integer = -1
+        InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuToolsSetAllCoupleNamesToTheirDefault.PerformClick()),
+                         [Step](Function() Box("Confirm Default Couple Names") IsNot Nothing, Sub() Box("Confirm Default Couple Names").cmdButton1.PerformClick()),
+                         [Step](Function() Shown(Of frmNotification)() IsNot Nothing, Sub()
+                                                                                         Modal = Shown(Of frmNotification)().Modal
+                                                                                         Shown(Of frmNotification)().Close()
+                                                                                     End Sub),
+                         [Step](AddressOf RotationLoaded, Sub()
+                                                              Left = Application.OpenForms.OfType(Of frmNotification).Count(Function(F) F.Visible)
+                                                              Rotation().Close()
+                                                          End Sub))
+        Assert.True(Modal)
+        Assert.Equal(0, Left)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
     <Fact>
     Public Sub ScannerDebuggerOffClosesItAndOnAgainShowsOne()
         Dim Left As Integer = -1, Debuggers As Integer = -1

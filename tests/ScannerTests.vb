@@ -168,7 +168,7 @@ Public Class ScannerTests
     End Sub
 
     ''' <summary>
-    ''' The window opened as the program opens it (frmMain.OpenRotationWindow, ShowDialog), so the
+    ''' The window opened as the program opens it (frmMain.OpenRotationWindow), so the
     ''' reset's notice is modal too. Mono writes X11 errors to the console.
     ''' </summary>
     <Fact>

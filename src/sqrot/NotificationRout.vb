@@ -22,9 +22,9 @@ Public Module NotificationRout
                 .OptionMask = OptionMask
 
                 If Not (OwnerForm Is Nothing) Then
-                    ' Bit 2, or an owner that is itself modal, makes the notice modal. ShowDialog
-                    ' then blocks until the notice closes.
-                    If ((OptionMask And 2) = 0) AndAlso (OwnerForm.Modal = False) Then
+                    ' Bit 2, or an owner that is itself modal (or shown with WindowShowAsDialog),
+                    ' makes the notice modal. ShowDialog then blocks until the notice closes.
+                    If ((OptionMask And 2) = 0) AndAlso (FormIsModal(OwnerForm) = False) Then
                         .Show(OwnerForm)
                     Else
                         .ShowDialog(OwnerForm)
@@ -33,7 +33,7 @@ Public Module NotificationRout
                     ' With no owner and no active form, nothing is shown.
                     Dim ActiveFormTemp As Form = Form.ActiveForm()
                     If Not (ActiveFormTemp Is Nothing) Then
-                        If ((OptionMask And 2) = 0) AndAlso (ActiveFormTemp.Modal = False) Then
+                        If ((OptionMask And 2) = 0) AndAlso (FormIsModal(ActiveFormTemp) = False) Then
                             .Show(ActiveFormTemp)
                         Else
                             .ShowDialog(ActiveFormTemp)

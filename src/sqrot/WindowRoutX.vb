@@ -76,6 +76,7 @@ Module WindowRoutX
             If PumpDepth = 0 Then Application.AddMessageFilter(Pump)
             PumpDepth += 1
             Owner.Enabled = False
+            ShownAsDialog.Add(Frm)
             AddHandler Owner.Activated, HandOn
             Frm.Show()
             Do Until Frm.IsDisposed
@@ -85,6 +86,7 @@ Module WindowRoutX
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
+        ShownAsDialog.Remove(Frm)
         RemoveHandler Owner.Activated, HandOn
         PumpDepth -= 1
         If PumpDepth = 0 Then Application.RemoveMessageFilter(Pump)
@@ -94,6 +96,14 @@ Module WindowRoutX
 
     Private ReadOnly Pump As New ModelessLoopFilter
     Private PumpDepth As Integer
+    Private ReadOnly ShownAsDialog As New List(Of Form)
+
+    ''' <summary>
+    ''' Form.Modal, True also for a form shown with WindowShowAsDialog.
+    ''' </summary>
+    Public Function FormIsModal(ByVal Frm As Form) As Boolean
+        Return Frm.Modal OrElse ShownAsDialog.Contains(Frm)
+    End Function
 
     ''' <summary>
     ''' What a form's message loop does and DoEvents leaves out, for the forms no modal loop serves:

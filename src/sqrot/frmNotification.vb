@@ -92,9 +92,9 @@ Public Class frmNotification
     End Sub
 
     '================================================================================
-    Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        ' Only a notice still shown is closed. Under Mono, destroying the window of a closed notice
-        ' raises LostFocus again, and a Close then would destroy it twice (X11 BadWindow).
+    Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+        ' Closes once another window is activated. Under Mono, LostFocus comes as soon as the notice
+        ' is shown, and again while its window is destroyed. Only a notice still shown is closed.
         If Me.Visible Then Me.Close()
     End Sub
 
