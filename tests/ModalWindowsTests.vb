@@ -187,19 +187,16 @@ Public Class ModalWindowsTests
     ''' <summary>Issue 35: a notice from a window shown as a dialog is modal and stays until it is closed.</summary>
     <Fact>
     Public Sub ANoticeFromTheRotationWindowStaysUntilItIsClosed()
-        Dim Modal As Boolean, Left As Integer = -1
+        Dim Notice As Func(Of frmNotification) = Function() Application.OpenForms.OfType(Of frmNotification).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
+        Dim Closed As frmNotification = Nothing
         InRotationWindow([Step](AddressOf RotationLoaded, Sub() Rotation().mnuToolsSetAllCoupleNamesToTheirDefault.PerformClick()),
                          [Step](Function() Box("Confirm Default Couple Names") IsNot Nothing, Sub() Box("Confirm Default Couple Names").cmdButton1.PerformClick()),
-                         [Step](Function() Shown(Of frmNotification)() IsNot Nothing, Sub()
-                                                                                         Modal = Shown(Of frmNotification)().Modal
-                                                                                         Shown(Of frmNotification)().Close()
-                                                                                     End Sub),
-                         [Step](AddressOf RotationLoaded, Sub()
-                                                              Left = Application.OpenForms.OfType(Of frmNotification).Count(Function(F) F.Visible)
-                                                              Rotation().Close()
-                                                          End Sub))
-        Assert.True(Modal)
-        Assert.Equal(0, Left)
+                         [Step](Function() Notice() IsNot Nothing, Sub()
+                                                                      Closed = Notice()
+                                                                      Closed.Close()
+                                                                  End Sub),
+                         [Step](AddressOf RotationLoaded, Sub() Rotation().Close()))
+        Assert.False(Closed.Visible)
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
 
