@@ -92,7 +92,7 @@ Public Class frmNotification
     End Sub
 
     '================================================================================
-    Private Sub Me_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+    Private Sub Me_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
         ' Closes once another window is activated. Under Mono, LostFocus comes as soon as the notice
         ' is shown, and again while its window is destroyed. Only a notice still shown is closed.
         If Me.Visible Then Me.Close()
