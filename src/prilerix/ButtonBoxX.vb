@@ -80,6 +80,7 @@ Module ButtonBoxX
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
 
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          ' Brings the owner back in front once the box is gone.
@@ -121,6 +122,7 @@ Module ButtonBoxX
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
 
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          OwnerFormBringToFront(OwnerForm)
@@ -165,6 +167,7 @@ Module ButtonBoxX
          FrmMB.ShowDialog()   ' Make it a modal form so it will not continue until unload
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          DoEvents()
@@ -209,6 +212,7 @@ Module ButtonBoxX
          FrmMB.ShowDialog()   ' Make it a modal form so it will not continue until unload
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          DoEvents()
@@ -245,6 +249,7 @@ Module ButtonBoxX
          FrmMB.ShowDialog()  'Established modal behavior for the form
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          DoEvents()        ' currently displayed forms are handled
@@ -282,6 +287,7 @@ Module ButtonBoxX
          FrmMB.ShowDialog()  'Established modal behavior for the form
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
+         FrmMB.Dispose()
          FrmMB = Nothing
 
          DoEvents()        ' currently displayed forms are handled
@@ -328,6 +334,7 @@ Module ButtonBoxX
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
 
+         FrmMB.Dispose()
          FrmMB = Nothing
          OwnerFormBringToFront(OwnerForm)
 
@@ -370,6 +377,7 @@ Module ButtonBoxX
 
          SelectedButtonIndex = FrmMB.SelectedButtonIndex          'SelectedButtonIndex is 0 based
 
+         FrmMB.Dispose()
          FrmMB = Nothing
          OwnerFormBringToFront(OwnerForm)
 
