@@ -17,7 +17,7 @@ Module DatabaseRecordCloneRout
         Dim Rst As DAO.Recordset
         Dim NotExist As Boolean
 
-        ' NewId stays -1 when the table is missing or an error occurs first.
+        ' NewId is -1 when the table is missing or an error occurs.
         NewId = -1
         Try
             Rst = DatabaseRout2X.RecordsetOpenTable( _
@@ -87,12 +87,15 @@ Module DatabaseRecordCloneRout
             End With
 
             RecordsetClose(Rst)
+            Rst = Nothing
 
             ' Without bit 8 the key is assigned automatically and can only be read after Update.
             If Not ((OptionMask And 8) <> 0) _
             Then NewId = DbLastAutoIncrementValue( _
                 dbs, TableName, IdFieldName)
         Catch e As Exception
+            NewId = -1
+            If Rst IsNot Nothing Then RecordsetClose(Rst)
             ExceptionMessage(e, "")
         End Try
     End Sub
