@@ -31,6 +31,7 @@ Module DateTimeEditX
                 DateToEdit = dlg.CurDate
             End If
 
+            dlg.Dispose()
             dlg = Nothing
 
         Catch ex As System.Exception
@@ -64,6 +65,7 @@ Module DateTimeEditX
                 DateToEdit = dlg.CurDate
             End If
 
+            dlg.Dispose()
             dlg = Nothing
 
         Catch ex As System.Exception
@@ -104,6 +106,7 @@ Module DateTimeEditX
                 TheDay = dlg.CurDate.Day
             End If
 
+            dlg.Dispose()
             dlg = Nothing
 
         Catch ex As System.Exception
