@@ -117,13 +117,18 @@ Module LaunchFileViewerX
 
 			' An empty extension throws here and returns an empty string.
 			If Not FileExtension.Substring(0, 1) = "." Then FileExtension = "." & FileExtension
-			regKeyValue = regClassesRoot.OpenSubKey(FileExtension.Trim).GetValue("").ToString
+			Using regExtension As Microsoft.Win32.RegistryKey = regClassesRoot.OpenSubKey(FileExtension.Trim)
+				regKeyValue = regExtension.GetValue("").ToString
+			End Using
 
 			regFileType = regFileType.OpenSubKey(regKeyValue & "\shell\open\command")
 
 			' For a command like "C:\App\x.exe" "%1", element 0 is empty and element 1 is the
 			' path. An unquoted command stays whole in element 0 with %1 removed.
-			Dim aryCommand As String() = Split((regFileType.GetValue(Nothing).ToString), Chr(34))
+			Dim aryCommand As String()
+			Using regFileType
+				aryCommand = Split((regFileType.GetValue(Nothing).ToString), Chr(34))
+			End Using
 
 			If aryCommand(0).Trim.Length > 0 Then
 				Return aryCommand(0).Replace("%1", "")
