@@ -256,10 +256,10 @@ Module MYMSGBOXX
 
             ' If this option is set and I have an owner, return yes or no for MDI
             Mdi = False
-            ' MDI placement needs two things: bit 2 of OptionMaskThree, and an owner that is an
-            ' MDI container. An ordinary owner form with that bit set still falls through to the
-            ' plain Owner branch below.
-            If ((OptionMaskThree And 2) <> 0) Then
+            ' MDI placement needs three things: bit 2 of OptionMaskThree, a non-modal request (bit
+            ' 1 of OptionMaskOne), and an owner that is an MDI container. An ordinary owner form
+            ' with that bit set still falls through to the plain Owner branch below.
+            If ((OptionMaskThree And 2) <> 0) AndAlso ((OptionMaskOne And 1) <> 0) Then
                 If (OwnerForm IsNot Nothing) Then
                     If (OwnerForm.IsMdiContainer = True) Then
                         Mdi = True
@@ -406,7 +406,7 @@ Module MYMSGBOXX
 
             ' If this option is set and I have an owner, return yes or no for MDI
             Mdi = False
-            If ((OptionMaskThree And 2) <> 0) Then
+            If ((OptionMaskThree And 2) <> 0) AndAlso ((OptionMaskOne And 1) <> 0) Then
                 If (OwnerForm IsNot Nothing) Then
                     If (OwnerForm.IsMdiContainer = True) Then
                         Mdi = True
