@@ -35,7 +35,7 @@ Public Function SystemMetric(MetricCode As SM) As Integer
         Return SystemInformation.VerticalScrollBarWidth
 
     Case SM.YHSCROLL
-        Return SystemInformation.HorizontalScrollBarArrowWidth
+        Return SystemInformation.HorizontalScrollBarHeight
 
     Case SM.YCAPTION
         Return SystemInformation.CaptionHeight
