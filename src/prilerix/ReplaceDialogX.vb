@@ -33,6 +33,7 @@ Module ReplaceDialogX
                 AfterStr = fReplaceDialog.AfterStr
                 CaseSensitiveFlag = fReplaceDialog.CaseSensitiveFlag
             End If
+            fReplaceDialog.Dispose()
             fReplaceDialog = Nothing
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex, "")
