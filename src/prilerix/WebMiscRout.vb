@@ -45,6 +45,7 @@ Public Module WebMiscRout
             ' answer below sets it again.
             Do While GotConnection
                 GotConnection = False
+                EnumFailureTmp = EnumFailure.SUCCESS
 
                 ' With the WebStandIn setting the check is one page request to the stand-in.
                 Dim Url As String = WebHostMap("https://www.google.com")
@@ -162,6 +163,7 @@ L1:
                 myRequest.Credentials = myCrd
             End If
 
+            If TypeOf myRequest Is HttpWebRequest Then
             With CType(myRequest, HttpWebRequest)
                 ' With a user name, the default cache policy and proxy credentials are left as
                 ' they are.
@@ -174,6 +176,7 @@ L1:
                 ' the default of 100 gives 100000 ms.
                 .ReadWriteTimeout = CInt(TimeOutSeconds * 1000)
             End With
+            End If
 
             'force the program to use Tls 1.2 security protocol
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
