@@ -14,6 +14,8 @@ Partial Module XtraGridRout1X
     Public ColorGridFilterPanelBack As System.Drawing.Color
     Public ColorGridFilterPanelFore As System.Drawing.Color
 
+    Private FilterPanelFont As New System.Drawing.Font("Tahoma", 10)
+
 
     ''' <summary>
     ''' Reads the current mouse position instead of taking a point, so call it from a mouse event
@@ -149,11 +151,9 @@ Partial Module XtraGridRout1X
                 If .SelectedRowsCount > 0 Then
                     rowHandle = .GetSelectedRows()(0)
                     If .IsValidRowHandle(rowHandle) Then
-                        ' The check uses the first selected row, but the returned text comes from
-                        ' the focused cell. The two agree only when that group row is also
-                        ' focused.
+                        ' The check and the returned text both use the first selected row.
                         If .IsGroupRow(rowHandle) Then
-                            Return .GetFocusedDisplayText().ToString
+                            Return .GetGroupRowDisplayText(rowHandle)
                         End If
                     End If
                 End If
@@ -224,7 +224,11 @@ GRP_ERR:
                                     For Each tabX As System.Windows.Forms.TabPage In .TabPages
 
                                         For Each innerCntrl As System.Windows.Forms.Control In tabX.Controls
-                                            DateFormatUpdateAllFormsAllGridsRecursion(innerCntrl, DisplayFormat)
+                                            If TypeOf (innerCntrl) Is DevExpress.XtraGrid.GridControl Then
+                                                XtraGridColumnsDateFormatUpdate(innerCntrl, DisplayFormat)
+                                            Else
+                                                DateFormatUpdateAllFormsAllGridsRecursion(innerCntrl, DisplayFormat)
+                                            End If
                                         Next
 
                                     Next
@@ -263,7 +267,11 @@ GRP_ERR:
                         For Each tabX As System.Windows.Forms.TabPage In .TabPages
 
                             For Each innerCntrl As System.Windows.Forms.Control In tabX.Controls
-                                DateFormatUpdateAllFormsAllGridsRecursion(innerCntrl, DisplayFormat)
+                                If TypeOf (innerCntrl) Is DevExpress.XtraGrid.GridControl Then
+                                    XtraGridColumnsDateFormatUpdate(innerCntrl, DisplayFormat)
+                                Else
+                                    DateFormatUpdateAllFormsAllGridsRecursion(innerCntrl, DisplayFormat)
+                                End If
                             Next
 
                         Next
@@ -464,7 +472,7 @@ FLD_END:
 
                 .BackColor = ColorGridFilterPanelBack
                 .ForeColor = ColorGridFilterPanelFore
-                .Font = New System.Drawing.Font("Tahoma", 10)
+                .Font = FilterPanelFont
 
             End With
 

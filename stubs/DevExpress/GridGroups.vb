@@ -151,6 +151,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return g.Column.GetCaption() & ": " & DisplayText(g.Column, g.Value)
         End Function
 
+        Public Function GetGroupRowDisplayText(rowHandle As Integer) As String
+            Return GroupRowText(rowHandle)
+        End Function
+
         Public Overrides Function GetFocusedDisplayText() As String
             If IsGroupRow(FocusedRowHandle) Then Return GroupRowText(FocusedRowHandle)
             Return MyBase.GetFocusedDisplayText()
