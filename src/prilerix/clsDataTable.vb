@@ -50,6 +50,7 @@ Friend Class clsDataTable
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     With .Rows(RowIndex)
                         .BeginEdit()
                         .Item(FieldName) = NewValue
@@ -79,6 +80,7 @@ Friend Class clsDataTable
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     With .Rows(RowIndex)
                         .BeginEdit()
                         .Item(FieldName) = NewValue
@@ -108,6 +110,7 @@ Friend Class clsDataTable
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     With .Rows(RowIndex)
                         .BeginEdit()
                         .Item(FieldName) = NewValue
@@ -138,6 +141,7 @@ Friend Class clsDataTable
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     With .Rows(RowIndex)
                         ' The comparison uses the text form of the cell, and DBNull gives an empty
                         ' string. A null cell therefore matches when Value1 or Value2 is empty. If
@@ -179,6 +183,7 @@ Friend Class clsDataTable
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     With .Rows(RowIndex)
                         .BeginEdit()
                         .Item(FieldName) = _
@@ -422,6 +427,7 @@ Friend Class clsDataTable
         Try
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     TestVal = ValInt32(.Rows(RowIndex).Item(FieldName).ToString)
                     If TestVal = Value Then
                         .Rows(RowIndex).Delete()
@@ -650,6 +656,7 @@ OnError:
             With DataTable
                 For RowIndex = 0 To .Rows.Count - 1
 
+                    If .Rows(RowIndex).RowState = DataRowState.Deleted Then Continue For
                     If Convert.ToBoolean(.Rows(RowIndex).Item(FieldName)) = True Then
                         Result = Result + 1
                     End If
