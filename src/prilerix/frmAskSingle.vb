@@ -207,7 +207,7 @@ Friend Class frmAskSingle
         Dim Msg As String
         Try
             ' Empty text does nothing, and the dialog stays open without a message.
-            If (Text1.Text.Length > 0) Then
+            If (Text1.Text.TrimEnd("-"c).Length > 0) Then
                 ValueToEdit = ValSingle(Text1.Text)
                 If ((ValueToEdit >= MinVal) AndAlso (ValueToEdit <= MaxVal)) Then
                     ' Cancel and Escape close the form without setting this, so OkayFlag stays
