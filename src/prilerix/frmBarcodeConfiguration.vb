@@ -475,17 +475,17 @@ Public Class frmBarcodeConfiguration
             StringBuilder.AppendLine("Notes = " & BarcodeConfigurationRecord.Notes.Replace(vbCrLf, CRLF).Replace(vbLf, CRLF).Replace(vbCr, ""))
 
             StringBuilder.AppendLine("FontForName(N) = " & BarcodeConfigurationRecord.FontForName.Name)
-            StringBuilder.AppendLine("FontForName(S) = " & BarcodeConfigurationRecord.FontForName.Size)
+            StringBuilder.AppendLine("FontForName(S) = " & BarcodeConfigurationRecord.FontForName.Size.ToString(System.Globalization.CultureInfo.InvariantCulture))
             StringBuilder.AppendLine("FontForName(B) = " & BarcodeConfigurationRecord.FontForName.Bold)
             StringBuilder.AppendLine("FontForName(I) = " & BarcodeConfigurationRecord.FontForName.Italic)
 
             StringBuilder.AppendLine("FontForId(N) = " & BarcodeConfigurationRecord.FontForId.Name)
-            StringBuilder.AppendLine("FontForId(S) = " & BarcodeConfigurationRecord.FontForId.Size)
+            StringBuilder.AppendLine("FontForId(S) = " & BarcodeConfigurationRecord.FontForId.Size.ToString(System.Globalization.CultureInfo.InvariantCulture))
             StringBuilder.AppendLine("FontForId(B) = " & BarcodeConfigurationRecord.FontForId.Bold)
             StringBuilder.AppendLine("FontForId(I) = " & BarcodeConfigurationRecord.FontForId.Italic)
 
             StringBuilder.AppendLine("FontForExtraLine(N) = " & BarcodeConfigurationRecord.FontForExtraLine.Name)
-            StringBuilder.AppendLine("FontForExtraLine(S) = " & BarcodeConfigurationRecord.FontForExtraLine.Size)
+            StringBuilder.AppendLine("FontForExtraLine(S) = " & BarcodeConfigurationRecord.FontForExtraLine.Size.ToString(System.Globalization.CultureInfo.InvariantCulture))
             StringBuilder.AppendLine("FontForExtraLine(B) = " & BarcodeConfigurationRecord.FontForExtraLine.Bold)
             StringBuilder.AppendLine("FontForExtraLine(I) = " & BarcodeConfigurationRecord.FontForExtraLine.Italic)
 
@@ -496,6 +496,7 @@ Public Class frmBarcodeConfiguration
             StringBuilder.AppendLine("ColorForExtraLine = " & System.Drawing.ColorTranslator.ToOle(BarcodeConfigurationRecord.ColorForExtraLine).ToString)
 
             FileContentsWriteString(Filename, StringBuilder.ToString, ErrorFlag)
+            If ErrorFlag Then Exit Sub
             OutputFileCreated("", "Barcode Configuation Export", Filename, 0)
 
 
