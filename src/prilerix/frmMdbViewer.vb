@@ -121,7 +121,7 @@ Friend Class frmMdbViewer
     Private Sub Me_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The database is closed before the file history is written to the registry.
         MdbDatabaseClose(dbs)
-        FileHistory.RegistryWrite()
+        If FileHistory IsNot Nothing Then FileHistory.RegistryWrite()
         FileHistory = Nothing
     End Sub
     Private Sub Me_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -346,11 +346,14 @@ Friend Class frmMdbViewer
             If (OptionMask And 1S) = 0 Then SetFocusTo(GridControl1)
             If CardViewInitFlag Then ViewChangeToCard()
             RecordsetClose(R)
+            R = Nothing
             MeResize()
             IpForm.EndForm()
             IpForm = Nothing
 
         Catch ex As Exception
+            If R IsNot Nothing Then RecordsetClose(R)
+            If IpForm IsNot Nothing Then IpForm.EndForm()
             ExceptionMessage(ex)
         End Try
 
@@ -385,8 +388,8 @@ Friend Class frmMdbViewer
             CurrentTableName = TableName
             PreviousTableName = TableName
             UpdateAfterTableNameChange()
-            ' The table name is put into the SQL without quoting.
-            SqlStr = "SELECT * FROM " & CurrentTableName
+            ' The table name is put into the SQL in square brackets.
+            SqlStr = "SELECT * FROM [" & CurrentTableName & "]"
             LoadData()
             Text = FormCaption & " - " & CurrentTableName
 
@@ -427,7 +430,7 @@ Friend Class frmMdbViewer
                 ' A failure part-way through leaves the earlier deletes applied and skips the
                 ' reload.
                 For I = 1 To IdCount
-                    DeleteSqlStr = "DELETE FROM " & CurrentTableName & " WHERE " & FieldName & " = " & CStr(IdArray(I))
+                    DeleteSqlStr = "DELETE FROM [" & CurrentTableName & "] WHERE " & FieldName & " = " & CStr(IdArray(I))
                     SqlExecute(dbs, DeleteSqlStr, 0)
                 Next
                 LoadData()
@@ -1421,14 +1424,14 @@ Friend Class frmMdbViewer
                                     NewLineFlag = True
                                 End If
                             End If
-                            ' INSERT and REPLACE statements must also end with ");". A ";" after
-                            ' anything else is treated as part of a value that continues on the
-                            ' next line.
+                            ' INSERT and REPLACE statements must also end with ");", line breaks
+                            ' ignored. A ";" after anything else is treated as part of a value that
+                            ' continues on the next line.
                             If NewLineFlag Then
                                 If InStr(1, LineConcat, "REPLACE INTO", vbTextCompare) = 1 Then
-                                    If Line.Substring(Line.Length - 2) <> ");" Then NewLineFlag = False
+                                    If Not LineConcat.Replace(vbCrLf, "").EndsWith(");", StringComparison.Ordinal) Then NewLineFlag = False
                                 ElseIf InStr(1, LineConcat, "INSERT INTO", vbTextCompare) = 1 Then
-                                    If Line.Substring(Line.Length - 2) <> ");" Then NewLineFlag = False
+                                    If Not LineConcat.Replace(vbCrLf, "").EndsWith(");", StringComparison.Ordinal) Then NewLineFlag = False
                                 End If
                             End If
                             If NewLineFlag Then
@@ -1591,7 +1594,7 @@ Friend Class frmMdbViewer
             ' The previous table is selected if it is listed. Otherwise VersionTable is tried. The
             ' flag is held during both so only the explicit ComboTableUpdate below loads data.
             ComboBoxSetListIndexByItem(ComboTable, NameToDisplay(PreviousTableName), Flag, 2)
-            If ComboTable.SelectedIndex <= 0 Then ComboBoxSetListIndexByItem(ComboTable,
+            If ComboTable.SelectedIndex < 0 Then ComboBoxSetListIndexByItem(ComboTable,
                                                                              NameToDisplay(DEFAULT_TABLE_NAME))
             ComboTableIpFlag = False
             ComboTableUpdate()
@@ -1642,7 +1645,7 @@ Friend Class frmMdbViewer
                 CurrentTableName = TableName
                 PreviousTableName = TableName
                 UpdateAfterTableNameChange()
-                SqlStr = "SELECT * FROM " & CurrentTableName
+                SqlStr = "SELECT * FROM [" & CurrentTableName & "]"
                 ' Passes 1 so that focus stays in the combo box after loading.
                 LoadData(1)
                 SetFocusTo(ComboTable)
