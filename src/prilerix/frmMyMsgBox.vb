@@ -100,7 +100,7 @@ Partial Friend Class frmMyMsgBox
                 For i As Integer = iTop To iBottom
                     With lblLineNumber(i + iDisplacement)
                         .Top = iOriginTop + RichTextBox1.GetPositionFromCharIndex(RichTextBox1.GetFirstCharIndexFromLine(i)).Y
-                        .Visible = (iOriginTop >= iTopTextbox)
+                        .Visible = (.Top >= iTopTextbox)
                         .Text = (i + 1).ToString
                     End With
                 Next
