@@ -472,16 +472,19 @@ Public Class frmRegistryViewer
 
         ' Buttons are told apart by their Tag, read as a number and compared with the ids kept in
         ' TB.
-        Dim setting As Double = Val(eventArgs.ClickedItem.Tag)
-        Select Case setting
-            Case TB(IM.RECORD_NEW) : MeNew()
-            Case TB(IM.RECORD_EDIT) : MeEdit()
-            Case TB(IM.RECORD_DELETE) : MeDelete()
-            Case TB(IM.REFRESH) : LoadData()
-            Case TB(IM.GRID_CUSTOMIZE) : MeGridCustomize()
-            Case TB(IM.EXPORT) : MeExport()
-        End Select
-        Busy = False
+        Try
+            Dim setting As Double = Val(eventArgs.ClickedItem.Tag)
+            Select Case setting
+                Case TB(IM.RECORD_NEW) : MeNew()
+                Case TB(IM.RECORD_EDIT) : MeEdit()
+                Case TB(IM.RECORD_DELETE) : MeDelete()
+                Case TB(IM.REFRESH) : LoadData()
+                Case TB(IM.GRID_CUSTOMIZE) : MeGridCustomize()
+                Case TB(IM.EXPORT) : MeExport()
+            End Select
+        Finally
+            Busy = False
+        End Try
     End Sub
 
     Private Sub mnuRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRefresh.Click
