@@ -318,7 +318,11 @@ Public Class frmXtraGridCustomize
 
                 ' The label is drawn in the grid's font family at the grid's size, so it previews
                 ' the current size. This needs GridControl to be set.
+                Dim OldFont As System.Drawing.Font = .Font
                 .Font = New System.Drawing.Font(GridControl.Font.Name, FontSize)
+                If (OldFont IsNot .Parent.Font) Then
+                    OldFont.Dispose()
+                End If
 
                 '   Vertically center the text.
                 L1 = cmdFontSize.Top + (cmdFontSize.Height - .Height) \ 2
@@ -523,6 +527,7 @@ Public Class frmXtraGridCustomize
                 End If
             End With
 
+            FormFontSize.Dispose()
             ' This only releases the local reference to the dialog.
             FormFontSize = Nothing
 
@@ -553,6 +558,7 @@ Public Class frmXtraGridCustomize
                 End If
             End With
 
+            FormFontSize.Dispose()
             FormFontSize = Nothing
 
         Catch Ex As Exception
@@ -592,6 +598,7 @@ Public Class frmXtraGridCustomize
                 End If
             End With
 
+            FormFontColor.Dispose()
             FormFontColor = Nothing
 
         Catch Ex As Exception
