@@ -72,8 +72,7 @@ Module BarcodeImageRout
                 Return Nothing
             End If
 
-            Dim ProseFont As Font = New Font("Arial", 12, FontStyle.Bold)
-            Dim IdNumberFont As Font = New Font("Courier New", 8, FontStyle.Regular)
+            Using ProseFont As Font = New Font("Arial", 12, FontStyle.Bold), IdNumberFont As Font = New Font("Courier New", 8, FontStyle.Regular)
 
             Select Case BarcodeType
                 Case BC_39
@@ -121,7 +120,11 @@ Module BarcodeImageRout
                     Return GifImage
                 Case BC_128
                     PBoxInit()
+                    Dim OldPBoxImage As Image = PBox.Image
                     PBox.Image = Code128Rendering.MakeBarcodeImage(BarcodeText, SQROTX.Bar128Width, True)
+                    If (OldPBoxImage IsNot Nothing) Then
+                        OldPBoxImage.Dispose()
+                    End If
 
                     ' PBox is sized to the image, so the later reset in PBoxInit is needed.
                     PBox.Height = PBox.Image.Height
@@ -171,6 +174,7 @@ Module BarcodeImageRout
                     g.Dispose()
                     Return GifImage
             End Select
+            End Using
         Catch ex As Exception
             Call ExceptionMessage(ex, "")
         End Try
