@@ -96,7 +96,7 @@ Module BarcodeRoutX
             chr = Asc(TmpStr(ii))
 
             If chr > 90 Then chr = 0
-            PrintNumStr = PrintString(chr)
+            PrintNumStr = If(PrintString(chr), "")
 
             For j = 0 To PrintNumStr.Length - 1
                Select Case PrintNumStr(j)
@@ -132,7 +132,7 @@ Module BarcodeRoutX
             chr = Asc(TmpStr(ii))
 
             If chr > 90 Then chr = 0
-            PrintNumStr = PrintString(chr)
+            PrintNumStr = If(PrintString(chr), "")
 
             For j = 0 To PrintNumStr.Length - 1
                Select Case PrintNumStr(j)
