@@ -62,7 +62,7 @@ Module BigEditX
                ModifiedFlag = True
                FilePathname = F.FilePathname
             End If
-            F.Close()
+            F.Dispose()
          End If
          F = Nothing
       Catch ex As Exception
@@ -98,6 +98,7 @@ Module BigEditX
             ModifiedFlag = True
             StringToModify = F.TextToEdit
          End If
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
@@ -132,6 +133,7 @@ Module BigEditX
             ModifiedFlag = True
             TextBoxToModify.Text = F.TextToEdit
          End If
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
@@ -163,6 +165,7 @@ Module BigEditX
             ModifiedFlag = True
             TextBoxToModify.Text = F.TextToEdit
          End If
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
@@ -197,6 +200,7 @@ Module BigEditX
             TextBoxToModify.Text = F.TextToEdit
          End If
 
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
@@ -230,6 +234,7 @@ Module BigEditX
             ModifiedFlag = True
             RtfBoxToModify.Text = F.TextToEdit
          End If
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
@@ -262,6 +267,7 @@ Module BigEditX
             ModifiedFlag = True
             RtfBoxToModify.Text = F.TextToEdit
          End If
+         F.Dispose()
          F = Nothing
       Catch ex As Exception
          ExceptionMessage(ex, "")
