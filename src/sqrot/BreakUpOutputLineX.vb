@@ -94,7 +94,7 @@ Module BreakUpOutputLineX
                             If ColEnd < ColStart Then
                                 TooLongFlag = True
                                 If (OptionMask And &H8S) Then
-                                    MsgBoxAssistantString = "BreakUpOutputLine: Word too long" & vbCrLf & vbCrLf & "     " & PassedStr.Substring(ColStart - 1, Cpl - Indentation + 1)
+                                    MsgBoxAssistantString = "BreakUpOutputLine: Word too long" & vbCrLf & vbCrLf & "     " & PassedStr.Substring(ColStart - 1, Cpl2 - ColStart + 1)
                                     Call MyMsgBox2X.MyMsgBoxExclamation(MsgBoxAssistantString)
                                 End If
                                 ColEnd = ColStart
