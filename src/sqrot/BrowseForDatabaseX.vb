@@ -21,6 +21,7 @@ Module BrowseForDatabaseX
                 SelectedFlag = .SelectedFlag
                 DatabasePathname = .DatabasePathname
             End With ' BrowseFormLocal
+            BrowseFormLocal.Dispose()
             BrowseFormLocal = Nothing
             NetMisc.DoEvents()
 
