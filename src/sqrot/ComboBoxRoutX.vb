@@ -451,6 +451,9 @@ Module ComboBoxRoutX
         Try
             ' Same option bits as the ComboBox version: &H4 ignores case, &H8 cuts at "(", and &H1
             ' or &H2 control what happens on a miss.
+            If String.IsNullOrEmpty(ItemToFind) Then
+                ItemToFind = ""
+            End If
             CompareWholeString = (OptionMask And &H4S) <> 0
 
             With ListBox1
@@ -1049,7 +1052,7 @@ Module ComboBoxRoutX
 
     Public Sub ComboBoxAutosize(ByVal ComboBox1 As ComboBox)
 
-        Dim DrawingGDI As System.Drawing.Graphics
+        Dim DrawingGDI As System.Drawing.Graphics = Nothing
         Dim I As Integer
         Dim W As Integer
         Dim WMax As Integer
@@ -1070,6 +1073,8 @@ Module ComboBoxRoutX
             End With
         Catch ex As Exception
             ExceptionMessage(ex, "")
+        Finally
+            If DrawingGDI IsNot Nothing Then DrawingGDI.Dispose()
         End Try
 
     End Sub
