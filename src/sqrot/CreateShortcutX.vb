@@ -14,6 +14,8 @@ Module CreateShortcutX
     '
     Private LocalIconFilePathname As String = ""
     '
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+    '
     Sub CreateShortcutWithIcon(ByVal PictureBox1 As PictureBox, ByVal OptionMask As Int16)
         '
         Dim IconPathName As String
@@ -31,13 +33,17 @@ Module CreateShortcutX
             ' Create the Icon
             '
             Bitin = New Bitmap(PictureBox1.Image)
-            Ico = Icon.FromHandle(Bitin.GetHicon())
+            Dim hIco As IntPtr = Bitin.GetHicon()
+            Ico = Icon.FromHandle(hIco)
             ' The stream is closed before the shortcut is made, so the icon file is complete on
             ' disk when the shortcut refers to it.
             IcStream = File.Create(IconPathName)
             Ico.Save(IcStream)
             IcStream.Close()
             IcStream = Nothing
+            Ico.Dispose()
+            If Environment.OSVersion.Platform <> PlatformID.Unix Then Call DestroyIcon(hIco)
+            Bitin.Dispose()
             Bitin = Nothing
             '
             ' create the shortcut
