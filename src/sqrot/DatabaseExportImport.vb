@@ -185,7 +185,7 @@ Module DatabaseExportImport
                                     ' comes back as the delimiter or a line break.
                                     Case dao.DataTypeEnum.dbText, dao.DataTypeEnum.dbMemo : SBuf.Append(DatabaseRoutX.RsGet_TextOrEmpty(RS, StructFieldData(I1).FieldName).Replace(Delimiter, DelimiterReplacement).Replace(CRLF, CRLF_REPLACEMENT).Replace(LF, LF_REPLACEMENT))
                                     Case dao.DataTypeEnum.dbInteger, dao.DataTypeEnum.dbLong : SBuf.Append(DatabaseRoutX.RsGet_Int32OrNegOne(RS, StructFieldData(I1).FieldName).ToString)
-                                    Case dao.DataTypeEnum.dbSingle, dao.DataTypeEnum.dbDouble : SBuf.Append(DatabaseRoutX.RsGet_DoubleOrNegOne(RS, StructFieldData(I1).FieldName).ToString)
+                                    Case dao.DataTypeEnum.dbSingle, dao.DataTypeEnum.dbDouble : SBuf.Append(DatabaseRoutX.RsGet_DoubleOrNegOne(RS, StructFieldData(I1).FieldName).ToString.Replace(Delimiter, DelimiterReplacement))
                                     Case dao.DataTypeEnum.dbBoolean : SBuf.Append(T_OR_FX.BooleanToStrTrueOrFalse(DatabaseRoutX.RsGet_BooleanOrFalse(RS, StructFieldData(I1).FieldName)))
                                     Case dao.DataTypeEnum.dbDate : SBuf.Append(Format(DatabaseRoutX.RsGet_Date(RS, StructFieldData(I1).FieldName), "yyyy-MM-dd HH:mm:ss").Replace(Delimiter, DelimiterReplacement))
                                     Case Else
@@ -542,11 +542,11 @@ ExitProc:
                                                         End If
                                                     Case "SINGLE" 'dao.DataTypeEnum.dbSingle
                                                         If FileInput(I1).Length > 0 Then
-                                                            Call DatabaseRoutX.RsUpdate_Single(RS, FieldNameArray(I1), NetMisc.ValSingle(FileInput(I1)))
+                                                            Call DatabaseRoutX.RsUpdate_Single(RS, FieldNameArray(I1), NetMisc.ValSingle(FileInput(I1).Replace(DelimiterReplacement, Delimiter)))
                                                         End If
                                                     Case "DOUBLE" 'dao.DataTypeEnum.dbDouble
                                                         If FileInput(I1).Length > 0 Then
-                                                            Call DatabaseRoutX.RsUpdate_Double(RS, FieldNameArray(I1), NetMisc.ValDouble(FileInput(I1)))
+                                                            Call DatabaseRoutX.RsUpdate_Double(RS, FieldNameArray(I1), NetMisc.ValDouble(FileInput(I1).Replace(DelimiterReplacement, Delimiter)))
                                                         End If
                                                     Case "DATETIME" 'dao.DataTypeEnum.dbDate
                                                         If FileInput(I1).Length > 0 Then
