@@ -147,7 +147,7 @@ Module DatabaseRout2X
 
             Dim DBEng As New DBEngine
             dbs = DBEng.OpenDatabase(DatabasePathname, _
-                     DriverPromptEnum.dbDriverNoPrompt, True)
+                     False, True)
             OpenErrorFlag = False       : 'success
 
         Catch ex As Exception
@@ -1139,6 +1139,7 @@ Module DatabaseRout2X
                             .MoveNext()
                         Else
                             FirstAvailableValue = CheckValue
+                            Exit Do
                         End If
                     Loop
                 End If
@@ -1260,6 +1261,7 @@ Module DatabaseRout2X
 
             If RecordSetOpenErrorFlag Then Return
 
+            Try
             With Rst
                 ' Only the first matching row is updated. When no row matches, nothing is written
                 ' and no error is raised.
@@ -1273,8 +1275,9 @@ Module DatabaseRout2X
                     .Update()
                 End If
             End With
-
-            RecordsetClose(Rst)
+            Finally
+                RecordsetClose(Rst)
+            End Try
 
         Catch ex As Exception
             Dim ErrMsg As String = "TableName = " & TableName & vbCrLf & _
