@@ -104,7 +104,7 @@ Module DatabaseRout3X
             Dim Sql As String = "ALTER TABLE " & TableName & " ADD COLUMN " & TempName & " DATE"
             dbs.Execute(Sql)
             Sql = "UPDATE " & TableName & " SET " & TempName & " = " & FieldName
-            dbs.Execute(Sql)
+            dbs.Execute(Sql, dao.RecordsetOptionEnum.dbFailOnError)
             'Using the original field name, delete the old field.
             Dim dbst As dao.TableDef = dbs.TableDefs(TableName)
             dbst.Fields.Delete(FieldName)
@@ -178,7 +178,7 @@ Module DatabaseRout3X
                 Case dao.DataTypeEnum.dbLong
                     TypeStr = "LONG"
                 Case dao.DataTypeEnum.dbInteger
-                    TypeStr = "INTEGER"
+                    TypeStr = "SHORT"
                 Case dao.DataTypeEnum.dbText
                     TypeStr = "TEXT"
                 Case dao.DataTypeEnum.dbBoolean
@@ -211,9 +211,10 @@ Module DatabaseRout3X
     Public Sub TableFieldRemoveTimeFromDate(ByRef dbs As dao.Database, _
                                             ByVal TableName As String, _
                                             ByVal FieldName As String)
+        Dim rs As dao.Recordset = Nothing
         Try
             Dim FileNotFound As Boolean
-            Dim rs As dao.Recordset = RecordsetOpenTable(dbs, TableName, FileNotFound, 0)
+            rs = RecordsetOpenTable(dbs, TableName, FileNotFound, 0)
             If FileNotFound Then Exit Sub
             With rs
                 ' MoveFirst on an empty recordset raises an error, hence the count check.
@@ -235,6 +236,7 @@ Module DatabaseRout3X
             End With
             RecordsetClose(rs)
         Catch ex As Exception
+            If rs IsNot Nothing Then RecordsetClose(rs)
             ExceptionMessage(ex, "")
         End Try
     End Sub

@@ -27,6 +27,10 @@ Namespace dao
         dbOpenDynaset = 2
     End Enum
 
+    Public Enum RecordsetOptionEnum
+        dbFailOnError = 128
+    End Enum
+
     Public Enum LockTypeEnum
         dbPessimistic = 2
     End Enum
