@@ -139,7 +139,7 @@ Module DatabaseRout4X
                             Else
                                 'Grab the primary key for the database/table (if it exists)
                                 If FieldIsPrimaryKey(dbs.TableDefs(TableName), FieldData(j).FieldName) Then
-                                    TypeStr = "PRIMARY KEY"
+                                    TypeStr = TypeStr & " PRIMARY KEY"
                                 End If
                             End If
                         End If
@@ -153,7 +153,7 @@ Module DatabaseRout4X
                             Else
                                 'Grab the primary key for the database/table (if it exists)
                                 If FieldIsPrimaryKey(dbs.TableDefs(TableName), FieldData(j).FieldName) Then
-                                    TypeStr = "INT PRIMARY KEY"
+                                    TypeStr = TypeStr & " PRIMARY KEY"
                                 End If
                             End If
                         End If
@@ -187,7 +187,11 @@ Module DatabaseRout4X
                                         ' 255 is taken as the default Text size and left off. Size
                                         ' 50 appends "(50)".
                                         If FieldSize <> 255 Then
-                                            TypeStr = TypeStr & "(" & FieldSize & ")"
+                                            If TypeStr.EndsWith(" PRIMARY KEY") Then
+                                                TypeStr = TypeStr.Insert(TypeStr.Length - 12, "(" & FieldSize & ")")
+                                            Else
+                                                TypeStr = TypeStr & "(" & FieldSize & ")"
+                                            End If
                                         End If
                                     Case EnumDatabaseStyle.MYSQL
                                         ' The size appears only if the MySQL type text contains
