@@ -129,6 +129,7 @@ Public Module DatabaseRoutVersionTable
 			Exit Sub
 		Catch excep As Exception
 			ExceptionMessage(excep, "")
+			If rs IsNot Nothing Then RecordsetClose(rs)
 		End Try
 	End Sub
 '================================================================================================================
@@ -154,6 +155,7 @@ Public Module DatabaseRoutVersionTable
 			
 		Catch excep As Exception
 			ExceptionMessage(excep, "")
+			If rs IsNot Nothing Then RecordsetClose(rs)
 		End Try
 		Return Result
 	End Function
@@ -183,6 +185,7 @@ Public Module DatabaseRoutVersionTable
 			Exit Sub
 		Catch excep As Exception
 			ExceptionMessage(excep, "")
+			If rs IsNot Nothing Then RecordsetClose(rs)
 		End Try
 	End Sub
 '================================================================================================================
