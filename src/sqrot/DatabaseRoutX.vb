@@ -87,7 +87,9 @@ Public Function RsGet_Font(ByRef Rst As dao.Recordset, _
                 End If
                 ' If the font cannot be built, the catch reports it and the Courier New 8 default
                 ' is returned.
-                NewFont = New Font(FontName, FontSize, FontStyle)
+                Dim ParsedFont As Font = New Font(FontName, FontSize, FontStyle)
+                NewFont.Dispose()
+                NewFont = ParsedFont
             End If
         End With
     Catch ex As Exception
