@@ -265,6 +265,7 @@ Public Module DecodeRangeTokenOctalX
             End If
 
         Catch ex As Exception
+            IER = 3
             ExceptionMessage(ex, "")
         End Try
     End Sub
