@@ -302,11 +302,13 @@ Friend Class clsTextList
    ' The list stays dirty if the file could not be opened.
    If (Errflag = True) Then Exit Sub
 
-   For K = 1 To LocalNTextList
-    Tw.WriteLine(TextList(K))
-   Next
-
-   TextWriterClose(Tw)
+   Try
+    For K = 1 To LocalNTextList
+     Tw.WriteLine(TextList(K))
+    Next
+   Finally
+    TextWriterClose(Tw)
+   End Try
 
    DirtyFlag = False
 
@@ -349,7 +351,7 @@ Friend Class clsTextList
 
   Dim K As Integer
 
-  If ((ItemIndex < 0) Or (ItemIndex > LocalNTextList)) Then Exit Sub
+  If ((ItemIndex < 1) Or (ItemIndex > LocalNTextList)) Then Exit Sub
 
   For K = ItemIndex To LocalNTextList - 1
    TextList(K) = TextList(K + 1)
