@@ -126,9 +126,9 @@ Module DownloadIfRequiredX
                             SuccessIndicator = EnumDlir.SUCCESS_DOWNLOAD_COMPLETE
                         End If
                     Case 2      ' Change application data folder
-                        ' When the folder change is not offered, slot 2 is the cancel button.
+                        ' When the folder change is not offered, slot 2 is the cancel/abort button.
                         If (CancelOrder = 2) Then
-                            SuccessIndicator = EnumDlir.ERROR_CANCELLED_BY_USER
+                            SuccessIndicator = If((OptionMask And &H1) <> 0, EnumDlir.ERROR_ABORT_PROGRAM, EnumDlir.ERROR_CANCELLED_BY_USER)
                             GoTo OuttaHere
                         End If
                         Call GetAppDataFolder(frmMain, "SQROT", "", AppDataFolderChanged, 1)
