@@ -36,6 +36,7 @@ Module EditTextTwoX
                 StringTwo = Badd.StringTwo
             End If
 
+            Badd.Dispose()
             Badd = Nothing
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex, "")
