@@ -113,6 +113,7 @@ Module EditTextX
             If ModifiedFlag Then
                 StrToEdit = Frm.StrToEdit
             End If
+            Frm.Dispose()
             Frm = Nothing
             NetMisc.DoEvents()
 
@@ -206,6 +207,7 @@ Module EditTextX
             If ModifiedFlag Then
                 StrToEdit = Frm.StrToEdit
             End If
+            Frm.Dispose()
             Frm = Nothing
             NetMisc.DoEvents()
 
@@ -280,6 +282,7 @@ Module EditTextX
                 FormLeft = Frm.FormLeft
                 FormTop = Frm.FormTop
             End If
+            Frm.Dispose()
             Frm = Nothing
             NetMisc.DoEvents()
 
