@@ -89,8 +89,8 @@ Module ExceptionRout
 
 		NetMisc.DoEvents()				' In the case of nested error, get back to the main message loop
 
-		' Cleared only at the end, so the nested path covers the whole call.
-		StaticMultipleExceptionFlag = False
+		' Restored to its earlier value only at the end, so the nested path covers the whole call.
+		StaticMultipleExceptionFlag = SaveFlag
 		Return ErrorString
 	End Function
 
