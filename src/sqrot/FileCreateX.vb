@@ -44,6 +44,7 @@ Module FileCreateX
             FileNum = FreeFile()
 
             FileOpen(FileNum, Pathname, OpenMode.Binary, OpenAccess.Write)
+            Try
             ' A size of zero or less leaves the new file empty.
             If SizeInBytes > 0 Then
                 ' The upper bound is size minus one, so 1024 gives indices 0 to 1023, exactly 1024
@@ -54,7 +55,9 @@ Module FileCreateX
                 ' equals SizeInBytes.
                 FilePut(FileNum, FileByteArray, , False)
             End If
-            FileClose(FileNum)
+            Finally
+                FileClose(FileNum)
+            End Try
 
             SuccessFlag = True
 
