@@ -69,9 +69,12 @@ Try
     ' Output mode truncates, so an existing testwrite.tmp in the folder is overwritten and then
     ' deleted.
     FileOpen(file1, FullFilename, OpenMode.Output)
-    PrintLine(file1, "test data")
-    FileClose(file1)
-    FileDelete(FullFilename, 0)
+    Try
+        PrintLine(file1, "test data")
+    Finally
+        FileClose(file1)
+        FileDelete(FullFilename, 0)
+    End Try
 
     Return True
 
