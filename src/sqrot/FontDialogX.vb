@@ -30,9 +30,9 @@ Module FontDialogX
                 FontDialog1.Font = New Font(FontName, FontSize, TempFontStyle)
             Catch ex As Exception
                 ' If the name, size and style can't be combined, a second try keeps the name and
-                ' size but uses Italic alone. If that also throws, the outer Catch reports it and
+                ' size but uses Regular alone. If that also throws, the outer Catch reports it and
                 ' nothing is changed.
-                FontDialog1.Font = New Font(FontName, FontSize, FontStyle.Italic)
+                FontDialog1.Font = New Font(FontName, FontSize, FontStyle.Regular)
             End Try
 
             If (OptionMask And 64) Then
