@@ -23,6 +23,7 @@ Module FontSizeChangeX
             ' keeps the caller's value.
             If ModifiedFlag Then FontSize = frm.FontSize
 
+            frm.Dispose()
             frm = Nothing
 
         Catch ex As Exception
