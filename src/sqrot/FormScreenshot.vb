@@ -90,8 +90,8 @@ Public Sub FormScreenshotSave(ByVal Container As Object, ByVal OutputFilePathnam
             With Container.PointToScreen(New Point(0, 0))
                 ' DestX and DestY give the outer corner relative to the client origin, so they are
                 ' negative for a bordered form. For example, Bounds.X 100 with the client origin
-                ' at screen X 108 gives DestX -8. They become the BitBlt source origin in the
-                ' client DC below.
+                ' at screen X 108 gives DestX -8. The BitBlt below reads the window DC from its
+                ' outer corner instead.
                 DestX = CInt(SrcX - .X)
                 DestY = CInt(SrcY - .Y)
             End With
@@ -132,21 +132,32 @@ Public Sub FormScreenshotSave(ByVal Container As Object, ByVal OutputFilePathnam
                 ' before the Using ends.
                 Dim ParentHDC As IntPtr = g.GetHdc()
 
-                'Get a graphics object for the form
-                Using gr As Graphics = Graphics.FromHwnd(Container.handle)
-                    Dim FormHDC As IntPtr = gr.GetHdc()
-                    ' Copies exactly the bitmap's width and height, unchanged, from the form's DC
-                    ' into the bitmap's DC.
-                    NativeMethods.BitBlt(ParentHDC, 0, 0, FormWidth, FormHeight, FormHDC, DestX, DestY, CopyPixelOperation.SourceCopy)
-                    gr.ReleaseHdc()
-                End Using
+                If (OptionMask And 1) = 0 Then
+                    ' The window DC starts at the outer corner, so the borders are included.
+                    Dim WindowHDC As IntPtr = NativeMethods.GetWindowDC(Container.Handle)
+                    NativeMethods.BitBlt(ParentHDC, 0, 0, FormWidth, FormHeight, WindowHDC, 0, 0, CopyPixelOperation.SourceCopy)
+                    NativeMethods.ReleaseDC(Container.Handle, WindowHDC)
+                Else
+                    'Get a graphics object for the form
+                    Using gr As Graphics = Graphics.FromHwnd(Container.handle)
+                        Dim FormHDC As IntPtr = gr.GetHdc()
+                        ' Copies exactly the bitmap's width and height, unchanged, from the form's DC
+                        ' into the bitmap's DC.
+                        NativeMethods.BitBlt(ParentHDC, 0, 0, FormWidth, FormHeight, FormHDC, DestX, DestY, CopyPixelOperation.SourceCopy)
+                        gr.ReleaseHdc()
+                    End Using
+                End If
 
                 g.ReleaseHdc()
             End If
         End Using
 
         ' The bitmap is 24bpp RGB, so the saved file has no alpha channel in any format.
-        bmpScreenshot.Save(OutputFilePathname, FmtImage)
+        Try
+            bmpScreenshot.Save(OutputFilePathname, FmtImage)
+        Finally
+            bmpScreenshot.Dispose()
+        End Try
         bmpScreenshot = Nothing
         SuccessFlag = True
         If (OptionMask And 2) = 0 Then
@@ -170,6 +181,14 @@ Friend NotInheritable Class NativeMethods
  Friend Shared Function FindWindow(ByVal lpClassName As String, _
      ByVal lpWindowName As String) _
      As IntPtr
+ End Function
+
+ <DllImport("user32.dll", EntryPoint:="GetWindowDC")> _
+ Friend Shared Function GetWindowDC(ByVal hWnd As IntPtr) As IntPtr
+ End Function
+
+ <DllImport("user32.dll", EntryPoint:="ReleaseDC")> _
+ Friend Shared Function ReleaseDC(ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
  End Function
 
  <DllImport("gdi32.dll", EntryPoint:="BitBlt")> _
@@ -239,15 +258,21 @@ Public Function ContainerGetImage(ByVal Container As Object, ByVal IncludeBorder
         PtBorder = CType(Container.PointToScreen(PtBorder), Point)
 
         'Get the location of the client area's upper left corner relative to Container.Left
-        X = CInt(PtBorder.X) - Container.Left
+        Dim OuterBounds As Rectangle = CType(Container.Bounds, Rectangle)
+        If Container.Parent IsNot Nothing Then OuterBounds = CType(Container.Parent.RectangleToScreen(OuterBounds), Rectangle)
+        X = CInt(PtBorder.X) - OuterBounds.X
         'Get the location of the client area's upper left corner relative to Container.Top
-        Y = CInt(PtBorder.Y) - Container.Top
+        Y = CInt(PtBorder.Y) - OuterBounds.Y
 
         g = Graphics.FromImage(CompositeBitmap)
-        ' Crops the client rectangle at X,Y out of the full image and draws it at 0,0 of the
-        ' client-sized bitmap.
-        g.DrawImage(ReturnBitMap, 0, 0, New Rectangle(X, Y, Width, Height), GraphicsUnit.Pixel)
-        g.Dispose()
+        Try
+            ' Crops the client rectangle at X,Y out of the full image and draws it at 0,0 of the
+            ' client-sized bitmap.
+            g.DrawImage(ReturnBitMap, 0, 0, New Rectangle(X, Y, Width, Height), GraphicsUnit.Pixel)
+        Finally
+            g.Dispose()
+            ReturnBitMap.Dispose()
+        End Try
 
         Return CompositeBitmap
 
