@@ -6,7 +6,7 @@ Module FormatNumberX
         Dim bContinue As Boolean
 
         ' The "0,0" format forces at least two digits, so 5 becomes "05" and 0 becomes "00". The
-        ' loop strips leading zeros and commas from the front only.
+        ' loop strips leading zeros and commas from the front, after any minus sign.
         TempStr = IVal.ToString("0,0")
 
         Try
@@ -22,6 +22,9 @@ Module FormatNumberX
                     ElseIf TempStr(0).Equals(","c) Then
                         bContinue = True
                         TempStr = TempStr.Substring(1)
+                    ElseIf TempStr(0).Equals("-"c) AndAlso TempStr.Length > 2 AndAlso TempStr(1).Equals("0"c) Then
+                        bContinue = True
+                        TempStr = "-" & TempStr.Substring(2)
                     End If
                 End If
             Loop
