@@ -771,9 +771,13 @@ Public Module FunctionBarCodeDataRout
                             End If
                             .Description = RsGet_TextOrEmpty(Rs, "Description")
                             .Notes = RsGet_TextOrEmpty(Rs, "Notes")
+                            Dim OldFonts() As Font = {.FontForName, .FontForId, .FontForExtraLine}
                             .FontForName = RsGet_Font(Rs, "FontForName")
                             .FontForId = RsGet_Font(Rs, "FontForId")
                             .FontForExtraLine = RsGet_Font(Rs, "FontForExtraLine")
+                            For Each OldFont As Font In OldFonts
+                                If OldFont IsNot Nothing Then OldFont.Dispose()
+                            Next
                             .ColorForName = RsGet_ColorOrBlack(Rs, "ColorForName")
                             .ColorForId = RsGet_ColorOrBlack(Rs, "ColorForId")
                             .ColorForExtraLine = RsGet_ColorOrBlack(Rs, "ColorForExtraLine")
