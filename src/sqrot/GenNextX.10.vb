@@ -283,6 +283,7 @@ Partial Module GenNextX
 
                         'SPEICAL TEST CASES
 
+#If TEST_CASES Then
                         If DancerInfoRec(DanA).LongName.ToUpper.Contains("JORDAN") Then
                             For i = 1 To NumberOfDancers            'FIND ALL SIMILARY NAMED DANCERS
                                 If i <> DanA Then
@@ -301,6 +302,7 @@ Partial Module GenNextX
                                 End If
                             Next
                         End If
+#End If
 
                         'ADD THE PAIR IF NOT ALREADY INCLUDED
                         If TmpAvoidListA.Length > 0 Then
@@ -544,7 +546,7 @@ Partial Module GenNextX
         '-----------------------------------------------------------------------------
         Try
 
-            Bfr = ""
+            Bfr = Caption & vbCrLf
             If ExtraStr.Length > 0 Then Bfr = Bfr & vbCrLf & ExtraStr & vbCrLf & vbCrLf
 
             Bfr = Bfr & "IDan  Role  InNext  Name" & vbCrLf
