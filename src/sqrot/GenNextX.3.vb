@@ -102,7 +102,7 @@ Partial Module GenNextX
             For I = 1 To NumberOfDancers
                 If ThisTipRec(I).InTipFlag Then
                     PartnerIndex = ThisTipRec(I).PartnerIndex
-                    If ThisTipRec(I).Category <> ThisTipRec(PartnerIndex).Category Then
+                    If PartnerIndex > 0 AndAlso ThisTipRec(I).Category <> ThisTipRec(PartnerIndex).Category Then
                         If ThisTipRec(I).Category = 0 Then
                             ThisTipRec(I).Category = ThisTipRec(PartnerIndex).Category
                         End If
