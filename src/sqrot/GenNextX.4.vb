@@ -58,7 +58,7 @@ Partial Module GenNextX
                                         JMin = 1
                                         'After finding 1 past together, go further back to see if they were all together
                                         For K = J - 1 To 1 Step -1
-                                            If ThisTipRec(IDan).SetNumber(K) = ThisTipRec(JDan).SetNumber(K) Then
+                                            If ThisTipRec(IDan).SetNumber(K) > 0 AndAlso ThisTipRec(IDan).SetNumber(K) = ThisTipRec(JDan).SetNumber(K) Then
                                                 JMin = JMin + 1
                                             Else
                                                 Exit For
@@ -308,7 +308,7 @@ Partial Module GenNextX
                                                     If ThisTipRec(K).InTipFlag And (Not MustBeSquareN(K)) Then
                                                         Dim KSet As Integer = ThisTipRec(K).SetNumber(NextTip)
                                                         If KSet = ISet Or KSet = JSet Then
-                                                            For L = K + 1 To NumberOfDancers
+                                                            For L = 1 To NumberOfDancers
                                                                 If ThisTipRec(L).InTipFlag And (Not MustBeSquareN(L)) Then
                                                                     OkayToSwap(K, L) = True
                                                                     OkayToSwap(L, K) = True
