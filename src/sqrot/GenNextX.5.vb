@@ -377,7 +377,7 @@ Partial Module GenNextX
 
             ' While DebugActiveFlag is set, the time limit never stops optimisation.
             If DebugActiveFlag Then Exit Sub
-            If Sec2 >= GenTipMaxOptimizationNumberOfSeconds Then
+            If Delta >= GenTipMaxOptimizationNumberOfSeconds Then
                 GenTipKeepOptimizingFlag = False ' Force shutdown because of time
             End If
         Catch ex As Exception
