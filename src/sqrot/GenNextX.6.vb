@@ -119,14 +119,16 @@ Partial Module GenNextX
                 NextMin = -5000
                 NextMinNext = -10000
 
-                ' NextMin ends as the highest StatVal in the tip. NextMinNext is the value NextMin
-                ' held just before its last increase, so it depends on scan order. Scanning 3, 7,
+                ' NextMin ends as the highest StatVal in the tip. NextMinNext ends as the next
+                ' lower StatVal, whatever the scan order. Scanning 3, 7,
                 ' 5, 9 gives NextMin = 9 and NextMinNext = 7.
                 For DancerPtr = 1 To NumberOfDancers
                     If ThisTipRec(DancerPtr).InTipFlag Then
                         If StatVal(DancerPtr) > NextMin Then
                             NextMinNext = NextMin
                             NextMin = StatVal(DancerPtr)
+                        ElseIf StatVal(DancerPtr) < NextMin And StatVal(DancerPtr) > NextMinNext Then
+                            NextMinNext = StatVal(DancerPtr)
                         End If
                     End If
                 Next DancerPtr
@@ -165,9 +167,8 @@ Partial Module GenNextX
                     End If
                     DidPartnerRemoval = False
 
-                    ' Random.Next excludes its upper bound. N runs from 1 to NCanRemove-1, or is 1
-                    ' when only one candidate is left.
-                    N = RandomClass.Next(1, NCanRemove)
+                    ' Random.Next excludes its upper bound. N runs from 1 to NCanRemove.
+                    N = RandomClass.Next(1, NCanRemove + 1)
 
                     DancerPtr = NCanRemoveList(N)
 
@@ -267,7 +268,7 @@ Partial Module GenNextX
                                                 Case 2
                                                     'Make sure that there is still one more boy and one more girl available to schedule 
                                                     'for dancing to make sure that priority can be maintained.
-                                                    If (NumToRemoveBoys > 0 And NumToRemoveGirls > 0) Then
+                                                    If (NumToRemoveBoys > 0 And NumToRemoveGirls > 0) And DancerInfoRec(IDancer).Status = STATUS_READY And ThisTipRec(DancerPtr).Role <> ThisTipRec(IDancer).Role Then
                                                         NothingRemoved = False
                                                         NumToRemoveGirls = NumToRemoveGirls - 1
                                                         NumReadyGirl = NumReadyGirl - 1
@@ -305,7 +306,7 @@ Partial Module GenNextX
                                                         End If
                                                     Next I
 Loop19Exit:
-                                                    If FoundInDancerList And NumToRemoveBoys > 0 And NumToRemoveGirls > 0 Then
+                                                    If FoundInDancerList And NumToRemoveBoys > 0 And NumToRemoveGirls > 0 And ThisTipRec(DancerPtr).Role <> ThisTipRec(IDancer).Role Then
                                                         'Make sure that there is still one more boy and one more girl available to schedule 
                                                         'for dancing to make sure that priority can be maintained.
                                                         NothingRemoved = False
