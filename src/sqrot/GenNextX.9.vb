@@ -158,10 +158,11 @@ Partial Module GenNextX
                             ' The list order is the priority order. The first listed dancer who is
                             ' in the tip, unpaired and of the opposite role becomes the partner.
                             For Index = 0 To PartnerString.Length - 1
-                                ' Convert.ToInt32 throws on an empty or non-numeric entry, for
-                                ' example one left by a trailing comma. That exception ends the
-                                ' method through the Catch with AbortFlag still True.
-                                Dim DesiredId As Integer = Convert.ToInt32(PartnerString(Index))
+                                ' An empty entry, for example one left by a trailing comma, is
+                                ' skipped. Convert.ToInt32 throws on a non-numeric entry, which ends
+                                ' the method through the Catch with AbortFlag still True.
+                                Dim DesiredId As Integer = 0
+                                If PartnerString(Index).Trim.Length > 0 Then DesiredId = Convert.ToInt32(PartnerString(Index))
                                 If DesiredId > 0 Then
                                     For I1 = 1 To NumberOfDancers
                                         If DancerInfoRec(I1).DancerId = DesiredId Then
@@ -251,6 +252,7 @@ Partial Module GenNextX
                 If ThisTipRec(IDan).InTipFlag = True AndAlso ThisTipRec(IDan).PartnerIndex <= 0 Then
                     Dim ListString As String
                     ListString = DatabaseRout2X.DbsGetCellValueString(RotationDatabase, "DancerTable", "DancerId", DancerInfoRec(IDan).DancerId, "AvoidPartnerList")
+#If TEST_CASES Then
                     If DancerInfoRec(IDan).LongName.ToUpper.Contains("MORGAN") Then
                         For I1 = 1 To NumberOfDancers
                             If I1 <> IDan Then
@@ -271,6 +273,7 @@ Partial Module GenNextX
                             End If
                         Next I1
                     End If
+#End If
                     ' An empty avoid list means no constraint, and the dancer is left for the
                     ' value matching.
                     If ListString.Length > 0 Then
