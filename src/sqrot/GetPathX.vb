@@ -141,6 +141,7 @@ Module GetPathX
           ByVal OptionMask As Short)
       ' OptionMask
       '    1 = prose name is used as the title as is; otherwise "Select" is prefixed
+      '    16384 = an existing file at the chosen path is not deleted
       Dim TestPathname As String
       Dim ErrorMessage As String
 
@@ -180,9 +181,9 @@ Module GetPathX
                End If
             End With
 
-            ' Any existing file is deleted as soon as the user confirms, before the caller writes
-            ' anything.
-            If SelectedFlag Then
+            ' Unless bit 16384 is set, any existing file is deleted as soon as the user confirms,
+            ' before the caller writes anything.
+            If SelectedFlag AndAlso (OptionMask And &H4000S) = 0 Then
                If VdcMisc.ExistFile(Pathname) Then
                   Try
                      System.IO.File.Delete(Pathname)
@@ -401,10 +402,9 @@ Module GetPathX
          Do While InvalidExtension
             InvalidExtension = False
             GetOutputPathname("Output file (bmp, gif, jpg, png, or tiff)", _
-                              OutputPathname, Template, 1, SelectedFlag, OptionMask)
+                              OutputPathname, Template, 1, SelectedFlag, OptionMask Or &H4000S)
             If Not SelectedFlag Then Exit Sub
-            ' An existing file at a chosen path has already been deleted by GetOutputPathname by
-            ' the time this check runs.
+            ' An existing file at a chosen path is deleted only after this check accepts it.
             Ext = FileRoutX.GetFileExtension(OutputPathname, True).ToLower()
             Select Case Ext
                ' ".jpeg" is accepted even though the filter lists only *.jpg. ".tif" is not
@@ -420,6 +420,20 @@ Module GetPathX
                   InvalidExtension = True
             End Select
          Loop
+
+         If VdcMisc.ExistFile(OutputPathname) Then
+            Try
+               System.IO.File.Delete(OutputPathname)
+            Catch ex As Exception
+               If FileRoutX.FileIsReadonly(OutputPathname) Then
+                  ErrorMessage = "File is read-only" & vbCrLf & vbCrLf & OutputPathname
+               Else
+                  ErrorMessage = ex.Message & vbCrLf & vbCrLf & OutputPathname
+               End If
+               MsgBox(ErrorMessage, MsgBoxStyle.Critical, "File Delete Error")
+               SelectedFlag = False
+            End Try
+         End If
 
       Catch ex As Exception
          ExceptionRout.ExceptionMessage(ex, "")
