@@ -39,7 +39,8 @@ Module HtmlRout3
                     Case MIMETYPE_BMP
                         PassedImage.Save(JpegStream, System.Drawing.Imaging.ImageFormat.Bmp)
                     Case MIMETYPE_ICON
-                        PassedImage.Save(JpegStream, System.Drawing.Imaging.ImageFormat.Icon)
+                        PassedImage.Save(JpegStream, System.Drawing.Imaging.ImageFormat.Png)
+                        MimeType = MIMETYPE_PNG
                     Case Else
                         MsgBox("ImageToHtmlImageSrc, MimeType=" & MimeType)
                         Return String.Empty
@@ -47,7 +48,8 @@ Module HtmlRout3
                 ImageResults = JpegStream.ToArray()
             End Using
 
-            ' MimeType is inserted as given. For example, "png" yields "data:image/png;base64,"
+            ' MimeType is inserted as given, except that an icon request is encoded and labelled
+            ' as png. For example, "png" yields "data:image/png;base64,"
             ' followed by the encoded bytes.
             Return "data:image/" & MimeType & ";base64," & Convert.ToBase64String(ImageResults)
         Catch Ex As Exception
