@@ -545,6 +545,8 @@ Namespace sqrot
             If localGaugeVisible Then
                 Temp += 8
                 BarTop = Temp
+                pictProgressBar.Top = BarTop
+                lblProgressBar.Top = BarTop + 2
                 Temp += BarHeight
             End If
             ' LowerTextTop is only updated while lower text exists; otherwise it keeps its
@@ -637,7 +639,11 @@ Namespace sqrot
                     Style = FontStyle.Regular
                 End If
 
-                .Font = New System.Drawing.Font(.Font.Name, localIpMsgFontSize, Style)
+                If .Font.Size <> localIpMsgFontSize OrElse .Font.Style <> Style Then
+                    Dim OldFont As System.Drawing.Font = .Font
+                    .Font = New System.Drawing.Font(.Font.Name, localIpMsgFontSize, Style)
+                    If .Parent IsNot Nothing AndAlso OldFont IsNot .Parent.Font Then OldFont.Dispose()
+                End If
                 ResizeMessage()
                 .Invalidate()
             End With
