@@ -427,6 +427,7 @@ Err_Renamed:
 			With listX
 				
 				.Selected = True
+				.Focused = True
 				.EnsureVisible()
 				
 			End With
