@@ -3,8 +3,8 @@ Option Explicit On
 
 Namespace sqrot
 Module LocaleRoutX
-	Private Const LOCALE_SYSTEM_DEFAULT As Int32 = &H400S
-	Private Const LOCALE_USER_DEFAULT As Int32 = &H800S
+	Private Const LOCALE_SYSTEM_DEFAULT As Int32 = &H800S
+	Private Const LOCALE_USER_DEFAULT As Int32 = &H400S
 	Private Const LOCALE_ILANGUAGE As Int32 = &H1 'language id
 	Private Const LOCALE_SCURRENCY As Int32 = 20
 	Private LanguageIdStr As String = String.Empty
