@@ -239,6 +239,7 @@ Module MyMsgBox2X
                 ' ShowDialog hides the form on close rather than disposing it, so its properties
                 ' can still be read here.
                 Ians = .Ians
+                If (OptionMaskTwo And 512) = 0 Then .Dispose()
             End With
             frm = Nothing
             DoEvents()
@@ -289,6 +290,7 @@ Module MyMsgBox2X
                 ' caller's value stays unchanged and Cancel is returned.
                 CheckBoxValueFlag = .CheckBoxValueFlag
                 Ians = .Ians
+                .Dispose()
             End With
 
             DoEvents()
@@ -356,6 +358,7 @@ Module MyMsgBox2X
                     End If
                 End If
                 Ians = .Ians
+                If (OptionMaskTwo And 512) = 0 Then .Dispose()
             End With
 
             ' The owner is raised only after a modal box. A modeless box is left in front of it.
@@ -406,6 +409,7 @@ Module MyMsgBox2X
                 .ShowDialog(OwnerForm)
                 CheckBoxValueFlag = .CheckBoxValueFlag
                 Ians = .Ians
+                .Dispose()
             End With
 
             ' The box above is always modal. Bit 512 here only decides whether the owner is raised
@@ -461,6 +465,7 @@ Module MyMsgBox2X
                     .ShowDialog()
                 End If
                 Ians = .Ians
+                If (OptionMaskTwo And 512) = 0 Then .Dispose()
             End With
 
             DoEvents()
@@ -509,6 +514,7 @@ Module MyMsgBox2X
                     .ShowDialog(OwnerForm)
                 End If
                 Ians = .Ians
+                If (OptionMaskTwo And 512) = 0 Then .Dispose()
             End With
 
             If OptionMaskTwo And 512 Then
