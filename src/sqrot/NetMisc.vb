@@ -226,7 +226,7 @@ Module NetMisc
         Try
             If Not (String.IsNullOrEmpty(PassedStr)) Then
                 w = Val(PassedStr)
-                If w > Int64.MaxValue Then
+                If w >= Int64.MaxValue Then
                     Return Int64.MaxValue
                 End If
                 If w < Int64.MinValue Then
