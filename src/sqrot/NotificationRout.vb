@@ -28,6 +28,7 @@ Public Module NotificationRout
                         .Show(OwnerForm)
                     Else
                         .ShowDialog(OwnerForm)
+                        .Dispose()
                     End If
                 Else
                     ' With no owner and no active form, nothing is shown.
@@ -37,6 +38,7 @@ Public Module NotificationRout
                             .Show(ActiveFormTemp)
                         Else
                             .ShowDialog(ActiveFormTemp)
+                            .Dispose()
                         End If
                     End If
                 End If
