@@ -147,6 +147,7 @@ Module PrintDocumentRout
             ' Keeps the translation and rotation from carrying into later drawing on the same
             ' page.
             e.Graphics.ResetTransform()
+            MyBrush.Dispose()
             MyBrush = Nothing
         Catch ex As System.Exception
             ExceptionMessage(ex, "")
@@ -199,6 +200,7 @@ Module PrintDocumentRout
         Try
             MyBrush = New SolidBrush(ColorToUse)
             e.Graphics.DrawString(StrToOutput, FontToUse, MyBrush, X, Y)
+            MyBrush.Dispose()
             MyBrush = Nothing
         Catch ex As System.Exception
             ExceptionMessage(ex, "")
@@ -233,10 +235,12 @@ Module PrintDocumentRout
             If (OptionMask And 1) = 0 Then 'If not filled, draw rectangle
                 MyPen = New Pen(PenColor, PenWidth)
                 e.Graphics.DrawRectangle(MyPen, MyRect)
+                MyPen.Dispose()
                 MyPen = Nothing
             Else 'Else, Fill Rectangle
                 MyBrush = New SolidBrush(PenColor)
                 e.Graphics.FillRectangle(MyBrush, MyRect)
+                MyBrush.Dispose()
                 MyBrush = Nothing
             End If
         Catch ex As System.Exception
@@ -248,6 +252,7 @@ Module PrintDocumentRout
         Try
             MyPen = New Pen(PenColor, PenWidth)
             e.Graphics.DrawLine(MyPen, X1, Y1, X2, Y2)
+            MyPen.Dispose()
             MyPen = Nothing
         Catch ex As System.Exception
             ExceptionMessage(ex, "")
@@ -287,10 +292,12 @@ Module PrintDocumentRout
             If (OptionMask And 1) = 0 Then 'If not filled, draw circle
                 MyPen = New Pen(PenColor, PenWidth)
                 e.Graphics.DrawEllipse(MyPen, Left, Top, Width, Height)
+                MyPen.Dispose()
                 MyPen = Nothing
             Else 'Else, Fill Circle
                 MyBrush = New SolidBrush(PenColor)
                 e.Graphics.FillEllipse(MyBrush, Left, Top, Width, Height)
+                MyBrush.Dispose()
                 MyBrush = Nothing
             End If
         Catch ex As System.Exception
