@@ -27,7 +27,7 @@ Module RedrawX
 
     Private Sub WindowRepaint(ByVal hWnd As IntPtr)
         Dim retval As Integer
-        retval = NativeMethods.InvalidateRect(hWnd, 0, Convert.ToInt32(True))
+        retval = NativeMethods.InvalidateRect(hWnd, IntPtr.Zero, Convert.ToInt32(True))
         ' Paints right away instead of waiting for the message queue.
         retval = NativeMethods.UpdateWindow(hWnd)
     End Sub
@@ -37,7 +37,8 @@ Module RedrawX
         ' Send a message to a window
         Friend Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
         ' Signal the window to be refreshed.
-        Friend Declare Function InvalidateRect Lib "user32.dll" (ByVal hwnd As IntPtr, ByRef lpRect As Integer, ByVal bErase As Integer) As Integer
+        ' A null rectangle refreshes the whole client area.
+        Friend Declare Function InvalidateRect Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal lpRect As IntPtr, ByVal bErase As Integer) As Integer
 
         Friend Declare Function UpdateWindow Lib "user32.dll" (ByVal hwnd As IntPtr) As Integer
         Private Sub New()
