@@ -1997,9 +1997,9 @@ Module RotationDatabaseX
              Options = Options Or 2S
             Call DatabaseCompactAndRepair(frmMain, RotationDatabasePathname, Options)
 
-            ' Reopening with no argument takes the path from the registry and
-            ' SQROTX.DatabaseFolder again, not from the path that was open before the compact.
-            Call RotationDatabaseOpen()
+            ' Reopening passes the path that was open before the compact, so the compacted file
+            ' is the one opened again.
+            Call RotationDatabaseOpen(RotationDatabasePathname)
 
         Catch Ex As Exception
             ExceptionValue = ExceptionMessage(Ex, "")
@@ -2161,7 +2161,11 @@ Module RotationDatabaseX
             SqlString = "SELECT * FROM NameTipRecTable WHERE " &
                 ROTATION_ROTATION_ID & " = " & OldRotationId
             LRs = RecordsetOpenSql(RotationDatabase, SqlString, DynaFlag, 0)
-            If (DynaFlag = True) Then Exit Sub
+            If (DynaFlag = True) Then
+                Call RotationDeleteByRotationId(NewRotationId)
+                NewRotationId = -1
+                Exit Sub
+            End If
 
             ' Each array is sized PairMax and filled from index 1, leaving slot 0 unused; with 3
             ' rows each array has 4 slots. RecordCount must equal the actual row count here,
@@ -2198,7 +2202,11 @@ Module RotationDatabaseX
 
             ' Copy the NameTipRec records
             LRs = RecordsetOpenTable(RotationDatabase, TABLE_NAME_TIP_REC, DynaFlag, 0)
-            If (DynaFlag = True) Then Exit Sub
+            If (DynaFlag = True) Then
+                Call RotationDeleteByRotationId(NewRotationId)
+                NewRotationId = -1
+                Exit Sub
+            End If
             With LRs
                 For Pair = 1 To PairMax
                     .AddNew()
@@ -2219,7 +2227,11 @@ Module RotationDatabaseX
             SqlString = "SELECT * FROM RotDancerTable WHERE " &
                 ROT_DANCER_ROTATION_ID & " = " & OldRotationId
             LRs = RecordsetOpenSql(RotationDatabase, SqlString, DynaFlag, 0)
-            If (DynaFlag = True) Then Exit Sub
+            If (DynaFlag = True) Then
+                Call RotationDeleteByRotationId(NewRotationId)
+                NewRotationId = -1
+                Exit Sub
+            End If
 
             ' PairMax and Pair are reused for each table in turn. Each write loop has to run
             ' before the next read replaces the count.
@@ -2253,7 +2265,11 @@ Module RotationDatabaseX
             SqlString = "SELECT * FROM TipDataTable WHERE " &
                 ROTATION_ROTATION_ID & " = " & OldRotationId
             LRs = RecordsetOpenSql(RotationDatabase, SqlString, DynaFlag, 0)
-            If (DynaFlag = True) Then Exit Sub
+            If (DynaFlag = True) Then
+                Call RotationDeleteByRotationId(NewRotationId)
+                NewRotationId = -1
+                Exit Sub
+            End If
 
             ' The same buffering pattern applies to TipDataTable, with its four blob fields held
             ' in ByteArrayRecord arrays.
@@ -2297,7 +2313,11 @@ Module RotationDatabaseX
 
             ' Create the TipData records
             LRs = RecordsetOpenTable(RotationDatabase, TABLE_TIP_DATA, DynaFlag, 0)
-            If (DynaFlag = True) Then Exit Sub
+            If (DynaFlag = True) Then
+                Call RotationDeleteByRotationId(NewRotationId)
+                NewRotationId = -1
+                Exit Sub
+            End If
             With LRs
                 For Pair = 1 To PairMax
                     .AddNew()
