@@ -1803,9 +1803,9 @@ cleanup:
       '
       LastReturn = LastName.Replace("<new>", "").ToUpper()
       FirstReturn = FirstName.Replace("<new>", "").ToUpper()
-      ' The length tests use the names as passed, before "<new>" is removed.
+      ' The last name test uses the name as passed; the first name test uses it after "<new>" is removed.
       If LastName.Length() <= 0 Then
-         Select Case FirstName.Length()
+         Select Case FirstReturn.Length()
             Case 0, 1, 2, 3, 4
                Return FirstReturn
          End Select
