@@ -65,7 +65,7 @@ Module SelectAllOnEnterRout
 
   Public Sub TextBoxClick(ByVal sender As Object, ByVal e As EventArgs)
     Try
-      If Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime <= MS_DELAY_MILLISEC Then
+      If (Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime + TimeSpan.FromDays(1).TotalMilliseconds) Mod TimeSpan.FromDays(1).TotalMilliseconds <= MS_DELAY_MILLISEC Then
         DirectCast(sender, TextBox).SelectAll()
       End If
     Catch ex As Exception
@@ -91,7 +91,7 @@ Module SelectAllOnEnterRout
 
   Public Sub MaskedTextBoxClick(ByVal sender As Object, ByVal e As EventArgs)
     Try
-      If Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime <= MS_DELAY_MILLISEC Then
+      If (Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime + TimeSpan.FromDays(1).TotalMilliseconds) Mod TimeSpan.FromDays(1).TotalMilliseconds <= MS_DELAY_MILLISEC Then
         DirectCast(sender, MaskedTextBox).SelectAll()
       End If
     Catch ex As Exception
@@ -131,7 +131,7 @@ Module SelectAllOnEnterRout
 
   Private Sub NumericUpDownClick(ByVal sender As Object, ByVal e As EventArgs)
     Try
-      If Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime <= MS_DELAY_MILLISEC Then
+      If (Now.TimeOfDay.TotalMilliseconds - LocalControlEnterTime + TimeSpan.FromDays(1).TotalMilliseconds) Mod TimeSpan.FromDays(1).TotalMilliseconds <= MS_DELAY_MILLISEC Then
         With DirectCast(sender, NumericUpDown)
           .Select(0, .Text.Length)
         End With
