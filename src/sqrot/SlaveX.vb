@@ -161,6 +161,11 @@ Module SlaveX
 
         Catch ex As Exception
             ExceptionMessage(ex, "")
+            If Not SlaveModeFlag AndAlso RotationDatabasePathname = SharedDatabasePathname Then
+                MdbDatabaseClose(RotationDatabase)
+                RotationDatabasePathname = SlaveSaveRotationPathname
+                RotationDatabaseOpen(RotationDatabasePathname)
+            End If
         End Try
 
         SlaveInitIpFlag = False
