@@ -290,7 +290,7 @@ Module SqrotBarcode
           Ysel += PBox.Height
 
           'print id, if necessary
-          Select Case SQROTX.IdNumberPosition
+          Select Case LocalIdNumberPosition
             Case 0 'no ID number
             Case 1 'under name
               Select Case SelectedBarcodeType
@@ -385,6 +385,7 @@ Module SqrotBarcode
         LocalExtraLine = ExtraLine
       End If
       LocalTopTenOnlyFlag = False
+      LocalIdNumberPosition = SQROTX.IdNumberPosition
 
       PBoxInit()
 
