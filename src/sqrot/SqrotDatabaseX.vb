@@ -516,6 +516,8 @@ ExitTry1:
                 End If
             End With
 
+            RecordsetClose(RecordsetRot)
+
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
