@@ -271,11 +271,13 @@ Public Class TipDisplayTests
             Dim Names As Dictionary(Of Integer, String) = DancerNames()
             Dim Together = Function(A As Integer, B As Integer, What As Integer) Tips.Count(Function(T) T(A)(0) > 0 AndAlso T(A)(0) = T(B)(0) AndAlso (What = 0 OrElse T(A)(1) = B))
             Dim Chosen As Integer = Names.Keys.Last
-            Dim Grid As DataGridView = Nothing
+            Dim Rows As Object()() = Nothing
             Dim ByDancer As New Dictionary(Of Integer, Object())
             Dim ToByDancer As Action(Of Form) = Sub(S)
-                                                    Grid = CType(S, frmStatisticsGrid).GridStatistics
+                                                    Dim Grid As DataGridView = CType(S, frmStatisticsGrid).GridStatistics
                                                     Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) CInt(R.Tag) = Chosen).Cells(0)
+                                                    ' The screen is disposed once closed: each row's tag and cells are kept here.
+                                                    Rows = Grid.Rows.Cast(Of DataGridViewRow).Select(Function(R) {R.Tag}.Concat(R.Cells.Cast(Of DataGridViewCell).Select(Function(C) C.Value)).ToArray).ToArray
                                                     CType(S, frmStatisticsGrid).cmdByDancer.PerformClick()
                                                 End Sub
             ' The by-dancer screen, for each dancer in turn: its summary and its rows (name, tips in one square, as partners).
@@ -291,12 +293,12 @@ Public Class TipDisplayTests
                                                 End Sub
             Answering(Sub() F.mnuStatisticsGrid.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmStatisticsGrid", ToByDancer}, {"frmStatisticsByDancer", EachDancer}})
             ' The grid: each dancer's tips danced, sat out, absent, then tips in one square with each other dancer.
-            Dim Ids As Integer() = Grid.Rows.Cast(Of DataGridViewRow).Select(Function(R) CInt(R.Tag)).ToArray
+            Dim Ids As Integer() = Rows.Select(Function(R) CInt(R(0))).ToArray
             Assert.Equal(Names.Keys.OrderBy(Function(Id) Id), Ids.OrderBy(Function(Id) Id))
             Assert.Equal(Chosen, ByDancer(0)(0))
             For R = 0 To Ids.Length - 1
                 Dim A As Integer = Ids(R)
-                Dim Cells = Grid.Rows(R).Cells.Cast(Of DataGridViewCell).Select(Function(C) C.Value).ToArray
+                Dim Cells = Rows(R).Skip(1).ToArray
                 Dim Counts = {Tips.Count(Function(T) T(A)(0) > 0), Tips.Count(Function(T) T(A)(0) = -1), Tips.Count(Function(T) T(A)(0) = -2)}
                 Assert.Equal(Names(A), Cells(0))
                 Assert.Equal(Counts.Cast(Of Object), Cells.Skip(1).Take(3))

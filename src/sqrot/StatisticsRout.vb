@@ -23,6 +23,7 @@ Module StatisticsRout
             ' next screen.
             DancerId = MyForm.DesiredDancerId
 
+            MyForm.Dispose()
             MyForm = Nothing
             SQROTX.QrTempShow(True)
             If Flag Then
@@ -56,6 +57,7 @@ Module StatisticsRout
             Flag = MyForm.ShowByDancerFlag
             DancerId = MyForm.DesiredDancerId
 
+            MyForm.Dispose()
             MyForm = Nothing
             SQROTX.QrTempShow(True)
             If Flag Then
