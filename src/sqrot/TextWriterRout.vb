@@ -61,6 +61,11 @@ Public Sub TextWriterClose(ByRef Writer As TextWriter)
     Writer = Nothing
   Catch pE As Exception
     ExceptionRout.ExceptionMessage(pE, "")
+    ' A failed flush leaves the file open; Close still releases it.
+    Try
+      Writer.Close()
+    Catch
+    End Try
   End Try
 End Sub
 
@@ -77,8 +82,8 @@ Public Sub FileAppendLine( _
 ' OpenErrorFlag <== If successful, false; otherwise, true
 '====================================================================
 
+  Dim Writer As TextWriter = Nothing
   Try
-    Dim Writer As TextWriter
 
     ' A mask of 1 appends, so each call adds one line to an existing file. The file is opened and
     ' closed on every call.
@@ -90,6 +95,12 @@ Public Sub FileAppendLine( _
 
   Catch pE As Exception
     ExceptionRout.ExceptionMessage(pE, "")
+    If Writer IsNot Nothing Then
+      Try
+        Writer.Close()
+      Catch
+      End Try
+    End If
   End Try
 End Sub
 
