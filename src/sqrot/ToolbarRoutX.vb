@@ -327,8 +327,6 @@ Friend Module ToolbarRoutX
 
             ToolStrip1.Items(ButtonIndex).Tag = ButtonIndex
 
-            Sep.Dispose()
-
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
@@ -467,8 +465,6 @@ NotCheckedExitPoint:
             End With
 
             ToolStrip1.Items(LabIndex).Tag = LabIndex
-
-            Lab.Dispose()
 
         Catch ex As Exception
             ExceptionMessage(ex, "")
