@@ -25,6 +25,7 @@ Module TreeViewFontSizeX
             If FrmFontsize.ReturnValue = MsgBoxResult.Ok Then
                 TreeView1.Font = FontChangeSize(TreeView1.Font, FrmFontsize.FontSize)
             End If
+            FrmFontsize.Dispose()
             FrmFontsize = Nothing
 
         Catch ex As Exception
