@@ -549,7 +549,9 @@ Module TreeViewRout
             ' RemoveByKey looks only in the root collection, so a child with this key is left in
             ' place.
             TreeView1.Nodes.RemoveByKey(KeyToFind)
-            TreeView1.SelectedNode.EnsureVisible()
+            If TreeView1.SelectedNode IsNot Nothing Then
+                TreeView1.SelectedNode.EnsureVisible()
+            End If
 
         Catch ex As Exception
             ExceptionMessage(ex, "")
@@ -1014,11 +1016,9 @@ Module TreeViewRout
 
             'ASSUMES NODE TAG CONTAINS MATCH STRING
             If ParentNode.Tag IsNot Nothing Then
-                MsgBox("ParentNode.Tag = " & ParentNode.Tag.ToString)
                 ' Tags are compared as text without regard to case; nodes with no tag are never
                 ' matched.
                 If ParentNode.Tag.ToString.Equals(TagTextToFind, StringComparison.OrdinalIgnoreCase) Then
-                    MsgBox("FOUND " & ParentNode.Tag.ToString)
                     Return ParentNode
                 End If
             End If
