@@ -180,7 +180,6 @@ Public Sub WebBrowserNavigate( _
                 sUrl
               Dim Ans As MsgBoxResult = MyMsgBox2X.MyMsgBox2( _
                 Msg, _
-                MsgBoxStyle.Critical Or _
                 MsgBoxStyle.YesNo Or _
                 MsgBoxStyle.Question, _
                 METHOD_NAME & " - Timeout", MyMsgBox2X.MMB2.MSIE, 0, 128, 0, "", "", "")
@@ -1237,10 +1236,11 @@ Public Function WebBrowserThumbnailImage( _
       ' Captures the whole control area, then scales it to Width x Height with no aspect-ratio
       ' correction.
       Dim bitmap As New Bitmap(.Bounds.Width, .Bounds.Height)
-      .DrawToBitmap(bitmap, .Bounds) 'canvas
+      .DrawToBitmap(bitmap, New Drawing.Rectangle(0, 0, .Bounds.Width, .Bounds.Height)) 'canvas
 
       Dim ThumbNail As Bitmap
       ThumbNail = bitmap.GetThumbnailImage(Width, Height, Nothing, IntPtr.Zero)
+      bitmap.Dispose()
 
       Return ThumbNail
     End With
