@@ -76,6 +76,7 @@ Module WebBrowserX
                     End Try
                 End If
                 If (ModalResult) Then
+                    .MdiParent = Nothing
                     .ShowDialog()
                     .Close()
                 End If
