@@ -11,6 +11,7 @@ Public Module XtraGridColorX
     Catch
       Form.ShowDialog()
     End Try
+    Form.Dispose()
     Form = Nothing
   End Sub
 
@@ -70,6 +71,9 @@ Public Module XtraGridColorX
                 ' get the new colours.
                 For Each Page As System.Windows.Forms.TabPage In SelectedTabControl.TabPages
                   For Each PageControl As System.Windows.Forms.Control In Page.Controls
+                    If TypeOf PageControl Is DevExpress.XtraGrid.GridControl Then
+                      XtraGridRout1X.XtraGridColorsUpdate(PageControl, 0)
+                    End If
                     UpdateAllWindowsRecursion(PageControl)
                   Next
                 Next
@@ -100,6 +104,9 @@ Public Module XtraGridColorX
           Dim SelectedTabControl As System.Windows.Forms.TabControl = Ctrl
           For Each Page As System.Windows.Forms.TabPage In SelectedTabControl.TabPages
             For Each PageControl As System.Windows.Forms.Control In Page.Controls
+              If TypeOf PageControl Is DevExpress.XtraGrid.GridControl Then
+                XtraGridRout1X.XtraGridColorsUpdate(PageControl, 0)
+              End If
               UpdateAllWindowsRecursion(PageControl)
             Next
           Next
