@@ -18,7 +18,7 @@ Module XtraGridColumnsX
         Try
 
 
-            Dim ThisForm As New frmXtraGridColumns
+            Using ThisForm As New frmXtraGridColumns
 
             ThisForm.GridInfo = GridInfo
             ThisForm.PassedGridControl = GridControl
@@ -26,7 +26,7 @@ Module XtraGridColumnsX
 
             ThisForm.ShowDialog(ParentForm)
 
-            ThisForm = Nothing
+            End Using
 
         Catch ex As Exception
             ExceptionMessage(ex)
