@@ -18,6 +18,7 @@ Module XtraGridCustomizeX
             Else
                 frm.ShowDialog(Form.ActiveForm)
             End If
+            frm.Dispose()
             frm = Nothing
         Catch ex As Exception
             ' Errors go to ExceptionMessage instead of being rethrown.
