@@ -54,7 +54,7 @@ Module XtraGridExportX
             If EntireFolder.Length <= 0 Then EntireFolder = System.IO.Directory.GetCurrentDirectory()
             ' Slashes become spaces and colons are dropped so a caption cannot add folder levels
             ' or a drive prefix, e.g. "Sales 1/2: Q3" becomes "Sales 1 2 Q3".
-            Filename = PartialFilename.Replace("/", " ") _
+            Filename = PartialFilename.Replace("/", " ").Replace("\", " ") _
                                       .Replace(":", "")
 
 
@@ -188,6 +188,7 @@ Module XtraGridExportX
 
             ExportType = Form.ExportType
             pathname = Form.OutputPathname
+            Form.Dispose()
             Form = Nothing
 
             ' Lets the closed dialog finish repainting before a possibly long export starts.
