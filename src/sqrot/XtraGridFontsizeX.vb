@@ -23,6 +23,7 @@ Public Sub XtraGridFontsizeSelect(ByVal ParentForm As Form, _
         ' The size is applied only on Ok, so Cancel leaves the grid unchanged.
         If frm.ReturnValue = MsgBoxResult.Ok Then XtraGridFontSizePut(GridControl, frm.FontSize)
         
+        frm.Dispose()
         frm = Nothing
         
     Catch ex As Exception
