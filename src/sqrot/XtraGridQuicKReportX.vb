@@ -94,6 +94,7 @@ Public Sub XtraGridQuicKReport(ByVal CallingForm As Form, _
         ' Reads back the flags as edited in the dialog.
         SelectedFieldFlag = frm.SelectedFlag
         
+        frm.Dispose()
         frm = Nothing
         
         ' Cancel returns before any column is changed, so no restore is needed.
