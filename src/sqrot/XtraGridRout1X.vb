@@ -110,8 +110,8 @@ Partial Module XtraGridRout1X
             ' DECLARE NEW DataTable
             '
             Dim MyDataTable As New DataTable()
-            ' Value is a String column, so the integers from IntArray are stored as text.
-            Dim MyDataColumnVal As New DataColumn("Value", GetType(String))
+            ' Value is an Integer column, so the integers from IntArray keep their type.
+            Dim MyDataColumnVal As New DataColumn("Value", GetType(Integer))
             Dim MyDataColumnText As New DataColumn("Text", GetType(String))
             MyDataTable.Columns.Add(MyDataColumnText)
             MyDataTable.Columns.Add(MyDataColumnVal)
