@@ -111,7 +111,9 @@ Public Class clsBitArray
 
             Dim LocalIndex As Integer
 
-            Dim TokenStartValue As Integer = -111 ' -111 means start value is not defined
+            Dim TokenStartValue As Integer = 0
+
+            Dim TokenStartDefined As Boolean = False ' False means start value is not defined
 
             Dim TokenStopValue As Integer = -1
 
@@ -126,15 +128,16 @@ Public Class clsBitArray
 
                     If BitIsSet(LocalIndex) = True Then
 
-                        If TokenStartValue = -111 Then
+                        If TokenStartDefined = False Then
 
                             TokenStartValue = LocalIndex
+                            TokenStartDefined = True
 
                         End If
 
                     Else
 
-                        If TokenStartValue <> -111 Then
+                        If TokenStartDefined = True Then
 
                             If RangeStringBuilder.Length > 0 Then
                                 RangeStringBuilder.Append(",")
@@ -155,7 +158,7 @@ Public Class clsBitArray
                                 End If
                             End If
 
-                            TokenStartValue = -111 ' -111 means start value is not defined
+                            TokenStartDefined = False ' False means start value is not defined
 
                         End If
 
@@ -170,7 +173,7 @@ Public Class clsBitArray
                 Next LocalIndex
 
                 ' A run that reaches MaxBitIndex has no clear bit after it, so it is written here.
-                If TokenStartValue <> -111 Then
+                If TokenStartDefined = True Then
 
                     If RangeStringBuilder.Length > 0 Then
                         RangeStringBuilder.Append(",")
