@@ -51,13 +51,13 @@ Friend Class clsDancerFlags
         ModifiedFlag = False
         FlagTableWasEditedFlag = False
 
+        Dim DTab As DAO.Recordset = Nothing
         Try
             Dim SqlStmt As String
 
 
             Dim FlagsStr As String
             Dim GetData As Boolean
-            Dim DTab As DAO.Recordset
             Dim NGenre As Integer
             Dim GenreIdArray() As Integer
             Dim GenreNameArray() As String
@@ -92,7 +92,8 @@ Friend Class clsDancerFlags
             ModifiedFlag = (myfrm.ReturnValue = MsgBoxResult.Ok OrElse myfrm.FlagTableWasEditedFlag)
             FlagTableWasEditedFlag = myfrm.FlagTableWasEditedFlag
             If ModifiedFlag Then FlagsStr = myfrm.FlagsString
-            ' Releases the local reference only; the form is not explicitly disposed.
+            ' Disposes the form and releases the local reference.
+            myfrm.Dispose()
             myfrm = Nothing
 
             If ModifiedFlag Then
@@ -108,6 +109,7 @@ Friend Class clsDancerFlags
 
         Catch ex As Exception
             Call ExceptionMessage(ex, "")
+            If DTab IsNot Nothing Then Call DatabaseRout2X.RecordsetClose(DTab)
 
         End Try
 
@@ -227,6 +229,7 @@ Friend Class clsDancerFlags
 
         ModifiedFlag = False
 
+        Dim DTab As DAO.Recordset = Nothing
         Try
             ' Highest GenreFlagId in the table; FuExist is indexed directly by flag id from 1 to
             ' this value.
@@ -242,7 +245,6 @@ Friend Class clsDancerFlags
             ' find out which flag IDs are used
             Dim SqlStmt As String = "SELECT DISTINCT(FlagsString) AS YUP FROM DancerTable"
             Dim GetData As Boolean
-            Dim DTab As DAO.Recordset
             DTab = DatabaseRout2X.RecordsetOpenSql(RotationDatabase, SqlStmt, GetData, 0)
             If GetData Then Exit Sub
 
@@ -257,7 +259,7 @@ Friend Class clsDancerFlags
                             Dim fnm() As String = Split(flagsstr, ",")
                             For indx As Integer = 0 To fnm.Length - 1
                                 ivalue = NetMisc.ValInt32(fnm(indx))
-                                If ivalue > 0 Then
+                                If ivalue > 0 AndAlso ivalue <= UpperBound Then
                                     FuExist(ivalue) = True
                                 End If
                             Next
@@ -270,6 +272,7 @@ Friend Class clsDancerFlags
             End With
 
             Call DatabaseRout2X.RecordsetClose(DTab)
+            DTab = Nothing
 
             ' The list starts and ends with a comma, for example ",2,5,", so any id can be matched
             ' as ",id," without partial hits such as 2 inside 12.
@@ -288,11 +291,13 @@ Friend Class clsDancerFlags
             MyFrm.DesiredSelectId = -1
             MyFrm.ShowDialog()
             ModifiedFlag = MyFrm.ModifiedFlag
+            MyFrm.Dispose()
             MyFrm = Nothing
 
 
         Catch ex As Exception
             Call ExceptionMessage(ex, "")
+            If DTab IsNot Nothing Then Call DatabaseRout2X.RecordsetClose(DTab)
 
         End Try
 
@@ -358,6 +363,7 @@ Friend Class clsDancerFlags
             myfrm.FlagsString = FlagsStr
             myfrm.ShowDialog()
             If myfrm.ReturnValue = MsgBoxResult.Ok OrElse myfrm.FlagTableWasEditedFlag Then FlagsStr = myfrm.FlagsString
+            myfrm.Dispose()
             myfrm = Nothing
 
         Catch ex As Exception
