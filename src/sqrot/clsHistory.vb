@@ -421,7 +421,7 @@ Friend Class clsHistory
     ''' Moves later items up one slot, blanks the freed last slot and lowers the count.
     ''' </summary>
     Public Sub DeleteByIndex(ByVal ItemIndex As Int32)
-        If ItemIndex < 0 OrElse ItemIndex > LocalNHistory Then Exit Sub
+        If ItemIndex < 1 OrElse ItemIndex > LocalNHistory Then Exit Sub
 
         Try
             Dim I As Int32
