@@ -263,11 +263,12 @@ Class clsRtfWriter
 
       ' Copying into a new Bitmap gives the helper a Bitmap whatever Image subtype comes in. A
       ' null image throws here and is caught.
-      Dim Bitmap1 As New Bitmap(Image1)
-      Dim ImageStr As String = RtfGetImageStringFromBitmap(Bitmap1)
+      Using Bitmap1 As New Bitmap(Image1)
+        Dim ImageStr As String = RtfGetImageStringFromBitmap(Bitmap1)
 
-      ' The picture replaces the current selection, like Append does.
-      RtfInfoRec.RichTextBox1.SelectedRtf = ImageStr
+        ' The picture replaces the current selection, like Append does.
+        RtfInfoRec.RichTextBox1.SelectedRtf = ImageStr
+      End Using
 
     Catch ex As Exception
       ExceptionMessage(ex, "")
