@@ -114,11 +114,9 @@ Friend Class clsToolbarColors
                                         'use recursion to handle possibly deeply nested toolbars
                                         With CType(oFormControl, TabControl)
                                             For Each oTabPage As TabPage In .TabPages
-                                                For Each oTabPageControl As Control In oTabPage.Controls
-                                                    ' The recursion walks the children of each control
-                                                    ' passed in, not the control itself.
-                                                    UpdateAllFormsRecursion(oTabPageControl)
-                                                Next
+                                                ' The recursion walks the children of each control
+                                                ' passed in, not the control itself.
+                                                UpdateAllFormsRecursion(oTabPage)
                                             Next
                                         End With
 
@@ -180,9 +178,7 @@ Friend Class clsToolbarColors
                         'use recursion to handle possibly deeply nested toolbars
                         With CType(oControl, TabControl)
                             For Each t As TabPage In .TabPages
-                                For Each c As Control In t.Controls
-                                    UpdateAllFormsRecursion(c)
-                                Next
+                                UpdateAllFormsRecursion(t)
                             Next
                         End With
 
