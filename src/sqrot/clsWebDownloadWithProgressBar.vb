@@ -24,6 +24,7 @@ Friend Class clsWebDownloadWithProgressBar
         GoTo EarlyExit
       End If
 
+      SuccessFlag = False
       If Not ValidOutputPathname("Desination", DestinationFilePathname) Then
         GoTo EarlyExit
       End If
@@ -181,7 +182,7 @@ EarlyExit:
       Else
         With MeInProgress
           .GaugeValue = Percent
-          .CounterValue = CInt(BytesReceived)
+          .CounterValue = CInt(Math.Min(BytesReceived, CLng(Integer.MaxValue)))
         End With
       End If
 
@@ -253,6 +254,10 @@ EarlyExit:
 
 ' Every path, including exceptions, ends here, so the wait loop in WaitForCompletion always stops.
 EarlyExit:
+    If myWebClient IsNot Nothing Then
+      myWebClient.Dispose()
+      myWebClient = Nothing
+    End If
     LocalIsActiveFlag = False
     ApplicationSetFocus("")
 
