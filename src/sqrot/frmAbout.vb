@@ -80,28 +80,35 @@ Friend Class frmAbout
             ' 267), so it sits behind the author, e-mail, web site and address labels.
             Dim ellipseArea As New System.Drawing.Rectangle _
                 (EllipseLeft, EllipseTop, EllipseWidth, EllipseHeight)
-            e.Graphics.FillEllipse( _
-                New System.Drawing.SolidBrush(System.Drawing.Color.White), _
-                ellipseArea)
-            e.Graphics.DrawEllipse( _
-                New System.Drawing.Pen(System.Drawing.Color.Black, 1), _
-                ellipseArea)
+            Using whiteBrush As New System.Drawing.SolidBrush(System.Drawing.Color.White), _
+                blackPen As New System.Drawing.Pen(System.Drawing.Color.Black, 1), _
+                redPen As New System.Drawing.Pen(System.Drawing.Color.Red, 4), _
+                limePen As New System.Drawing.Pen(System.Drawing.Color.Lime, 4), _
+                yellowPen As New System.Drawing.Pen(System.Drawing.Color.Yellow, 4), _
+                cyanPen As New System.Drawing.Pen(System.Drawing.Color.Cyan, 4)
+                e.Graphics.FillEllipse( _
+                    whiteBrush, _
+                    ellipseArea)
+                e.Graphics.DrawEllipse( _
+                    blackPen, _
+                    ellipseArea)
 
-            ' Each square in a pair is offset 16 pixels right and down from the other, so the two
-            ' overlap and the one drawn second lies on top.
-            e.Graphics.DrawRectangle( _
-                New System.Drawing.Pen(System.Drawing.Color.Red, 4), _
-                24, 8, 33, 33)
-            e.Graphics.DrawRectangle( _
-                New System.Drawing.Pen(System.Drawing.Color.Lime, 4), _
-                40, 24, 33, 33)
+                ' Each square in a pair is offset 16 pixels right and down from the other, so the two
+                ' overlap and the one drawn second lies on top.
+                e.Graphics.DrawRectangle( _
+                    redPen, _
+                    24, 8, 33, 33)
+                e.Graphics.DrawRectangle( _
+                    limePen, _
+                    40, 24, 33, 33)
 
-            e.Graphics.DrawRectangle( _
-                New System.Drawing.Pen(System.Drawing.Color.Yellow, 4), _
-                424, 8, 33, 33)
-            e.Graphics.DrawRectangle( _
-                New System.Drawing.Pen(System.Drawing.Color.Cyan, 4), _
-                408, 24, 33, 33)
+                e.Graphics.DrawRectangle( _
+                    yellowPen, _
+                    424, 8, 33, 33)
+                e.Graphics.DrawRectangle( _
+                    cyanPen, _
+                    408, 24, 33, 33)
+            End Using
         Catch ex As Exception
             ExceptionMessage(ex, "")
         End Try
