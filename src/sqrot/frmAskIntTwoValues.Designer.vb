@@ -26,7 +26,8 @@ Partial Class frmAskIntTwoValues
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAskIntTwoValues))
-		Me.ToolTip1 = New System.Windows.Forms.ToolTip
+		Me.components = New System.ComponentModel.Container
+		Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
 		Me.cmdReset = New System.Windows.Forms.Button
 		Me.cmdCancel = New System.Windows.Forms.Button
 		Me.cmdOK = New System.Windows.Forms.Button
@@ -34,7 +35,7 @@ Partial Class frmAskIntTwoValues
 		Me.lblHeader1 = New System.Windows.Forms.Label
 		Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown
 		Me.NumericUpDown2 = New System.Windows.Forms.NumericUpDown
-		Me.CaptionImageList = New System.Windows.Forms.ImageList
+		Me.CaptionImageList = New System.Windows.Forms.ImageList(Me.components)
 		Me.cmdMinimum2 = New System.Windows.Forms.Button
 		Me.cmdMaximum2 = New System.Windows.Forms.Button
 		Me.cmdMaximum1 = New System.Windows.Forms.Button
