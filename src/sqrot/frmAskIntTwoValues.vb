@@ -182,6 +182,10 @@ Friend Class frmAskIntTwoValues
 			If lblHidden.Width > WidthInt Then
 				WidthInt = lblHidden.Width
 			End If
+			lblHidden.Text = "  " & cmdMinimum2.Text & "  "
+			If lblHidden.Width > WidthInt Then
+				WidthInt = lblHidden.Width
+			End If
 			lblHidden.Text = "  " & cmdMaximum2.Text & "  "
 			If lblHidden.Width > WidthInt Then
 				WidthInt = lblHidden.Width
