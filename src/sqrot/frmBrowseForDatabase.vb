@@ -193,6 +193,7 @@ Friend Class frmBrowseForDatabase
             ' Changing Sorted reorders the items and can change the shown text, so the text is
             ' saved first and put back after.
             Me.ComboBox1.Sorted = Not Me.ComboBox1.Sorted
+            If Not Me.ComboBox1.Sorted Then DatabaseHistory.ComboBoxRefresh(ComboBox1, clsHistory.cbColumns.Item)
             Me.ComboBox1.Text = TempString
             SetFocusTo(Me.ComboBox1)
         Catch ex As Exception
