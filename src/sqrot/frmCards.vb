@@ -422,6 +422,7 @@ Friend Class frmCards
         Dim ItipCharIndex As Int32
         Dim ItipString As String
         Dim IUnkey As Int32
+        Dim CardFileOpen As Boolean
         Dim TempFlag As Boolean
         Dim IpInProgress As clsInProgress
         Dim ex As Exception
@@ -487,6 +488,7 @@ Friend Class frmCards
             If (ErrFlag) Then
                 Exit Try
             End If
+            CardFileOpen = True
 
             ' The default file name is the range text, for example "5 to 25 couples, 10 tips.txt".
             IstringData = FolderAndFilename(OutputFolder, DefaultStr() & ".txt")
@@ -629,6 +631,7 @@ Friend Class frmCards
 
             StringBuilderData.AppendLine(New String("-"c, NColsNeeded))
             FileClose(IUnkey)
+            CardFileOpen = False
 
             Dim Safety As Boolean
             ' The cancel state is read before the progress form is ended and released. The text is
@@ -645,6 +648,8 @@ Friend Class frmCards
             End If
         Catch ex
             ExceptionMessage(ex, "")
+            If (CardFileOpen) Then FileClose(IUnkey)
+            If (IpInProgress IsNot Nothing) Then IpInProgress.EndForm()
         End Try
         FormSetFocus(Me)
     End Sub
@@ -849,6 +854,7 @@ Friend Class frmCards
         ' exit path, including errors, passes ExitPoint and clears it.
         Static BusyFlag As Boolean = False
         Dim ErrFlag As Boolean
+        Dim CardOpenFlag As Boolean
         Dim OkFlag As Boolean
         Dim Msg As String
         Dim NCol As Int32
@@ -920,9 +926,9 @@ Friend Class frmCards
             'Compute PageWidthNeeded as in printing
             PwNColsNeeded = 1 + (PwNCoupleCol + 1) * PwColsPerEntry
 
-            If (PwMaxNCol < PwNColsNeeded) Then
+            If (PwMaxNCol < 6 + PwNCoupleCol * PwColsPerEntry) Then
                 ' This gives how many couples would fit, shown only in the message.
-                NCol = CInt(PwMaxNCol - 2 - PwColsPerEntry) \ PwColsPerEntry
+                NCol = CInt(PwMaxNCol - 6) \ PwColsPerEntry
                 Msg = CStr(PwNCoupleCol) & " couples have been selected." & vbCrLf
                 Msg = Msg & "Only " & NCol & " couples can fit on a line." & vbCrLf & vbCrLf
                 Msg = Msg & "Do one or more of the following:" & vbCrLf
@@ -941,6 +947,7 @@ Friend Class frmCards
             ' every page.
             OpenFile(CardPathname, PwCardFile, 1, 2, ErrFlag, 0)
             If (ErrFlag) Then GoTo ExitPoint
+            CardOpenFlag = True
             ' Must be zero before the preview, because MePrintPage counts cards from here.
             PwCouple = 0
 
@@ -959,6 +966,7 @@ Friend Class frmCards
             FileClose(PwCardFile)
         Catch ex As Exception
             ExceptionMessage(ex, "")
+            If (CardOpenFlag) Then FileClose(PwCardFile)
         End Try
 
 ExitPoint:
@@ -971,11 +979,13 @@ ExitPoint:
         Dim Ch As Int16
         Dim ErrFlag As Boolean
         Dim IUnkey As Int32
+        Dim OpenedFlag As Boolean
         Dim ex As Exception
 
         Try
             OpenFile(CardPathname, IUnkey, 1, 2, ErrFlag, 0)
             If (ErrFlag) Then Exit Sub
+            OpenedFlag = True
 
             FileGet(IUnkey, Ch, 1)
             PcMaxNTip = Ch
@@ -989,6 +999,7 @@ ExitPoint:
             FileClose(IUnkey)
         Catch ex
             ExceptionMessage(ex, "")
+            If (OpenedFlag) Then FileClose(IUnkey)
         End Try
     End Sub
 
