@@ -494,6 +494,9 @@ Friend Class frmCollectionSelectItem
                             ' which is the grid's unique key for selection.
                             PassedId = -COL_ID
                             Tok(1) = CurText
+                            For k = 2 To NCol - 1
+                                Tok(k) = String.Empty
+                            Next k
                         Else
                             Dim Tok2() As String = CurText.Split(":"c)
                             ' The ID is the text before the first colon.
@@ -570,13 +573,18 @@ Friend Class frmCollectionSelectItem
                     For I As Integer = 0 To ATok.Length - 1
                         Dim AnItem As String = ATok(I)
                         ColonPos1 = InStr(AnItem, ":")
-                        If ColonPos1 > 1 Then
+                        If FormatIsIdAndTextFlag AndAlso ColonPos1 > 1 Then
                             AnItem = AnItem.Substring(0, ColonPos1 - 1)
                             MSelectedRow(I + 1) = Convert.ToInt32(AnItem)
                         Else
-                            ' An entry without an ID maps to the negative of its position in
-                            ' SelectedItem's tab list.
-                            MSelectedRow(I + 1) = 0 - (I + 1)
+                            ' An entry without an ID maps to the ID of the row whose collection
+                            ' item matches it.
+                            For J As Integer = 1 To LocalCollection.Count
+                                If AnItem.Equals(LocalCollection(J).ToString()) Then
+                                    If FormatIsIdAndTextFlag Then MSelectedRow(I + 1) = -J Else MSelectedRow(I + 1) = J
+                                    Exit For
+                                End If
+                            Next J
                         End If
                     Next I
                 Catch excep As Exception
