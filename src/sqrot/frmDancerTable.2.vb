@@ -338,6 +338,8 @@ Partial Friend Class frmDancerTable
         Dim SqlQuery As String
         Dim IgnoreDancerIds() As Integer
         Dim AddedDancerId As Integer
+        Dim IpClass As clsInProgress = Nothing
+        Dim ListUpdateFlag As Boolean = False
 
         Try
             NRec = 0
@@ -396,11 +398,12 @@ Partial Friend Class frmDancerTable
                 .Font = FontRout.FontChangeSize(.Font, 10.0F)
                 ' Paired with EndUpdate after the loop.
                 .BeginUpdate()
+                ListUpdateFlag = True
             End With
 
             DataArrayPopulate()
 
-            Dim IpClass As New clsInProgress
+            IpClass = New clsInProgress
             With IpClass
                 .SetCallingForm(Me)
                 .FormCaption = Me.Text
@@ -451,6 +454,7 @@ Partial Friend Class frmDancerTable
             NetMisc.DoEvents()
             XtraGridRout1X.XtraGridPopulateAfter(GridControl1, GridDataTable)
             ListView1.EndUpdate()
+            ListUpdateFlag = False
 
             If MeDisplayType = 1 Then
                 ' -2 asks to reselect the Id range HighlightBegin..HighlightEnd rather than a
@@ -483,6 +487,9 @@ Partial Friend Class frmDancerTable
             IpClass = Nothing
 
         Catch ex As Exception
+            SkipAfterNavigateFlag = False
+            If ListUpdateFlag Then ListView1.EndUpdate()
+            If IpClass IsNot Nothing Then IpClass.EndForm()
             ExceptionRout.ExceptionMessage(ex, "")
         End Try
 
@@ -555,6 +562,7 @@ Partial Friend Class frmDancerTable
         Dim PartnerDancerId As Integer
         Dim FullName As String = String.Empty
         Dim DancerId As Integer
+        Dim EditIsNewFlag As Boolean
         Dim ok As MsgBoxResult           ' Reply code
 
         Try
@@ -572,6 +580,7 @@ Partial Friend Class frmDancerTable
                 ' the partner changes.
                 EditPartnerId = PartnerIdFromUniqueId(DancerId)
                 MultipleSelectFlag = True
+                EditIsNewFlag = IsNewFlag
 
                 Do While MultipleSelectFlag
                     MultipleSelectFlag = False      ' End multiple entry to this sub.
@@ -580,13 +589,14 @@ Partial Friend Class frmDancerTable
 
                     ' Edit the item.
                     With New frmDancerTableItemEdit
-                        .IsNewFlag = IsNewFlag
+                        .IsNewFlag = EditIsNewFlag
                         .DancerId = DancerId
                         .ShowDialog()
                         Modified = .ModifiedFlag
                         PartnerDancerId = .EditPartnerId
                         AddAnotherFlag = .AddAnotherFlag
                         FullName = .NewFullName
+                        .Dispose()
                     End With
 
                     ' Change of partner initiated from the edit form.
@@ -601,11 +611,12 @@ Partial Friend Class frmDancerTable
                     If Not Modified Then
                         ' An unchanged new record is deleted and the grid update below is skipped.
                         ' CancelFlag is reset on each pass, so only the last pass decides.
-                        If IsNewFlag Then
+                        If EditIsNewFlag Then
                             MeDelete(3)
                             CancelFlag = True
                         End If
                     End If
+                    EditIsNewFlag = False
                 Loop
 
                 If Not CancelFlag Then
