@@ -49,6 +49,7 @@ Partial Friend Class frmDancerTable
             RegistryX.RegistryWriteBoolean("DefaultCoupleOkWithSingleFlag", AnswerFlag)
 
             ' The count is End - Start + 1, so Start 5 and End 12 asks to add 8 couples.
+            iret = EndCouple.ToString.Length
             Dim Question As String = "Add " & Plural(EndCouple - StartCouple + 1, "couple", 513) & " to Dancer Table?" & vbNewLine & vbNewLine
             If AaceFlag Then
                 Question &= Format(StartCouple, "000") + "  thru  " + Format(EndCouple, "000")
@@ -174,6 +175,8 @@ Partial Friend Class frmDancerTable
             LoadData(-2)
 
         Catch excp As Exception
+            If IProgress IsNot Nothing Then IProgress.EndForm()
+            IProgress = Nothing
             ExceptionMessage(excp, "")
         End Try
     End Sub
@@ -233,13 +236,16 @@ Partial Friend Class frmDancerTable
             ARs = RecordsetOpenSql(RotationDatabase, AStr, AIntOriginalRead, 0)
             If AIntOriginalRead Then Exit Sub
 
-            With ARs
-                .MoveFirst()
-                .Edit()
-                RsUpdate_Text(ARs, FIELDNAME_NOTES, ANotes)
-                .Update()
-            End With
-            RecordsetClose(ARs)
+            Try
+                With ARs
+                    .MoveFirst()
+                    .Edit()
+                    RsUpdate_Text(ARs, FIELDNAME_NOTES, ANotes)
+                    .Update()
+                End With
+            Finally
+                RecordsetClose(ARs)
+            End Try
 
             ' MeDatasetRecordUpdate reads every field from the current record of MainRecordSet, so
             ' the shared recordset must be moved onto this dancer before the grid row and list
