@@ -117,13 +117,16 @@ Partial Friend Class frmDancerTable
       ' Reopens with the same query. MoveFirst expects the dancer to still exist after the dialog.
       Rs = RecordsetOpenSql(RotationDatabase, SqlString, ErrorFl, 0)
       If ErrorFl Then Exit Sub
+      Try
       With Rs
         .MoveFirst()
         .Edit()
         RsUpdate_Text(Rs, FIELDNAME_TAG, TagStr)
         .Update()
       End With
-      RecordsetClose(Rs)
+      Finally
+        RecordsetClose(Rs)
+      End Try
 
       ' Moves MainRecordSet onto the edited dancer so the row refresh below reads the new tag.
       Dim FoundFl As Boolean = RecordsetLocateByFieldAndInt32(MainRecordSet, "DancerId", IntId, 1)
@@ -222,6 +225,9 @@ Partial Friend Class frmDancerTable
             .DrawImage(MasterImageList.Images(ImageIndex), e.Bounds.X, e.Bounds.Y + (e.Bounds.Height - 16) \ 2, 16, 16)
             .DrawString(RoleStr, CellFont, TextBrush, TextRect)
           End With
+          CellFont.Dispose()
+          BackBrush.Dispose()
+          TextBrush.Dispose()
 
           e.Handled = False
 
@@ -272,6 +278,9 @@ Partial Friend Class frmDancerTable
             .DrawImage(MasterImageList.Images(ImageIndex), e.Bounds.X, e.Bounds.Y + (e.Bounds.Height - 16) \ 2, 16, 16)
             .DrawString(CategoryStr, CellFont, TextBrush, TextRect)
           End With
+          CellFont.Dispose()
+          BackBrush.Dispose()
+          TextBrush.Dispose()
 
           e.Handled = False
 
@@ -483,6 +492,7 @@ Partial Friend Class frmDancerTable
 
       Dim WriteErrorFl As Boolean = False
       FileContentsWriteString(FilePathname, SB.ToString, WriteErrorFl)
+      If WriteErrorFl Then Exit Sub
       OutputFileCreated("", DialogTitle, FilePathname, 0)
 
     Catch ex As Exception
