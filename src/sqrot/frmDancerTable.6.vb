@@ -136,6 +136,11 @@ Partial Friend Class frmDancerTable
                             name2 = DatabaseRoutX.RsGet_TextOrEmpty(tmpRecordSet, FIELDNAME_LAST_NAME).Trim
                             rolePartner = ValidRole(DatabaseRoutX.RsGet_Int32OrNegOne(tmpRecordSet, FIELDNAME_ROLE))
                             prefRolePartner = ValidRole(DatabaseRoutX.RsGet_Int32OrNegOne(tmpRecordSet, FIELDNAME_PREFERRED_ROLE))
+                        Else
+                            name1 = ""
+                            name2 = ""
+                            rolePartner = 0
+                            prefRolePartner = 0
                         End If
                     End With
                     DatabaseRout2X.RecordsetClose(tmpRecordSet)
@@ -583,8 +588,7 @@ Partial Friend Class frmDancerTable
                 ' entered.
                 errorText = ""
 
-                nGotDancers = 0
-                selectedIdArray = New Integer(ntok) {}
+                ReDim Preserve selectedIdArray(nGotDancers + ntok)
 
                 ' Tokens are read from index 1, so slot 0 of the FindTok3 result is not used here.
                 For idx As Integer = 1 To ntok
@@ -619,8 +623,8 @@ Partial Friend Class frmDancerTable
                                 sb.AppendLine("GID = " & gidArray(idx) & " -- " & GlobalIdToDancerName(gidArray(idx)))
 
                                 nGotDancers += 1
-                                ' selectedIdArray is filled from index 1. It has ntok + 1 slots,
-                                ' so every good token fits.
+                                ' selectedIdArray is filled from index 1. It grows by ntok slots
+                                ' each pass, so every good token fits.
                                 selectedIdArray(nGotDancers) = gidArray(idx)
                             End If
                         End If
