@@ -321,10 +321,10 @@ Partial Friend Class frmDancerTableItemEdit
                 End If
             End With
 
-            ' Closed only on the normal path. When an exception is thrown it goes straight to the
-            ' Catch.
+            ' Closed here on the normal path. When an exception is thrown the Catch closes it.
             RecordsetClose(RSx)
         Catch ex As Exception
+            If RSx IsNot Nothing Then RecordsetClose(RSx)
             ExceptionMessage(ex, "")
         End Try
 
