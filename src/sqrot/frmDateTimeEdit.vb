@@ -58,7 +58,11 @@ Friend Class frmDateTimeEdit
 
          ' get input time
          With dtTime
-            .Value = CurDate
+            Try
+               .Value = CurDate
+            Catch ex As Exception
+               .Value = Today.Add(CurDate.TimeOfDay)
+            End Try
             .Visible = (OptionMask And 1) = 0     ' time control visible unless OptionMask&1
             If ((OptionMask And 8) <> 0) Then
                DateTimePickerSetCustomFormat(dtTime, "HH:mm:ss")
