@@ -57,7 +57,7 @@ Friend Class frmEditText
                 OkayButtonCanBeDisabledFlag = (OptionMask And 4) <> 0
                 ' The flag is set here, after Load, so the TextChanged raised by filling the box
                 ' in Load never disables OK.
-                If OkayButtonCanBeDisabledFlag Then cmdOK.Enabled = (Text1.Text.Length > 0)
+                If OkayButtonCanBeDisabledFlag Then cmdOK.Enabled = If((OptionMask And 8) <> 0, (Text1.Text.Trim.Length > 0), (Text1.Text.Length > 0))
                 cmdReset.Enabled = ChangedFlag
                 '
                 SetFocusTo(Text1)
@@ -102,15 +102,14 @@ Friend Class frmEditText
             End With
             '
             If (OptionMask And 1) <> 0 Then
-                ' Upper-case the initial value too, so ResetStr taken below is upper case as well.
-                StrToEdit = StrToEdit.ToUpper
+                ' The shown value and ResetStr below are upper-cased; StrToEdit keeps its passed value.
                 Text1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
             End If
             '
             If (OptionMask And 16) <> 0 Then
                 ResetStr = String.Empty
             Else
-                ResetStr = StrToEdit
+                ResetStr = If((OptionMask And 1) <> 0, StrToEdit.ToUpper, StrToEdit)
             End If
             '
             If IconIndex > 0 AndAlso IconIndex <= ImageList1.Images.Count Then
@@ -118,7 +117,7 @@ Friend Class frmEditText
             End If
             '
             With Text1
-                .Text = StrToEdit
+                .Text = If((OptionMask And 1) <> 0, StrToEdit.ToUpper, StrToEdit)
                 ' A MaxLength of 0 leaves the box with no length limit of its own.
                 If MaxlenStrToEdit <= 0 Then
                     .MaxLength = 0
@@ -128,7 +127,7 @@ Friend Class frmEditText
                     lblMaxNChar.Visible = CBool(OptionMask And 2048)
                     lblMaxNChar.Text = "(" & MaxlenStrToEdit.ToString & " chars max)"
                 End If
-                lblNChar.Visible = lblMaxNChar.Visible
+                lblNChar.Visible = (MaxlenStrToEdit > 0) AndAlso CBool(OptionMask And 2048)
             End With
             '
             'Buttons
@@ -137,7 +136,7 @@ Friend Class frmEditText
             TopButton = cmdOK.Top
             ' HasResetFtt is reused for each optional button; visible ones are laid out left to
             ' right from x=16. With all three shown: 16, 105, 194.
-            HasResetFtt = ResetStr.Length > 0
+            HasResetFtt = ResetStr.Length > 0 OrElse (OptionMask And 16) <> 0
             cmdReset.Visible = HasResetFtt
             If HasResetFtt Then
                 ButtonMove(cmdReset, LeftButton, TopButton, -1)
@@ -277,16 +276,14 @@ Friend Class frmEditText
         Select Case KeyAscii
             Case 13    'Return
                 eventArgs.Handled = True
-                MeOk()
+                If cmdOK.Enabled Then MeOk()
             ' Ctrl+V passes here; pasted text is filtered in KeyUp instead.
             Case 22    'Ctrl+v
                 'Do nothing
             Case Else
                 If (OptionMask And 64) <> 0 Then
                     Select Case Asc(eventArgs.KeyChar)
-                        Case 8, 46
-                        Case 39, 37
-                        Case 36, 35
+                        Case 8    'Backspace
                         Case 48 To 57    'Numeric
                         Case 65 To 90 'A-Z
                         Case 97 To 122  'a-z
