@@ -231,7 +231,9 @@ Friend Class frmEditTextTwo
 		Select Case KeyAscii
 			Case System.Windows.Forms.Keys.Return ' return
 				eventArgs.Handled = True
-				Call MeOk()
+				If cmdOK.Enabled Then
+					Call MeOk()
+				End If
 
 			' Clipboard and undo control characters skip the filters below.
 			Case 22 ' ctrl-V
@@ -244,7 +246,7 @@ Friend Class frmEditTextTwo
 				If CBool(OptionMask And 512) Then
 					Select Case KeyAscii
 						Case System.Windows.Forms.Keys.Back, Asc(".")
-						Case Asc("'"), Asc("%"), System.Windows.Forms.Keys.Home, System.Windows.Forms.Keys.End
+						Case Asc("'"), Asc("%")
 						Case Asc("0") To Asc("9")
 						Case Asc(" "), System.Windows.Forms.Keys.Oemcomma
 						Case Asc(",")
@@ -257,7 +259,7 @@ Friend Class frmEditTextTwo
 				If CBool(OptionMask And 128) Then '2003.10.11
 					Select Case KeyAscii
 						Case System.Windows.Forms.Keys.Back, Asc(".")
-						Case Asc("'"), Asc("%"), System.Windows.Forms.Keys.Home, System.Windows.Forms.Keys.End
+						Case Asc("'"), Asc("%")
 						Case Asc("0") To Asc("9")
 						Case Asc("A") To Asc("Z")
 						Case Asc("a") To Asc("z")
