@@ -250,12 +250,14 @@ Friend Class frmFindWhat
 
     Private Sub MeRemove()
         Try
-            With SearchStrHistory
-                ' Deletes the history entry that matches the current text, then reloads the list
-                ' so the deletion shows.
-                .DeleteByItemText(comboSearchStr.Text, True)
-                Call .ComboBoxRefresh(comboSearchStr, 0)
-            End With
+            If SearchStrHistory IsNot Nothing Then
+                With SearchStrHistory
+                    ' Deletes the history entry that matches the current text, then reloads the list
+                    ' so the deletion shows.
+                    .DeleteByItemText(comboSearchStr.Text, True)
+                    Call .ComboBoxRefresh(comboSearchStr, 0)
+                End With
+            End If
             SetFocusTo(comboSearchStr)
         Catch ex As Exception
             ExceptionMessage(ex, "")
@@ -268,6 +270,9 @@ Friend Class frmFindWhat
             ' after.
             Dim sSaveText As String = comboSearchStr.Text
             comboSearchStr.Sorted = Not comboSearchStr.Sorted
+            If Not comboSearchStr.Sorted AndAlso SearchStrHistory IsNot Nothing Then
+                Call SearchStrHistory.ComboBoxRefresh(comboSearchStr, 0)
+            End If
             comboSearchStr.Text = sSaveText
             SetFocusTo(comboSearchStr)
         Catch ex As Exception
