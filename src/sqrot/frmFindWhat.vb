@@ -38,6 +38,7 @@ Try
 
     End If
 
+    aForm.Dispose()
     aForm = Nothing
 Catch ex As Exception
     ExceptionMessage(ex, "")
