@@ -23,8 +23,9 @@ Partial Class frmFontAndColors
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmFontAndColors))
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdForeColor = New System.Windows.Forms.Button()
         Me.cmdFont = New System.Windows.Forms.Button()
         Me.cmdBackColor = New System.Windows.Forms.Button()
@@ -33,7 +34,7 @@ Partial Class frmFontAndColors
         Me.cmdReset = New System.Windows.Forms.Button()
         Me.lblFont = New System.Windows.Forms.Label()
         Me.lblHeader = New System.Windows.Forms.Label()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.SuspendLayout()
         '
         'cmdForeColor
