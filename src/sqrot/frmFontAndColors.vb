@@ -141,13 +141,14 @@ Public Class frmFontAndColors
             Else
                 CC = lblFont.BackColor
             End If
+            Dim OldCC As Color = CC
             ColorDialogX.ColorDialog(CC, True)
             If (ForeColorFlag = True) Then
                 lblFont.ForeColor = CC
             Else
                 lblFont.BackColor = CC
             End If
-            Call UpdateModified(True)
+            If (CC <> OldCC) Then Call UpdateModified(True)
         Catch ex As Exception
             Call ExceptionRout.ExceptionMessage(ex, "")
         End Try
@@ -162,6 +163,7 @@ Public Class frmFontAndColors
                 .ForeColor = OrigForeColor
                 .BackColor = OrigBackCOlor
             End With
+            CurFont = OrigFont
             Call UpdateModified(False)
         Catch ex As Exception
             Call ExceptionRout.ExceptionMessage(ex, "")
