@@ -14,6 +14,7 @@ Friend Class frmFontSizeChange
     ''' True until the first Activated event, so focus is moved to the list only once.
     ''' </summary>
     Private ThisFormFtt As Boolean = True
+    Private SampleFont As System.Drawing.Font = Nothing
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         Call MeOk()
@@ -91,7 +92,10 @@ Friend Class frmFontSizeChange
 
         Val = ValInt32(ListBoxGetSelectedItemText(ListBox1))
 
-        lblSample.Font = New System.Drawing.Font(FontName, Val, System.Drawing.FontStyle.Regular)
+        Dim oldFont As System.Drawing.Font = SampleFont
+        SampleFont = New System.Drawing.Font(FontName, Val, System.Drawing.FontStyle.Regular)
+        lblSample.Font = SampleFont
+        If oldFont IsNot Nothing Then oldFont.Dispose()
 
         ' Reset and Save are enabled only while the selection differs from the starting size.
         bTemp = (Val <> FontSize)
