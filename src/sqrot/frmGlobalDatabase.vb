@@ -312,6 +312,7 @@ Public Class frmGlobalDatabase
                 .GaugeVisible = True
                 .GaugeMaxValue = cRows
                 .BeginForm()
+                Try
                 Me.Refresh()            ' force a repaint so all trace of prior report is erased from the screen
                 '
                 'move to first data record if there is one
@@ -319,6 +320,7 @@ Public Class frmGlobalDatabase
                 If cRows > 0 Then
                     GlobalRecordSet.MoveFirst()
                 End If
+                cRows = 0
                 '
                 'loop thru all data records
                 '
@@ -394,7 +396,9 @@ Public Class frmGlobalDatabase
                 DoEvents()
                 XtraGridPopulateAfter(Me.GridControl1, GridDataTable)
                 '
-                .EndForm()
+                Finally
+                    .EndForm()
+                End Try
             End With
 
         Catch ex As Exception
