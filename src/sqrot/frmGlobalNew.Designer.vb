@@ -42,7 +42,8 @@ Partial Class frmGlobalNew
         Me.txtPartnerGID = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.cmdBrowseForPartnerGID = New System.Windows.Forms.Button
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip
+        Me.components = New System.ComponentModel.Container
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.chkDDDB = New System.Windows.Forms.CheckBox
         Me.chkSOCAL = New System.Windows.Forms.CheckBox
         Me.chkTEXPACC = New System.Windows.Forms.CheckBox
