@@ -136,6 +136,7 @@ Public Class frmGlobalNew
             rs = RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "GlobalTable", j1, 0)
             If j1 Then Exit Sub
 
+            Try
             With rs
                 .AddNew()
                 RsUpdate_Int32(rs, "GlobalId", GlobalId)
@@ -154,7 +155,9 @@ Public Class frmGlobalNew
 
                 .Update(dao.UpdateTypeEnum.dbUpdateRegular, False)
             End With
-            RecordsetClose(rs)
+            Finally
+                RecordsetClose(rs)
+            End Try
 
             If PartnerGlobalIdX > 0 Then
                 ' Runs after the new row is saved and links the partner back to this dancer,
