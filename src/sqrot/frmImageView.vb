@@ -156,7 +156,7 @@ Public Class frmImageView
 	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 		Dim PageMargins As New Printing.Margins(150, 150, 150, 150)
 		PrintDocument1.DefaultPageSettings.Margins = PageMargins
-		e.Graphics.DrawImage(PictureBox1.Image, 0, 0)
+		e.Graphics.DrawImage(PictureBox1.Image, PageMargins.Left, PageMargins.Top)
 	End Sub
 
 	Private Sub Me_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
