@@ -280,7 +280,7 @@ Friend Class frmJoinTwoSingles
                                 Dim LongName As String = SingleNameFromDancerId(PassedRotationRec.RotationId, RotDancerDb.DancerId)
                                 Dim Posn As Int32 = LongName.IndexOf(" ")
                                 If Posn > 0 Then
-                                    LastName = LongName.Substring(Posn)
+                                    LastName = LongName.Substring(Posn + 1)
                                 End If
                             End If
                         End If
@@ -427,7 +427,7 @@ Friend Class frmJoinTwoSingles
             Dim RotDancerRec As RotDancerRecord = RotDancerRecRead(31, PassedRotationRec.RotationId, PartnerId, 0)
             Dim CurrentPartnerId As Int32 = RotDancerRec.PartnerId
 
-            If CurrentPartnerId > 0 Then
+            If CurrentPartnerId > 0 AndAlso CurrentPartnerId <> DancerOneId Then
                 ' UHOH, ALREADY PARTNERED, 
                 Dim LongName As String = LongNameFromDancerId(PassedRotationRec.RotationId, CurrentPartnerId)
                 If LongName.Length > 0 Then
