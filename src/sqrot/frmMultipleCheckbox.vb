@@ -117,6 +117,7 @@ Friend Class frmMultipleCheckbox
             SuspendLayout()
             'set the vertical spacing to a default
             Dim CtlDefaultHeight As Integer = FontGetTextHeight(FontObj2, "Wg") + 8
+            FontObj2.Dispose()
             Dim CtlDefaultWidth As Integer = MaxCaptionWidth
             Dim CheckTop As Integer = CtlDefaultVSpacing
 
@@ -127,6 +128,7 @@ Friend Class frmMultipleCheckbox
             ' be at least 1, or this divides by zero.
             Dim NRow As Integer = (NBox + NCol - 1) \ NCol
             Dim H As Font = New Font("Microsoft Sans Serif", 8.25F, FontStyle.Bold)
+            H.Dispose()
             Dim CheckHStep As Integer = CtlDefaultWidth + CtlDefaultHSpacing
             Dim CheckVStep As Integer = CtlDefaultHeight
             Dim CheckBoxXStart As Integer = CheckLeftStart
