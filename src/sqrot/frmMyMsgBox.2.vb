@@ -209,9 +209,10 @@ Partial Friend Class frmMyMsgBox
                     ' Escape is never passed on to SQROTX.MyKeyDown.
                     If ButtonCount <= 1 Or cmdClose.Visible Then
                         ' With bit 1024 of OptionMaskTwo, the close must be confirmed first. If it
-                        ' is refused, the key is left unhandled and no answer is given.
+                        ' is refused, the key is marked handled and no answer is given.
                         If (OptionMaskTwo And 1024) Then
                             If OkayToCloseWindow() = False Then
+                                eventArgs.Handled = True
                                 Exit Sub
                             End If
                         End If
