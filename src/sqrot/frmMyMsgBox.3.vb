@@ -531,7 +531,8 @@ Partial Friend Class frmMyMsgBox
             y = (ButtonCount = 2 And Me.cmdDebugOff.Visible)
 
             If ButtonCount = 1 Or y Then
-                o = xc - 16 - Me.cmdOK.Width
+                o = xc - 16 - x
+                If y Then o = o + Me.cmdDebugOff.Width + 8
             Else
                 o = (Me.Width - x) \ 2
             End If
