@@ -322,9 +322,19 @@ Partial Friend Class frmMyMsgBox
             If OkayPressedFlag = False Then Exit Sub
             MousePointerX.MousePush(Me, True)
             If ReplaceMatchCase = True Then ReplaceMode = CompareMethod.Binary Else ReplaceMode = CompareMethod.Text
-            ' Start 1 and count -1 replace every occurrence in the whole text. Binary compare is
-            ' case-sensitive and Text compare ignores case.
-            RichTextBox1.Text = Replace(RichTextBox1.Text, ReplaceString1, ReplaceString2, 1, -1, ReplaceMode)
+            ' Every occurrence in the whole text is replaced. Binary compare is case-sensitive
+            ' and Text compare ignores case.
+            ' Each match is selected (Mono's Find does not always select it) and replaced in place,
+            ' so formatting and pictures stay.
+            If ReplaceString1.Length > 0 Then
+                Dim LilFinds As RichTextBoxFinds = If(ReplaceMode = CompareMethod.Binary, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None)
+                Dim LilPos As Integer = RichTextBox1.Find(ReplaceString1, 0, LilFinds)
+                Do While LilPos >= 0
+                    RichTextBox1.Select(LilPos, ReplaceString1.Length)
+                    RichTextBox1.SelectedText = ReplaceString2
+                    LilPos = RichTextBox1.Find(ReplaceString1, LilPos + ReplaceString2.Length, LilFinds)
+                Loop
+            End If
             MousePointerX.MousePop(Me)
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex, "")
@@ -377,7 +387,11 @@ Partial Friend Class frmMyMsgBox
     End Sub
 
     Private Sub RichTextBox1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
-        Process.Start(e.LinkText)
+        Try
+            Process.Start(e.LinkText)
+        Catch ex As Exception
+            ExceptionRout.ExceptionMessage(ex, "")
+        End Try
     End Sub
 
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
