@@ -87,7 +87,10 @@ Public Class frmNotification
         roundedRect.AddRectangle(New Rectangle(0, 0 + diameter \ 2, Me.Width, Me.Height - diameter))
         roundedRect.AddArc(r, -270, 90)
         roundedRect.AddArc(rr, 360, 90)
+        Dim oldRegion As Region = Me.Region
         Me.Region = New Region(roundedRect)
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
+        roundedRect.Dispose()
 
     End Sub
 
