@@ -187,7 +187,9 @@ Friend Class frmPreviousVersionSelect
                 Exit Sub
             End If
 
-            SelectedItem = XtraGridGetCellValueStringFromFocusedRow(GridControl1, FIELDNAME_FILE)
+            Dim RowHandle() As Integer = XtraGridGetSelectedArrayUniqueId(GridControl1, FIELDNAME_ID)
+            If RowHandle.Length - 1 <> 1 Then Exit Sub
+            SelectedItem = XtraGridGetCellValueStringByUniqueId(GridControl1, RowHandle(1), FIELDNAME_FILE)
             Me.Close()
 
         Catch ex As Exception
@@ -307,7 +309,7 @@ Friend Class frmPreviousVersionSelect
             End If
 
             If N = 1 Then
-                Filename = XtraGridGetCellValueStringFromFocusedRow(GridControl1, FIELDNAME_FILE)
+                Filename = XtraGridGetCellValueStringByUniqueId(GridControl1, RowHandle(1), FIELDNAME_FILE)
                 Prompt = Filename & vbCrLf & vbCrLf & "Delete this file?"
             Else
                 Prompt = N & " files selected." & vbCrLf & vbCrLf & "Delete these files?"
