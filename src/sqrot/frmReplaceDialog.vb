@@ -155,7 +155,9 @@ Friend Class frmReplaceDialog
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         If KeyAscii = Keys.Return Then
             eventArgs.Handled = True
-            MeOk()
+            If cmdOK.Enabled Then
+                MeOk()
+            End If
         End If
     End Sub
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
