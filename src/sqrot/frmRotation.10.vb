@@ -420,8 +420,8 @@ NextI:
 			Next I
 
 			If SlaveX.MasterModeFlag Then
-				' With exactly one change the slave gets that dancer's id; otherwise -1 is passed.
-				If Count = 1 Then
+				' With exactly one change to a local dancer the slave gets that dancer's id; otherwise -1 is passed.
+				If Count = 1 AndAlso SplitData(1).Length > 0 AndAlso StatusVal <> 900 AndAlso StatusVal <> 902 AndAlso StatusVal <> 903 Then
 					SlaveX.MasterDataChanged(DancerId, SlaveX.enumMS.StatusChanged, "")
 				Else
 					SlaveX.MasterDataChanged(-1, SlaveX.enumMS.StatusChanged, "")
