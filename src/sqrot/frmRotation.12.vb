@@ -6,9 +6,8 @@ Partial Friend Class frmRotation
         Try
             Dim SelectCount As Integer
             Dim id() As Integer = GetSelectedIds(SelectCount)
-            ' Only a negative count stops here. With zero selected, the loop never runs and the
-            ' file holds the header row only.
-            If SelectCount < 0 Then Exit Sub
+            ' With no dancer selected there is nothing to upload, so it stops here.
+            If SelectCount <= 0 Then Exit Sub
 
             If Not WebMiscRout.GotInternetConnection("UploadToGlobalDatabase", True) Then Exit Sub
 
