@@ -502,7 +502,7 @@ Partial Friend Class frmRotation
             End If
 
             ' The last argument receives the number actually added. NewStatus therefore holds a
-            ' count here and is only tested for being above zero.
+            ' count here.
             AddFromArrayUniqueId(DanceProgramListPrevious, NDanceProgramListPrevious, cFalse, NewStatus)
 
             MousePointerX.MousePop(Me)      'pop mouse 
@@ -520,8 +520,8 @@ Partial Friend Class frmRotation
                 End If
             End If
 
-            ' The count shown is the length of the list passed for adding.
-            Msg = PluralX.Plural(NDanceProgramListPrevious, "dancer", 513) & "added"
+            ' The count shown is the number of dancers actually added.
+            Msg = PluralX.Plural(NewStatus, "dancer", 513) & "added"
             If NAdded > 0 Then
                 Msg = Msg & vbCrLf & vbCrLf & NAdded & " not added (already in rotation)"
             End If
