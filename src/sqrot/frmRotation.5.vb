@@ -519,7 +519,7 @@ Partial Class frmRotation
                     ' on this rotation, both dancers stay paired exactly as before.
                     Dim RotDancerRecY As DataStructuresX.RotDancerRecord = DataStructuresX.RotDancerRecRead(21, CurRotationRec.RotationId, PartnerId, 1)
                     If RotDancerRecY.DancerId <= 0 Then
-                        TraceRoutX.TraceAppend(RotDancerRecY.LongName & " has no partner", -100, DancerTraceData(RotDancerRecY, 0), 1)
+                        TraceRoutX.TraceAppend(RotDancerRecX.LongName & " has no partner", -100, DancerTraceData(RotDancerRecX, 0), 1)
                         Exit Sub
                     End If
 
