@@ -251,6 +251,10 @@ Partial Class frmRotation
 
                     End With
 
+                    FontDist.Dispose()
+                    BrushBack.Dispose()
+                    BrushFore.Dispose()
+
                     e.Handled = False
 
                 Case FIELDNAME_ROLE
