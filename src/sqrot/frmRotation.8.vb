@@ -171,7 +171,7 @@ Partial Friend Class frmRotation
             Else
                 ' t is the tip offset plus the tip count. For example, TipOffset 10 with 3 tips
                 ' sends t=13.
-                URL = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & CStr(CurrentUserId) & "&r=" & CurRotationRec.WebRotationId & "&pw=" & CurRotationRec.WebPassword & "&t=" & CStr(CurRotationRec.TipOffset + NumberOfTips) & "&desc=" & HtmlUrlEncode(CurRotationRec.Description)
+                URL = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & CStr(CurrentUserId) & "&r=" & CurRotationRec.WebRotationId & "&pw=" & HtmlUrlEncode(CurRotationRec.WebPassword) & "&t=" & CStr(CurRotationRec.TipOffset + NumberOfTips) & "&desc=" & HtmlUrlEncode(CurRotationRec.Description)
                 TextRet = WebMiscRout.GetUrlContentsText(URL, AuthFailureFlag, 0, 15, "", "")
 
                 If TextRet.Length >= 0 AndAlso IsNumeric(Mid(TextRet, 1, 1)) = True Then
