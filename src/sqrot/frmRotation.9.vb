@@ -343,7 +343,7 @@ Partial Class frmRotation
                                 Next DancerIndexJ
                                 '
                                 'adjust ndancersthistip
-                                If .NumDancersThisTip > 0 Then
+                                If Sw AndAlso .NumDancersThisTip > 0 Then
                                     ErrSpot = 6000 + DancerIndexI
                                     ' Clears from the old last slot through index 600. The four
                                     ' per-tip arrays must therefore have an upper bound of at
@@ -471,6 +471,7 @@ Partial Class frmRotation
         '
         Call IpDialog.EndForm()
         IpDialog = Nothing
+        If RichTextBox1 IsNot Nothing Then RichTextBox1.Dispose()
         '
     End Sub
 
@@ -600,9 +601,9 @@ Partial Class frmRotation
             '
             If RotDancerRec.PartnerId > 0 Then
                 PartnerString = SqrotDatabaseX.LongNameFromDancerId(CurRotationRec.RotationId, RotDancerRec.PartnerId)
-                If PartnerString.Length > 0 Then
-                    '*rptFlags indexes on actual
-                    PartnerDancerIndex = DancerIdToDancerIndex(RotDancerRec.PartnerId)
+                '*rptFlags indexes on actual
+                PartnerDancerIndex = DancerIdToDancerIndex(RotDancerRec.PartnerId)
+                If PartnerString.Length > 0 AndAlso PartnerDancerIndex > 0 Then
                     Sb.Append("partner ")
                     ' The partner's status is written as a marker before the name, and #END#
                     ' closes it. Status 0 is ready; -6, -5 and -1 are out; -4 is must dance; every
