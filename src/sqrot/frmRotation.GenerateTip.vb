@@ -45,6 +45,8 @@ Module GenNextTipWrapperX
         Dim SpotNumber As Integer
         Dim DuplicateNamesBool As Boolean
         Dim GeneratedOkayBool As Boolean
+        Dim CheckEditedBool As Boolean
+        Dim CheckOkayBool As Boolean
 
         TipNextIpFlag = True
 
@@ -63,7 +65,9 @@ Module GenNextTipWrapperX
             '   or not editing is allowed.  In the past, there were quite a few errors related to 
             '   editing when not expected.  Don't allow edit except on certain menu items.
             '
-            If Not OkayToGenerateTip(CallingForm, PassedRotationRec, TipType, NamesEditedFlag) Then
+            CheckOkayBool = OkayToGenerateTip(CallingForm, PassedRotationRec, TipType, CheckEditedBool)
+            NamesEditedFlag = NamesEditedFlag Or CheckEditedBool
+            If Not CheckOkayBool Then
                 GoTo GenerateHaltLabel
             End If
 
@@ -1121,7 +1125,7 @@ HaltGenerateLabel:
             '
             ' Add the open tip
             '
-            ParmStr = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & CurrentUserId & "&r=" & PassedRotationRec.WebRotationId & "&pw=" & PassedRotationRec.WebPassword _
+            ParmStr = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & HtmlUrlEncode(CStr(CurrentUserId)) & "&r=" & PassedRotationRec.WebRotationId & "&pw=" & HtmlUrlEncode(CStr(PassedRotationRec.WebPassword)) _
               & "&t=" & PassedRotationRec.TipOffset + PassedTipNumber & "&localtime=" & HtmlUrlEncode(Format(Now(), "HH:mm:ss")) & "&desc=" & HtmlUrlEncode(PassedRotationRec.Description)
             RetStr = WebMiscRout.GetUrlContentsText(ParmStr, ErrorFlag, 0, 20, "", "")
             If (RetStr.Length >= 0) AndAlso IsNumeric(Mid(RetStr, 1, 1)) Then
@@ -1208,7 +1212,7 @@ ErrorLabel:
                 .BeginForm()
             End With
 
-            ParmStr = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & CurrentUserId & "&r=" & PassedRotationRec.WebRotationId & "&pw=" & PassedRotationRec.WebPassword _
+            ParmStr = "https://www.rotation-service.example/rotation/sqrot_edit.php?user=" & HtmlUrlEncode(CStr(CurrentUserId)) & "&r=" & PassedRotationRec.WebRotationId & "&pw=" & HtmlUrlEncode(CStr(PassedRotationRec.WebPassword)) _
               & "&t=" & PassedRotationRec.TipOffset + NumberOfTips & "&opentiptext=" & HtmlUrlEncode(SelectedPhrase) & "&localtime=" & HtmlUrlEncode(Format(Now(), "HH:mm:ss")) & "&desc=" & HtmlUrlEncode(PassedRotationRec.Description)
             RetStr = WebMiscRout.GetUrlContentsText(ParmStr, ErrorFlag, 0, 20, "", "")
             If RetStr.Length >= 0 AndAlso IsNumeric(Mid(RetStr, 1, 1)) Then
