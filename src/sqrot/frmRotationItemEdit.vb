@@ -524,7 +524,7 @@ Friend Class frmRotationItemEdit
     ''' <summary>
     ''' Sets CancelFlag True when the user declines the warning or validation fails, and the caller
     ''' must then keep the dialog open. It returns without writing when nothing is dirty. An
-    ''' exception is reported and leaves CancelFlag False.
+    ''' exception is reported and sets CancelFlag True.
     ''' </summary>
     Private Sub MeSaveChanges(ByRef CancelFlag As Boolean)
         Dim ErrorMessage As New System.Text.StringBuilder
@@ -638,7 +638,7 @@ Friend Class frmRotationItemEdit
             If (NewPartnerId = OldPartnerId) Then
                 If (LocalCoupleName = LocalCoupleNameInDatabase) Then
                 ElseIf (NewPartnerId > 0) Then
-                    Statement = "UPDATE RotDancerTable SET CoupleName = """ & LocalCoupleName & """ WHERE DancerId = " & NewPartnerId
+                    Statement = "UPDATE RotDancerTable SET CoupleName = """ & LocalCoupleName & """ WHERE DancerId = " & NewPartnerId & " AND RotationId = " & PassedRotationRec.RotationId
                     SqlExecute(RotationDatabase, Statement, 0)
                 End If
             Else
@@ -646,11 +646,11 @@ Friend Class frmRotationItemEdit
                 ' couple name. The new partner is pointed back at this dancer with the same couple
                 ' name, so the link is kept in both rows.
                 If (OldPartnerId > 0) Then
-                    Statement = "UPDATE RotDancerTable SET PartnerDancerId = -1, CoupleName = """" WHERE DancerId = " & OldPartnerId
+                    Statement = "UPDATE RotDancerTable SET PartnerDancerId = -1, CoupleName = """" WHERE DancerId = " & OldPartnerId & " AND RotationId = " & PassedRotationRec.RotationId
                     SqlExecute(RotationDatabase, Statement, 0)
                 End If
                 If (NewPartnerId > 0) Then
-                    Statement = "UPDATE RotDancerTable SET PartnerDancerId = " & DancerId & ", CoupleName = """ & LocalCoupleName & """ WHERE DancerId = " & NewPartnerId
+                    Statement = "UPDATE RotDancerTable SET PartnerDancerId = " & DancerId & ", CoupleName = """ & LocalCoupleName & """ WHERE DancerId = " & NewPartnerId & " AND RotationId = " & PassedRotationRec.RotationId
                     SqlExecute(RotationDatabase, Statement, 0)
                 End If
             End If
@@ -663,6 +663,7 @@ Friend Class frmRotationItemEdit
 
         Catch excp As System.Exception
             ExceptionMessage(excp, "")
+            CancelFlag = True
         End Try
     End Sub
 
@@ -812,7 +813,7 @@ Friend Class frmRotationItemEdit
             Statement = "SELECT * FROM RotDancerTable WHERE DancerId = " & DancerId
 
             rsRotDancer = RecordsetOpenSql(RotationDatabase, Statement, NewInvalidFlag, 0)
-            If (NewInvalidFlag) Then GoTo Exit_PopulatePartnerList
+            If (NewInvalidFlag) Then ComboBoxPopulateEnd(comboPartnerList) : GoTo Exit_PopulatePartnerList
             TempPartnerId = -1
             If (Not NewInvalidFlag) Then
                 With rsRotDancer
@@ -835,7 +836,7 @@ Friend Class frmRotationItemEdit
             Statement = "SELECT RotDancerTable.*, DancerTable.FirstName AS AAA, DancerTable.LastName AS BBB" & " FROM RotDancerTable LEFT JOIN DancerTable ON DancerTable.DancerId = RotDancerTable.DancerId" & " WHERE ((RotDancerTable.PartnerDancerId <= 0)" & " OR (RotDancerTable.PartnerDancerId = " & DancerId & ")" & " OR (RotDancerTable.PartnerDancerId = " & TempPartnerId & "))" & " AND (RotDancerTable.DancerId <> " & DancerId & ")" & " AND (RotDancerTable.RotationId = " & PassedRotationRec.RotationId & ")"
 
             rsJoin = RecordsetOpenSql(RotationDatabase, Statement, NewInvalidFlag, 0)
-            If (NewInvalidFlag) Then GoTo Exit_PopulatePartnerList
+            If (NewInvalidFlag) Then ComboBoxPopulateEnd(comboPartnerList) : GoTo Exit_PopulatePartnerList
             With rsJoin
                 If (.RecordCount >= 1) Then
                     ThisPartner = 0
