@@ -533,7 +533,7 @@ Friend Class frmRotationSelect
 
     Private Sub LoadData(ByVal DesiredId As Integer)
 
-        Dim SrcTableRss As dao.Recordset
+        Dim SrcTableRss As dao.Recordset = Nothing
         Dim PhysicalRecord As DataStructuresX.RotationRecord
         Dim NumRecords As Integer
 
@@ -663,12 +663,14 @@ Friend Class frmRotationSelect
             XtraGridRout1X.XtraGridSelectNodeIfNoneSelected(GridControl1)
 
             DatabaseRout2X.RecordsetClose(SrcTableRss)
+            SrcTableRss = Nothing
 
             SetFocusTo(GridControl1)
 
             Exit Sub
 
         Catch ex As Exception
+            If SrcTableRss IsNot Nothing Then DatabaseRout2X.RecordsetClose(SrcTableRss)
             ExceptionMessage(ex, "")
         End Try
 
@@ -714,7 +716,7 @@ Friend Class frmRotationSelect
                 TlmString = ""
             Else
                 RotationId = XtraGridRout1X.XtraGridGetUniqueIdOfOnlySelectedRow(GridControl1)
-                ModifiedDate = XtraGridRout1X.XtraGridGetCellValueStringFromFocusedRow(GridControl1, FIELDNAME_TLM)
+                ModifiedDate = XtraGridRout1X.XtraGridGetCellValueStringByRowHandle(GridControl1, XtraGridRout1X.XtraGridGetRowHandleOfOnlySelectedRow(GridControl1), FIELDNAME_TLM)
                 TlmString = "ID:" & CStr(RotationId) & "    last updated " & ModifiedDate
             End If
             lblLastUpdated.Text = TlmString & " "
@@ -803,6 +805,7 @@ Friend Class frmRotationSelect
             End If
 
         Catch ex As Exception
+            MousePointerX.MousePop(Me)
             ExceptionMessage(ex, "")
         End Try
 
@@ -832,7 +835,7 @@ Friend Class frmRotationSelect
         ' The context menu opens only where a double click would be accepted.
         If XtraGridDoubleClickOkay(GridControl1) Then
             If e.Button = Windows.Forms.MouseButtons.Right Then
-                Me.ContextMenuStrip1.Show(Me, e.Location)
+                Me.ContextMenuStrip1.Show(GridControl1, e.Location)
             End If
         End If
     End Sub
