@@ -179,7 +179,7 @@ Partial Friend Class frmRotation
                     If LastThenFirstFlag Then
                         SqrotDatabaseX.FirstAndLastNameFromDancerId(SQROTX.DancerInfoRec(I).DancerId, FirstName, LastName)
                         TempName = (LastName & ", " & FirstName).Trim
-                        tempArray(I) = TempName
+                        tempArray(I) = GridName & " " & TempName
                     Else
                         TempName = SQROTX.DancerInfoRec(I).LongName
                         tempArray(I) = GridName & " " & TempName
@@ -362,7 +362,7 @@ Loop1End:
             ' In slave mode, BB(4) is shown and enabled only when a tip exists.
             ToolbarRoutX.TbButtonSetVisible(ToolbarTop, BB(4), SlaveX.SlaveModeFlag)
             If SlaveX.SlaveModeFlag Then
-                ToolbarRoutX.TbButtonEnable(ToolbarTop, BB(4), TipEnable2)
+                ToolbarRoutX.TbButtonEnable(ToolbarTop, BB(4), NumDancers >= 8 And SQROTX.NumberOfTips > 0)
             End If
 
             mnuTipDelete.Enabled = TipEnable2
