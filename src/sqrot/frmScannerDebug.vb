@@ -14,10 +14,11 @@ Public Class frmScannerDebug
     End Sub
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            RegistryX.RegistryWriteInt32("ScannerDebugLeft", Me.Left)
-            RegistryX.RegistryWriteInt32("ScannerDebugTop", Me.Top)
-            RegistryX.RegistryWriteInt32("ScannerDebugHeight", Me.Height)
-            RegistryX.RegistryWriteInt32("ScannerDebugWidth", Me.Width)
+            Dim SaveBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds, Me.Bounds)
+            RegistryX.RegistryWriteInt32("ScannerDebugLeft", SaveBounds.Left)
+            RegistryX.RegistryWriteInt32("ScannerDebugTop", SaveBounds.Top)
+            RegistryX.RegistryWriteInt32("ScannerDebugHeight", SaveBounds.Height)
+            RegistryX.RegistryWriteInt32("ScannerDebugWidth", SaveBounds.Width)
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex, "")
         End Try
