@@ -194,7 +194,7 @@ Friend Class frmSquareDelete
             Dim n As Integer
             For n = 1 To NumberOfDancers
                 If NameTipRec(n, selectTip).SetNumber = selectSquare Then
-                    If (pos > 8) Then
+                    If (pos >= 7) Then
                         MyMsgBox2NoReturn("SquareWasChanges, too many dancers.", MsgBoxStyle.OkOnly, "", MMB2.NONE, 0, 0, 0, "", "", "")
                     Else
                         pos += 1
@@ -218,7 +218,7 @@ Friend Class frmSquareDelete
                                 roleStr = ""  'Don't show a ToolTip.
                         End Select
                         With imageRole(pos)
-                            .Image = frmMain.ImageListRole.Images(imageNumber)
+                            .Image = If(imageNumber < 0, Nothing, frmMain.ImageListRole.Images(imageNumber))
                             ToolTip1.SetToolTip(imageRole(pos), " " & roleStr & " ")
                         End With
                         panelName(pos).Visible = True
