@@ -384,6 +384,7 @@ Partial Friend Class frmTipDisplay
                 CenterRout.LabelMove(lblTipType, LeftOffset, TopOffset, -1)
                 LeftOffset = LeftOffset + lblTipType.Width
                 CenterRout.LabelMove(lblTipNumber, LeftOffset, TopOffset, -1)
+                NumberWidth = lblTipNumber.Width
             End If
             ' Centers lblPage vertically against lblTipNumber.
             TopOffset = lblTipNumber.Top + ((lblTipNumber.Height - lblPage.Height) \ 2)
