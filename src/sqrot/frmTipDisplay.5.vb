@@ -207,9 +207,10 @@ Partial Friend Class frmTipDisplay
 
                             Case Else
                                 ' A pair counts as a couple only when the partner given for this
-                                ' tip is the one this dancer asked for.
+                                ' tip is the one this dancer asked for, and that partner asked for
+                                ' this dancer.
                                 If (IPartner > 0) Then
-                                    If (SQROTX.DancerInfoRec(IPartner).DancerId = MyDancerId) Then WithOrig = True
+                                    If (SQROTX.DancerInfoRec(IPartner).DancerId = MyDancerId) AndAlso (SQROTX.DancerInfoRec(IPartner).DesiredPartnerId = SQROTX.DancerInfoRec(DancerIndex).DancerId) Then WithOrig = True
                                 End If
 
                         End Select
@@ -440,7 +441,7 @@ NextDancer:
                         If (MyDancerId > 0) Then 'Only want to do this if the other person really wanted to do something with us!
 
                             For kPartner = 1 To SQROTX.NumberOfDancers
-                                If (SQROTX.DancerInfoRec(kPartner).DancerId = MyDancerId) Then
+                                If (SQROTX.DancerInfoRec(kPartner).DancerId = MyDancerId) AndAlso (SQROTX.DancerInfoRec(kPartner).DesiredPartnerId = SQROTX.DancerInfoRec(DancerIndex).DancerId) Then
 
                                     Select Case SQROTX.NameTipRec(kPartner, TipToDisplay).SetNumber
 
