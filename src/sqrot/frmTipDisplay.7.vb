@@ -308,6 +308,7 @@ Partial Friend Class frmTipDisplay
             frmOne.DancerId = DancerId
             frmOne.ShowDialog()
             ModifiedFlag = frmOne.ModifiedFlag
+            frmOne.Dispose()
             frmOne = Nothing
             ' The refreshes run only after a change. Couple names and dancer info are reloaded
             ' before the grids are rebuilt from them, then the display is redrawn.
