@@ -28,6 +28,7 @@ Partial Friend Class frmTipDisplay
             FormX.DancerId = DancerIdX
             FormX.ShowDialog()
             Modified = FormX.ModifiedFlag
+            FormX.Dispose()
             FormX = Nothing
 
             ' Refresh order matters. Couple names and DancerInfoRec are reloaded before the grids
