@@ -44,9 +44,11 @@ Partial Friend Class frmTipDisplay
                 Exit Sub
             End If
 
-            ' Each step drops PageOverlap pixels so the last lines of one page repeat at the top
-            ' of the next.
-            WebBrowserPageHeight -= PageOverlap
+            ' Each step drops PageOverlap pixels, when the overlap is smaller than the view, so the
+            ' last lines of one page repeat at the top of the next.
+            If PageOverlap < WebBrowserPageHeight Then
+                WebBrowserPageHeight -= PageOverlap
+            End If
             ' Ceiling division. Example: height 2500, view 1000, overlap 100 gives a 900 step and
             ' (2500+899)\900 = 3 pages.
             PageCount = (TipHeight + WebBrowserPageHeight - 1) \ WebBrowserPageHeight
