@@ -363,7 +363,11 @@ Friend Class frmTipOpen
 			mnuClearBackgroundPicture.Enabled = False
 
             With PictureBackground
+                Dim OldImage As System.Drawing.Image = .Image
                 .Image = Nothing
+                If (OldImage IsNot Nothing) Then
+                    OldImage.Dispose()
+                End If
                 If (OpenTipPicturePathname.Length > 0) Then
                     .Image = System.Drawing.Image.FromFile(OpenTipPicturePathname)
                 End If
@@ -682,8 +686,13 @@ Friend Class frmTipOpen
         ToolStripMenuItem4.Visible = False
         mnuCloseWindow.Visible = False
 
-        ContextMenuStrip1.Show(ButtonLeft, ButtonTop)
+        ContextMenuStrip1.Show(Me, ButtonLeft, ButtonTop)
 
+    End Sub
+
+    Private Sub ContextMenuStrip1_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles ContextMenuStrip1.Closed
+        ToolStripMenuItem4.Visible = True
+        mnuCloseWindow.Visible = True
     End Sub
 
 	Private Sub TipOpenGenerateNextTip(ByVal PassedTipType As Integer)
@@ -835,7 +844,9 @@ Friend Class frmTipOpen
 
                 R = New Rectangle(RectLeft, RectTop, BubbleWidth, BubbleHeight)
 
-                e.Graphics.DrawEllipse(New Pen(OpenTipForeColor, 2), R)
+                Using BubblePen As New Pen(OpenTipForeColor, 2)
+                    e.Graphics.DrawEllipse(BubblePen, R)
+                End Using
 
             End If
 
