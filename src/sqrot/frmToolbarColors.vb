@@ -204,6 +204,7 @@ Public Class frmToolbarColors
       ' chosen.
       LocalColorB = ToolbarRoutX.ColorToolbarBackground
       LocalColorF = ToolbarRoutX.ColorToolbarForeground
+      MeResetIndex()
       MeUpdate()
       SetFocusTo(ComboBox1)
       cmdReset.Enabled = False
