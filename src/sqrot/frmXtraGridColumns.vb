@@ -368,7 +368,7 @@ Friend Class frmXtraGridColumns
             ReDim position(NCols - 1)
             ReDim width(NCols - 1)
             ReDim caption(NCols - 1)
-            For J As Integer = 0 To NCols - 1
+            For J As Integer = 0 To LocalGridDataTable.Rows.Count - 1
                 HiddenId = XtraGridGetCellValueIntegerByRowHandle(GridControl1, J, FIELDNAME_HIDDEN_ID)
                 fieldName = XtraGridGetCellValueStringByRowHandle(GridControl1, J, FIELDNAME_HIDDEN_FIELDNAME)
                 ' caption() receives the field name, not the display caption.
@@ -386,10 +386,10 @@ Friend Class frmXtraGridColumns
             ' dirty and prompts again on close.
             DirtyFlag = False
             UpdateButtons()
-            MousePointerX.MousePop(Me)
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex)
         End Try
+        MousePointerX.MousePop(Me)
     End Sub
 #End Region
 
