@@ -164,6 +164,26 @@ Public Class AdminToolsTests
     End Sub
 
     <Fact>
+    Public Sub MdbViewerShowsAndDeletesRowsOfATableWithASpaceInItsName()
+        Dim P As String = ClubDatabase("Ann", 3, "Bob", 5)
+        Dim Bad As Boolean
+        Dim Dbs As dao.Database = MdbDatabaseOpen(P, Bad)
+        Dbs.Execute("ALTER TABLE Club RENAME TO [Old Club]")
+        MdbDatabaseClose(Dbs)
+        Dim Seen As New List(Of String)
+        InViewer(P,
+            Sub(F)
+                Seen.Add(F.Text & " " & XtraGridDataRowCount(F.GridControl1))
+                XtraGridSelectByFieldAndValue(F.GridControl1, "Name", "Ann", 1)
+                F.mnuRowDelete.PerformClick()
+                Seen.Add(XtraGridDataRowCount(F.GridControl1) & " " & XtraGridGetCellValueStringFromFirstSelectedRow(F.GridControl1, "Name"))
+            End Sub,
+            Answer(Of frmMyMsgBox2)(Sub(F) F.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = "Delete Row").PerformClick()))
+        Assert.Equal({"MDB Viewer - " & Path.GetFileName(P) & " - Old Club 2", "1 Bob"}, Seen.ToArray)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub MdbViewerSqlBackupTakesTheChosenOptions()
         Dim P As String = ClubDatabase("O'Brien", 4)
         Dim Bad As Boolean
