@@ -68,6 +68,27 @@ Public Class PromptTests
     End Sub
 
     <Fact>
+    Public Sub ImagePathRefusesAnExistingTextFileAndKeepsIt()
+        Dim Notes As String = FolderAndFilename(AppDataFolder, "notes.txt"), Pathname As String = Notes
+        File.WriteAllText(Notes, "keep")
+        Dim Chosen As Boolean, Taken As Integer, Last As Form = Nothing
+        ' Save, then OK to replace; the refusal and the dialog shown again are left to the watcher (Cancel).
+        Using Tmr As New Timer With {.Interval = 50}
+            AddHandler Tmr.Tick, Sub()
+                                     Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(X) X.Modal AndAlso X.Visible)
+                                     If F Is Nothing OrElse F Is Last OrElse Taken = 2 OrElse F.AcceptButton Is Nothing Then Exit Sub
+                                     Last = F
+                                     Taken += 1
+                                     F.BeginInvoke(New MethodInvoker(AddressOf CType(F.AcceptButton, Button).PerformClick))
+                                 End Sub
+            Tmr.Start()
+            GetOutputPathnameForImage(Pathname, Chosen)
+        End Using
+        Assert.False(Chosen)
+        Assert.Equal("keep", File.ReadAllText(Notes))
+    End Sub
+
+    <Fact>
     Public Sub MyMsgBox2ReturnsAnswerAndCheckBox()
         Dim Checked As Boolean = False
         Dim Result As MsgBoxResult
