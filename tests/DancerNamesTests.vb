@@ -86,6 +86,18 @@ Public Class DancerNamesTests
     End Sub
 
     <Fact>
+    Public Sub FlagTableOpensWhenADancerKeepsADeletedFlag()
+        SqlExecute(RotationDatabase, "INSERT INTO DancerTable (FirstName, LastName, FlagsString) VALUES ('Old', '" & Tag & "', ',99999,')", 0)
+        Dim Shown As Form = Nothing
+        DancerTableTests.Answering(1, Sub(Box)
+                                          Shown = Box
+                                          Box.Close()
+                                      End Sub, Sub() ProgramFixture.MainWindow().mnuFlagTable.PerformClick())
+        Assert.IsType(Of frmFlagTable)(Shown)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub DancersAddedByAListOfGlobalIdsOnce()
         SqlExecute(RotationDatabase, "INSERT INTO GlobalTable (GlobalId, FirstName, LastName) VALUES (8004, 'Dan', '" & Tag & "')", 0)
         SqlExecute(RotationDatabase, "INSERT INTO GlobalTable (GlobalId, FirstName, LastName) VALUES (8005, 'Erin', '" & Tag & "')", 0)
