@@ -157,6 +157,33 @@ Public Class DancerTableTests
     End Sub
 
     <Fact>
+    Public Sub AddedDancerStaysWhenItsPartnerIsOpenedAndClosedUnchanged()
+        Dim Bob As Integer = DancerAdd("Bob", "Partner")
+        Dim Frm As frmDancerTable = DancerTable()
+        Try
+            Answering(3, Sub(Box)
+                             Dim Edit As frmDancerTableItemEdit = TryCast(Box, frmDancerTableItemEdit)
+                             If Edit Is Nothing Then
+                                 Reply(Box, "Yes")
+                             ElseIf Edit.DancerId = Bob Then
+                                 Reply(Box, "Cancel")
+                             Else
+                                 Edit.txtFirstName.Text = "Pat"
+                                 Edit.txtLastName.Text = "Partner"
+                                 ComboBoxSetListIndexByItemData(Edit.comboPartnerList, Bob)
+                                 Edit.cmdPartnerEdit.PerformClick()
+                             End If
+                         End Sub, Sub() Frm.mnuAddDancer.PerformClick())
+            Dim Pat As String = Column("DancerId", "FirstName = 'Pat'").Single()
+            Assert.Equal({Bob.ToString}, Column("PartnerDancerId", "DancerId = " & Pat))
+            Assert.Contains(CInt(Pat), GridIds(Frm.GridControl1))
+        Finally
+            Frm.Close()
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub ImportedCsvOfThreeDancersExportsTheSame()
         OutputFolder = FolderAndFilename(AppDataFolder, "Output")
         FolderCreate(OutputFolder)
