@@ -246,6 +246,25 @@ Public Class DancerTableTests
     End Sub
 
     <Fact>
+    Public Sub DefaultCoupleNameOfADancerWithAMissingPartnerTakesNoOtherName()
+        Dim Ann As Integer = DancerAdd("Ann", "Pair")
+        Dim Ben As Integer = DancerAdd("Ben", "Pair")
+        Dim Zed As Integer = DancerAdd("Zed", "Lone")
+        RunSql("UPDATE DancerTable SET PartnerDancerId = " & Ben & " WHERE DancerId = " & Ann)
+        RunSql("UPDATE DancerTable SET PartnerDancerId = " & Ann & " WHERE DancerId = " & Ben)
+        RunSql("UPDATE DancerTable SET PartnerDancerId = 999999 WHERE DancerId = " & Zed)
+        Dim Frm As frmDancerTable = DancerTable()
+        Try
+            Answering(1, Sub(Box) Reply(Box, "Yes"), Sub() Frm.mnuToolsSetAllCoupleNamesToTheirDefault.PerformClick())
+            Assert.Contains("Ann", Column("CoupleName", "DancerId = " & Ben).Single())
+            Assert.DoesNotContain("Ann", Column("CoupleName", "DancerId = " & Zed).Single())
+        Finally
+            Frm.Close()
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub FlagsSetOnSeveralDancersReadBack()
         RunSql("INSERT INTO GenreFlagTable (ProseName) VALUES ('Caller')")
         RunSql("INSERT INTO GenreFlagTable (ProseName) VALUES ('Guest')")
