@@ -202,6 +202,24 @@ Public Class RotationToolsTests
     End Sub
 
     <Fact>
+    Public Sub JoiningADancerToHerOwnPartnerOnlyRenamesTheCouple()
+        Dim F As frmRotation = Opened(), J As New frmJoinTwoSingles
+        RegistryWriteBoolean("JoinTwoSinglesOnlyFlag", False)
+        Try
+            J.PassedRotationRec = F.CurRotationRec : J.DancerOneId = Ids(1) : J.DancerTwoId = Ids(2)
+            J.Show()
+            J.txtCoupleName.Text = "Dan & Dana"
+            Assert.Empty(Answering(Sub() J.cmdOK.PerformClick()))
+            For I = 1 To 2
+                Assert.Equal({CStr(Ids(3 - I)), "Dan & Dana"}, {RotValue(Ids(I), "PartnerDancerId"), RotValue(Ids(I), "CoupleName")})
+            Next
+        Finally
+            J.Dispose() : RegistryWriteBoolean("JoinTwoSinglesOnlyFlag", True) : Close(F)
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub RemoteAccessOnMakesAWebRotationWithTheDancersAndOffAndDeleteRemovesIt()
         AddRow("RotDancerTable", "", "RotationId", RotationId, "DancerId", AddRow("DancerTable", "DancerId", "FirstName", "Abe", "LastName", "Away"),
                "Status", STATUS_ABSENT, "PartnerDancerId", -1, "SingleName", "Abe Away")
