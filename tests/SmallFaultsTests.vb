@@ -141,6 +141,27 @@ Public Class SmallFaultsTests
     End Sub
 
     <Fact>
+    Public Sub PreviousVersionChosenIsTheSelectedRowNotTheFocusedOne()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "sqrot-prev-" & Guid.NewGuid.ToString("N"))
+        Dim Names() As String = {Nothing, "sqrot 1.0.exe", "sqrot 2.0.exe"}
+        Directory.CreateDirectory(Folder)
+        For I = 1 To 2 : File.WriteAllText(Path.Combine(Folder, Names(I)), "") : Next
+        Using F As New frmPreviousVersionSelect
+            F.Init(Folder, Names, 2)
+            F.Show()
+            ' A ctrl-click took the first row out of the selection; it keeps the focus.
+            With F.GridView1
+                .FocusedRowHandle = .LocateByValue("ID", 1)
+                .SelectRow(.LocateByValue("ID", 2)) : .UnselectRow(.LocateByValue("ID", 1))
+            End With
+            F.cmdOK.PerformClick()
+            Assert.Equal(Names(2), F.SelectedItem)
+        End Using
+        Directory.Delete(Folder, True)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub QrCodeWindowPaintsTheCode()
         Dim Painted As String = Nothing, Ticks As Integer = 0
         Answering(Sub() ProgramFixture.MainWindow().ToolsQrCode.PerformClick(),
