@@ -108,4 +108,32 @@ Public Class RotationTests
         End Try
         Assert.False(RotationLoadedFlag)
     End Sub
+
+    <Fact>
+    Public Sub RemovingADancerAddedAfterATipKeepsTheTipsDancers()
+        Dim F As New frmRotation
+        F.Show()
+        Pump(2000)
+        Try
+            Run(F, "MeGenerateNextTip", 0)
+            ' A dancer joins after tip 1 and is removed again.
+            Dim Err As Boolean
+            Dim Rs = DatabaseRout2X.RecordsetOpenTable(RotationDatabase, "DancerTable", Err, 0)
+            Rs.AddNew()
+            RsUpdate_Text(Rs, "LastName", "Late")
+            Dim Late As Integer = RsGet_Int32OrNegOne(Rs, "DancerId")
+            Rs.Update()
+            DatabaseRout2X.RecordsetClose(Rs)
+            SqlExecute(RotationDatabase, "INSERT INTO RotDancerTable (RotationId, DancerId, Status, PartnerDancerId, Role) VALUES (" & RotationId & ", " & Late & ", 0, -1, " & ROLE_BOY & ")", 0)
+            Run(F, "MeAfterDancersAdded")
+            Assert.Equal(17, NumberOfDancers)
+            Run(F, "OperatorRemoveTwo", New Integer() {0, Late}, 1, False, True, False)
+            Assert.Equal(16, NumberOfDancers)
+            Assert.Equal(16, TipDataRec(1).NumDancersThisTip)
+            Assert.Equal(DancerIds.Skip(1).OrderBy(Function(I) I), TipDataRec(1).DancerId.Skip(1).Take(16).OrderBy(Function(I) I))
+        Finally
+            F.Close()
+            Pump(300)
+        End Try
+    End Sub
 End Class
