@@ -110,6 +110,27 @@ Public Class RotationTests
     End Sub
 
     <Fact>
+    Public Sub EditingACoupleNameLeavesTheCouplesOtherRotationAlone()
+        ' Couple 1 dances in a second rotation too, under another couple name.
+        Dim Other As Integer = RotationId + 100000
+        For I = 1 To 2
+            SqlExecute(RotationDatabase, "INSERT INTO RotDancerTable (RotationId, DancerId, Status, PartnerDancerId, CoupleName, Role) VALUES (" & Other & ", " & DancerIds(I) & ", 0, " & DancerIds(3 - I) & ", 'Elsewhere', " & I & ")", 0)
+        Next
+        Dim F As New frmRotationItemEdit With {.PassedRotationRec = RotationRecRead(RotationId, 0), .DancerId = DancerIds(1)}
+        Try
+            F.Show()
+            Pump(500)
+            F.txtCoupleName.Text = "Renamed"
+            F.cmdSave.PerformClick()
+            Pump(300)
+        Finally
+            F.Dispose()
+        End Try
+        Assert.Equal(2, Count("RotDancerTable WHERE RotationId = @R AND CoupleName = 'Renamed'"))
+        Assert.Equal(2, Count("RotDancerTable WHERE RotationId = " & Other & " AND CoupleName = 'Elsewhere'"))
+    End Sub
+
+    <Fact>
     Public Sub RemovingADancerAddedAfterATipKeepsTheTipsDancers()
         Dim F As New frmRotation
         F.Show()
