@@ -184,6 +184,34 @@ Public Class AdminToolsTests
     End Sub
 
     <Fact>
+    Public Sub MdbViewerCsvExportKeepsADecimalCommaInItsColumn()
+        Dim P As String = ClubDatabase("Ann", 3)
+        Dim Bad As Boolean
+        Dim Dbs As dao.Database = MdbDatabaseOpen(P, Bad)
+        Dbs.Execute("ALTER TABLE Club ADD COLUMN Dues DOUBLE")
+        Dbs.Execute("UPDATE Club SET Dues = 2.5")
+        MdbDatabaseClose(Dbs)
+        RegistryWriteString("DbViewerPreviousTable", "Club")
+        OutputFolder = FolderAndFilename(AppDataFolder, "Output")
+        FolderCreate(OutputFolder)
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        InViewer(P,
+            Sub(F)
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE") ' decimal comma
+                Try
+                    F.mnuTableExportCsv.PerformClick()
+                Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = Culture
+                End Try
+            End Sub,
+            Answer(Of Form)(Sub(F) DancerTableTests.Reply(F, "Save")))
+        Dim Out As String() = File.ReadAllLines(FolderAndFilename(OutputFolder, "Club.csv"))
+        ' One value a field: the comma inside 2,5 must not split it into two columns.
+        Assert.Equal(Out.Single(Function(L) L.StartsWith("#FIELDS#,")).Split(","c).Length, Out.Single(Function(L) L.StartsWith("#ROW#,")).Split(","c).Length)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub MdbViewerSqlBackupTakesTheChosenOptions()
         Dim P As String = ClubDatabase("O'Brien", 4)
         Dim Bad As Boolean
