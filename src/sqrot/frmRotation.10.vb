@@ -670,7 +670,7 @@ NextI:
 			Url = WebHostMap("https://www.ellavan.net/rotation/dancer.php" _
 			 & "?r=" & CurRotationRec.WebRotationId)
 			If CurRotationRec.WebPassword.Length > 0 Then
-				Url &= "&pw=" & CurRotationRec.WebPassword
+				Url &= "&pw=" & HtmlUrlEncode(CurRotationRec.WebPassword)
 			End If
 
 			' url specified by question mark must be urlencoded

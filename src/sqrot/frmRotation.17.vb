@@ -554,7 +554,7 @@ Partial Friend Class frmRotation
     ''' </summary>
     Private Sub mnuRemoteAccessOpenWebRotation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRemoteAccessOpenWebRotation.Click, PopupRemoteAccessOpenWebRotation.Click
         Dim Url As String = WebHostMap("https://www.ellavan.net/rotation/dancer.php?r=" & CurRotationRec.WebRotationId)
-        If Len(CurRotationRec.WebPassword) > 0 Then Url &= "&pw=" & CurRotationRec.WebPassword
+        If Len(CurRotationRec.WebPassword) > 0 Then Url &= "&pw=" & HtmlUrlEncode(CurRotationRec.WebPassword)
         ShellRoutX.ShellOpenUrl(Url)
     End Sub
 
