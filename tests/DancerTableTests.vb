@@ -184,6 +184,25 @@ Public Class DancerTableTests
     End Sub
 
     <Fact>
+    Public Sub DancerWithOnlyAFirstNameIsSavedByTheEditForm()
+        Dim Frm As frmDancerTable = DancerTable()
+        Try
+            ' The last name is emptied while the first name still reads "<new>"; a save prompt (after a failed edit) gets No.
+            Answering(2, Sub(Box)
+                             If TypeOf Box IsNot frmDancerTableItemEdit Then Reply(Box, "No") : Return
+                             Dim Edit As frmDancerTableItemEdit = CType(Box, frmDancerTableItemEdit)
+                             Edit.txtLastName.Text = ""
+                             Edit.txtFirstName.Text = "Cher"
+                             Edit.cmdSave.PerformClick()
+                         End Sub, Sub() Frm.mnuAddDancer.PerformClick())
+            Assert.Equal("CHER", Column("ShortName", "FirstName = 'Cher'").Single())
+        Finally
+            Frm.Close()
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub ImportedCsvOfThreeDancersExportsTheSame()
         OutputFolder = FolderAndFilename(AppDataFolder, "Output")
         FolderCreate(OutputFolder)
