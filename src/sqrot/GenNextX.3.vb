@@ -173,7 +173,7 @@ Partial Module GenNextX
     ''' The flags are passed in and shadow the module fields of the same names, so the values the
     ''' caller passes decide what gets distributed.
     ''' </summary>
-    Private Sub GenerateTipShuffleAndOptimize(TipType As Integer, GotStudentsFlag As Boolean, GotEmngelsFlag As Boolean)
+    Private Sub GenerateTipShuffleAndOptimize(TipType As Integer, GotStudentsFlag As Boolean, GotAngelsFlag As Boolean)
         Dim Refresh As clsRefresh
         Try
             Refresh = New clsRefresh
@@ -183,7 +183,7 @@ Partial Module GenNextX
             ShuffleRotationMatrix(Refresh)
 
             If GotStudentsFlag Then EvenlyDistribute(-1, NSet)
-            If GotEmngelsFlag Then EvenlyDistribute(1, NSet)
+            If GotAngelsFlag Then EvenlyDistribute(1, NSet)
             ' PreferSameSquare is skipped for TipType 6, but AvoidSameSquare still runs.
             If TipType <> 6 Then
                 PreferSameSquare()
