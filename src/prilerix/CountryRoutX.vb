@@ -141,7 +141,7 @@ Module CountryRoutX
 					Next
 				End If
 
-				QSSORTX.QSSort(SortedNames, CInt(NCountryList), SortedIndexInc, SortedIndexDec, False)
+				QSSORTX.QSSort(SortedNames, NCountryList, SortedIndexInc, SortedIndexDec, False)
 
 				If CountryListSortByLastUsedFlag Then
 					' The descending chain is copied over the ascending one, including the head at

@@ -191,7 +191,7 @@ Module BigEditX
          F.TextToEdit = TextBoxToModify.Text
          F.FilePathname = String.Empty
          F.CustomImageList = PassedImageList
-         F.CustomIconId = CInt(IndexIntoImageList)
+         F.CustomIconId = IndexIntoImageList
          F.PromptStr = PromptStr
 
          F.ShowDialog(CType(OwnerForm, System.Windows.Forms.IWin32Window))

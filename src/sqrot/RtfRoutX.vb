@@ -399,7 +399,7 @@ Friend Module RtfRoutX
                 Const WM_PASTE = &H302
                 Dim nResult As Int32
                 nResult = NativeMethods.SendMessageByVal(RichTextBox1.Handle, _
-                        WM_PASTE, CInt(0), CInt(0))
+                        WM_PASTE, 0, 0)
             End If
 
         Catch ex As Exception

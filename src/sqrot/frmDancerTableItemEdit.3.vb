@@ -262,7 +262,7 @@ Partial Friend Class frmDancerTableItemEdit
                     ComboBoxSetListIndexByItemData(comboStateList, StateId, Found, 2)
                     ' Needs the same conditions as the country warning plus a real state id, so
                     ' records without a state stay silent.
-                    If Not IsNewRecord And Not Found And CountryId > 0 And StateId <> -1 Then MyMsgBox2NoReturn("State """ & StateAbbreviationFromStateId(CInt(StateId)) & """ not found in Country """ & CountryNameFromCountryId(CInt(CountryId)) & """" & vbCrLf & vbCrLf & "ID:" & RsGet_Int32OrNegOne(RSx, "DancerId") & " -- """ & Temp & """", MsgBoxStyle.OkOnly, "", MMB2.NONE, 0, 0, 0, "", "", "")
+                    If Not IsNewRecord And Not Found And CountryId > 0 And StateId <> -1 Then MyMsgBox2NoReturn("State """ & StateAbbreviationFromStateId(StateId) & """ not found in Country """ & CountryNameFromCountryId(CountryId) & """" & vbCrLf & vbCrLf & "ID:" & RsGet_Int32OrNegOne(RSx, "DancerId") & " -- """ & Temp & """", MsgBoxStyle.OkOnly, "", MMB2.NONE, 0, 0, 0, "", "", "")
 
 #End Region
 
