@@ -825,7 +825,7 @@ Module DataStructuresX
             RotDancerRecRead.RotationId = -1
             RotDancerRecRead.DancerId = -1
             RotDancerRecRead.Role = -1
-            RotDancerRecRead.Category = 0
+            RotDancerRecRead.Category = CATEGORY_NORMAL
 
             'read title and column names
             Dim Sqs As String = "SELECT * FROM RotDancerTable WHERE RotationId = " & RotationId & " AND DancerId = " & DancerId

@@ -185,7 +185,7 @@ Partial Module GenNextX
                 If PassedRotationRec.StudentsMustDanceFlag = True Then
                     If ThisTipRec(IDancer).InTipFlag = True Then
                         With SQROTX.DancerInfoRec(IDancer)
-                            If .Category = -1 Then
+                            If .Category = CATEGORY_STUDENT Then
                                 ' Only Status changes here; InTipFlag stays True. A student moved
                                 ' to -5 above is skipped because InTipFlag is already False.
                                 If .Status = 0 Then .Status = -4
@@ -614,7 +614,7 @@ Partial Module GenNextX
             If PassedRotationRec.AngelsWillSitoutFlag = True Then
                 For IDancer = 1 To SQROTX.NumberOfDancers
                     If ThisTipRec(IDancer).InTipFlag = True Then
-                        If SQROTX.DancerInfoRec(IDancer).Category = 1 Then
+                        If SQROTX.DancerInfoRec(IDancer).Category = CATEGORY_ANGEL Then
                             ' A bonus of 10000 outweighs any history score from fewer than ten
                             ' straight same-type dances, which pushes angels to the end.
                             LikelihoodOfBeingPicked(IDancer) = LikelihoodOfBeingPicked(IDancer) + 10000
@@ -768,7 +768,7 @@ Partial Module GenNextX
                     IDancer = 0
                     Do While IDancer < SQROTX.NumberOfDancers
                         IDancer += 1
-                        If SQROTX.DancerInfoRec(IDancer).Category = -1 Then
+                        If SQROTX.DancerInfoRec(IDancer).Category = CATEGORY_STUDENT Then
                             If ThisTipRec(IDancer).InTipFlag = True Then
                                 GotStudentsFlag = True
                                 RemainingSetNums += 1
@@ -790,7 +790,7 @@ Partial Module GenNextX
                     IDancer = 0
                     Do While IDancer < SQROTX.NumberOfDancers
                         IDancer += 1
-                        If SQROTX.DancerInfoRec(IDancer).Category = 1 Then
+                        If SQROTX.DancerInfoRec(IDancer).Category = CATEGORY_ANGEL Then
                             If ThisTipRec(IDancer).InTipFlag = True Then
                                 GotAngelsFlag = True
                                 RemainingSetNums += 1

@@ -103,11 +103,11 @@ Partial Module GenNextX
                 If ThisTipRec(I).InTipFlag Then
                     PartnerIndex = ThisTipRec(I).PartnerIndex
                     If PartnerIndex > 0 AndAlso ThisTipRec(I).Category <> ThisTipRec(PartnerIndex).Category Then
-                        If ThisTipRec(I).Category = 0 Then
+                        If ThisTipRec(I).Category = CATEGORY_NORMAL Then
                             ThisTipRec(I).Category = ThisTipRec(PartnerIndex).Category
                         End If
 
-                        If ThisTipRec(PartnerIndex).Category = 0 Then
+                        If ThisTipRec(PartnerIndex).Category = CATEGORY_NORMAL Then
                             ThisTipRec(PartnerIndex).Category = ThisTipRec(I).Category
                         End If
                     End If
@@ -118,14 +118,14 @@ Partial Module GenNextX
             ' not asked to spread it.
             If Not GotStudentsFlag Then
                 For I = 1 To NumberOfDancers
-                    If ThisTipRec(I).Category = -1 Then ThisTipRec(I).Category = 0
+                    If ThisTipRec(I).Category = CATEGORY_STUDENT Then ThisTipRec(I).Category = CATEGORY_NORMAL
                 Next I
             End If
 
             ' The same applies to helpers (category 1) when there are none.
             If Not GotAngelsFlag Then
                 For I = 1 To NumberOfDancers
-                    If ThisTipRec(I).Category = 1 Then ThisTipRec(I).Category = 0
+                    If ThisTipRec(I).Category = CATEGORY_ANGEL Then ThisTipRec(I).Category = CATEGORY_NORMAL
                 Next I
             End If
 
@@ -182,8 +182,8 @@ Partial Module GenNextX
             ' work on that shuffled layout.
             ShuffleRotationMatrix(Refresh)
 
-            If GotStudentsFlag Then EvenlyDistribute(-1, NSet)
-            If GotAngelsFlag Then EvenlyDistribute(1, NSet)
+            If GotStudentsFlag Then EvenlyDistribute(CATEGORY_STUDENT, NSet)
+            If GotAngelsFlag Then EvenlyDistribute(CATEGORY_ANGEL, NSet)
             ' PreferSameSquare is skipped for TipType 6, but AvoidSameSquare still runs.
             If TipType <> 6 Then
                 PreferSameSquare()

@@ -485,11 +485,11 @@ Partial Class frmRotation
                     ' The category values are: Newcomer 0, Competitor 1, Staff -1.
                     Select Case Action
                         Case FunctionBarCodeDataRout.BarcodeAction.CategoryNewcomer
-                            RotDancerRecX.Category = 0
+                            RotDancerRecX.Category = CATEGORY_NORMAL
                         Case FunctionBarCodeDataRout.BarcodeAction.CategoryCompetitor
-                            RotDancerRecX.Category = 1
+                            RotDancerRecX.Category = CATEGORY_ANGEL
                         Case FunctionBarCodeDataRout.BarcodeAction.CategoryStaff
-                            RotDancerRecX.Category = -1
+                            RotDancerRecX.Category = CATEGORY_STUDENT
                     End Select
 
                     'save record in the rotation dancer database

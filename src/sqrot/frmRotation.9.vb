@@ -710,9 +710,9 @@ ExitPoint:
                 PopupData.RoleGirl = (RotDancerRec.Role = 2)
                 PopupData.PreferredRole = RotDancerRec.PreferredRole
                 '
-                PopupData.CategoryNormal = (RotDancerRec.Category = 0)
-                PopupData.CategoryAngel = (RotDancerRec.Category = 1)
-                PopupData.CategoryStudent = (RotDancerRec.Category = -1)
+                PopupData.CategoryNormal = (RotDancerRec.Category = CATEGORY_NORMAL)
+                PopupData.CategoryAngel = (RotDancerRec.Category = CATEGORY_ANGEL)
+                PopupData.CategoryStudent = (RotDancerRec.Category = CATEGORY_STUDENT)
                 '
                 PopupData.PaidNo = (Not RotDancerRec.PaidFlag)
                 PopupData.PaidYes = RotDancerRec.PaidFlag

@@ -490,7 +490,7 @@ GenerateHaltLabel:
                                 InSquareNListStr &= .LongName & vbCrLf
                             End If
                             If PassedRotationRec.StudentsMustDanceFlag Then
-                                If .Category = -1 Then      'Student
+                                If .Category = CATEGORY_STUDENT Then      'Student
                                     NumMustDance = NumMustDance + 1
                                 End If
                             End If

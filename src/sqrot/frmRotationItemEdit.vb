@@ -332,11 +332,11 @@ Friend Class frmRotationItemEdit
 		ItemVal = Val(eventArgs.ClickedItem.Tag)
 		' Category codes are Normal 0, Student -1 and Angel 1. They do not follow the KM order.
 		If (ItemVal = TK(KM.NORMAL)) Then
-			NewCategory = 0
+			NewCategory = CATEGORY_NORMAL
 		ElseIf (ItemVal = TK(KM.STUDENT)) Then
-			NewCategory = -1
+			NewCategory = CATEGORY_STUDENT
 		ElseIf (ItemVal = TK(KM.ANGEL)) Then
-			NewCategory = 1
+			NewCategory = CATEGORY_ANGEL
 		End If
 
 		UpdateToolbarCategory(NewCategory)
@@ -927,9 +927,9 @@ Exit_PopulatePartnerList:
 	End Sub
 
 	Private Sub UpdateToolbarCategory(ByVal PassedCategory As Integer)
-		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.NORMAL), (PassedCategory = 0), 0)
-		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.STUDENT), (PassedCategory = -1), 0)
-		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.ANGEL), (PassedCategory = 1), 0)
+		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.NORMAL), (PassedCategory = CATEGORY_NORMAL), 0)
+		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.STUDENT), (PassedCategory = CATEGORY_STUDENT), 0)
+		ToolbarRoutX.TbButtonChecked(ToolbarCategory, TK(KM.ANGEL), (PassedCategory = CATEGORY_ANGEL), 0)
 	End Sub
 
 	Private Sub UpdateToolbarRole(ByVal PassedRole As Integer)
