@@ -51,33 +51,9 @@ Public Module FunctionBarCodeDataRout
         IN_1_OUT_3              '32
         IN_2_OUT_2              '33
         ''' <summary>
-        ''' The names frmRotation.BarcodeProcess switches on. Most are other names for the members
-        ''' above, which the scans send. The attribute actions and the ten SqrotBarcode "top ten"
-        ''' names have no function barcode in FunctionBarCodeData, so no scan sends them.
+        ''' The attribute actions and the ten SqrotBarcode "top ten" names have no function barcode
+        ''' in FunctionBarCodeData, so no scan sends them.
         ''' </summary>
-        Add = TOGGLE_STATUS
-        AbsentUnpaid = SITOUT
-        JustSeated = MUST_DANCE
-        WillDanceAsSingle = OK_WITH_SINGLE
-        NotDanceAsSingle = NOT_OK_WITH_SINGLE
-        GentlemanLead = ROLE_BOY
-        LadyLead = ROLE_GIRL
-        PrefBoth = ROLE_ANY_NO_PREFERENCE
-        PrefGentleman = ROLE_ANY_PREFER_BOY
-        PrefLady = ROLE_ANY_PREFER_GIRL
-        CategoryNewcomer = CATEGORY_NORMAL
-        CategoryCompetitor = CATEGORY_ANGEL
-        CategoryStaff = CATEGORY_STUDENT
-        JoinRoles = SPLIT
-        GoToNextTip = GENERATE_NEXT_TIP
-        SaveCurrentTip = STAR_TIP_A
-        SkipCurrentTip = STAR_TIP_B
-        FinishCurrentTip = STAR_TIP_C
-        UndoCurrentTip = UNDO_ONE
-        UndoAllTips = UNDO_ALL
-        AllAbsent = SET_ALL_TO_ABSENT
-        AllReady = SET_ALL_TO_READY
-        DisplayCurrentTip = VIEW_CURRENT_TIP
         AttributeFlag = 34
         AttributeNone                   '35
         AttributeOne                    '36

@@ -210,7 +210,7 @@ Partial Class frmRotation
             Dim NewStatus As Integer
 
             Select Case Action
-                Case FunctionBarCodeDataRout.BarcodeAction.Add
+                Case FunctionBarCodeDataRout.BarcodeAction.TOGGLE_STATUS
                     'The "Add" barcode acts as a toggle
                     '   if the dancer is not on the rotation, then they will be
                     '      added to it
@@ -320,7 +320,7 @@ Partial Class frmRotation
                         End If
                     End If
 
-                Case FunctionBarCodeDataRout.BarcodeAction.AbsentUnpaid, FunctionBarCodeDataRout.BarcodeAction.JustSeated
+                Case FunctionBarCodeDataRout.BarcodeAction.SITOUT, FunctionBarCodeDataRout.BarcodeAction.MUST_DANCE
 
                     'Dancer is on this rotation
 
@@ -330,9 +330,9 @@ Partial Class frmRotation
                     End If
 
                     Select Case Action
-                        Case FunctionBarCodeDataRout.BarcodeAction.AbsentUnpaid
+                        Case FunctionBarCodeDataRout.BarcodeAction.SITOUT
                             NewStatus = -5
-                        Case FunctionBarCodeDataRout.BarcodeAction.JustSeated
+                        Case FunctionBarCodeDataRout.BarcodeAction.MUST_DANCE
                             NewStatus = -4
                     End Select
 
@@ -343,8 +343,8 @@ Partial Class frmRotation
                                            , NewStatus _
                                            , DancerTraceData(RotDancerRecX, 0), 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.WillDanceAsSingle,
-                     FunctionBarCodeDataRout.BarcodeAction.NotDanceAsSingle
+                Case FunctionBarCodeDataRout.BarcodeAction.OK_WITH_SINGLE,
+                     FunctionBarCodeDataRout.BarcodeAction.NOT_OK_WITH_SINGLE
 
                     'Dancer is on this rotation
 
@@ -354,9 +354,9 @@ Partial Class frmRotation
                     End If
 
                     Select Case Action
-                        Case FunctionBarCodeDataRout.BarcodeAction.WillDanceAsSingle
+                        Case FunctionBarCodeDataRout.BarcodeAction.OK_WITH_SINGLE
                             RotDancerRecX.OkWithSingleFlag = True
-                        Case FunctionBarCodeDataRout.BarcodeAction.NotDanceAsSingle
+                        Case FunctionBarCodeDataRout.BarcodeAction.NOT_OK_WITH_SINGLE
                             RotDancerRecX.OkWithSingleFlag = False
                         Case Else
                             Exit Sub
@@ -374,7 +374,7 @@ Partial Class frmRotation
                     'Calculations/displays will take place on reload of tips database
                     TimerRemoteAccessUpload.Start()
 
-                Case FunctionBarCodeDataRout.BarcodeAction.GoToNextTip
+                Case FunctionBarCodeDataRout.BarcodeAction.GENERATE_NEXT_TIP
                     ' With the tip display open, that window generates the next tip. Otherwise the
                     ' work is deferred to TimerNextTip with NextTipType 0.
                     If SQROTX.TipDisplayLoadedFlag Then
@@ -384,38 +384,38 @@ Partial Class frmRotation
                         TimerNextTip.Start()
                     End If
 
-                Case FunctionBarCodeDataRout.BarcodeAction.DisplayCurrentTip
+                Case FunctionBarCodeDataRout.BarcodeAction.VIEW_CURRENT_TIP
                     ' When the tip display is loaded, this scan does nothing.
                     If SQROTX.TipDisplayLoadedFlag Then
                     Else
                         MeDisplayCurrentTip()
                     End If
 
-                Case FunctionBarCodeDataRout.BarcodeAction.SaveCurrentTip
+                Case FunctionBarCodeDataRout.BarcodeAction.STAR_TIP_A
                     MeGenerateNextTip(1)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.SkipCurrentTip
+                Case FunctionBarCodeDataRout.BarcodeAction.STAR_TIP_B
                     MeGenerateNextTip(2)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.FinishCurrentTip
+                Case FunctionBarCodeDataRout.BarcodeAction.STAR_TIP_C
                     MeGenerateNextTip(5)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.UndoCurrentTip
+                Case FunctionBarCodeDataRout.BarcodeAction.UNDO_ONE
                     TipUndoCurrent(1)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.UndoAllTips
+                Case FunctionBarCodeDataRout.BarcodeAction.UNDO_ALL
                     TipUndoAll()
 
-                Case FunctionBarCodeDataRout.BarcodeAction.AllAbsent
+                Case FunctionBarCodeDataRout.BarcodeAction.SET_ALL_TO_ABSENT
                     MarkAllWithStatus(-2)
                     TraceRoutX.TraceAppend("All --> Absent", -2, "", 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.AllReady
+                Case FunctionBarCodeDataRout.BarcodeAction.SET_ALL_TO_READY
                     MarkAllWithStatus(0)
                     TraceRoutX.TraceAppend("All --> Ready", 0, "", 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.GentlemanLead,
-                    FunctionBarCodeDataRout.BarcodeAction.LadyLead
+                Case FunctionBarCodeDataRout.BarcodeAction.ROLE_BOY,
+                    FunctionBarCodeDataRout.BarcodeAction.ROLE_GIRL
 
                     'Dancer is on this rotation
 
@@ -425,9 +425,9 @@ Partial Class frmRotation
                     End If
 
                     Select Case Action
-                        Case FunctionBarCodeDataRout.BarcodeAction.GentlemanLead
+                        Case FunctionBarCodeDataRout.BarcodeAction.ROLE_BOY
                             RotDancerRecX.Role = 1
-                        Case FunctionBarCodeDataRout.BarcodeAction.LadyLead
+                        Case FunctionBarCodeDataRout.BarcodeAction.ROLE_GIRL
                             RotDancerRecX.Role = 2
                     End Select
 
@@ -440,9 +440,9 @@ Partial Class frmRotation
                                            , RotDancerRecX.Status _
                                            , DancerTraceData(RotDancerRecX, 16), 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.PrefGentleman,
-                     FunctionBarCodeDataRout.BarcodeAction.PrefLady,
-                     FunctionBarCodeDataRout.BarcodeAction.PrefBoth
+                Case FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_PREFER_BOY,
+                     FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_PREFER_GIRL,
+                     FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_NO_PREFERENCE
                     'Dancer is on this rotation
 
                     RotDancerRecX = GetRotDancerRecForBarcode(DancerIdOne)
@@ -454,11 +454,11 @@ Partial Class frmRotation
                     ' Role 1 or 2 and leave PreferredRole unchanged.
                     RotDancerRecX.Role = 3
                     Select Case Action
-                        Case FunctionBarCodeDataRout.BarcodeAction.PrefGentleman
+                        Case FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_PREFER_BOY
                             RotDancerRecX.PreferredRole = 1
-                        Case FunctionBarCodeDataRout.BarcodeAction.PrefLady
+                        Case FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_PREFER_GIRL
                             RotDancerRecX.PreferredRole = 2
-                        Case FunctionBarCodeDataRout.BarcodeAction.PrefBoth
+                        Case FunctionBarCodeDataRout.BarcodeAction.ROLE_ANY_NO_PREFERENCE
                             RotDancerRecX.PreferredRole = 3
                     End Select
 
@@ -471,9 +471,9 @@ Partial Class frmRotation
                                            , RotDancerRecX.Status _
                                            , DancerTraceData(RotDancerRecX, 16), 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.CategoryNewcomer,
-                     FunctionBarCodeDataRout.BarcodeAction.CategoryCompetitor,
-                     FunctionBarCodeDataRout.BarcodeAction.CategoryStaff
+                Case FunctionBarCodeDataRout.BarcodeAction.CATEGORY_NORMAL,
+                     FunctionBarCodeDataRout.BarcodeAction.CATEGORY_ANGEL,
+                     FunctionBarCodeDataRout.BarcodeAction.CATEGORY_STUDENT
 
                     'Dancer is on this rotation
 
@@ -482,13 +482,13 @@ Partial Class frmRotation
                         Exit Sub
                     End If
 
-                    ' The category values are: Newcomer 0, Competitor 1, Staff -1.
+                    ' The category values are: Normal 0, Angel 1, Student -1.
                     Select Case Action
-                        Case FunctionBarCodeDataRout.BarcodeAction.CategoryNewcomer
+                        Case FunctionBarCodeDataRout.BarcodeAction.CATEGORY_NORMAL
                             RotDancerRecX.Category = CATEGORY_NORMAL
-                        Case FunctionBarCodeDataRout.BarcodeAction.CategoryCompetitor
+                        Case FunctionBarCodeDataRout.BarcodeAction.CATEGORY_ANGEL
                             RotDancerRecX.Category = CATEGORY_ANGEL
-                        Case FunctionBarCodeDataRout.BarcodeAction.CategoryStaff
+                        Case FunctionBarCodeDataRout.BarcodeAction.CATEGORY_STUDENT
                             RotDancerRecX.Category = CATEGORY_STUDENT
                     End Select
 
@@ -501,7 +501,7 @@ Partial Class frmRotation
                                            , RotDancerRecX.Status _
                                            , DancerTraceData(RotDancerRecX, 32), 0)
 
-                Case FunctionBarCodeDataRout.BarcodeAction.JoinRoles
+                Case FunctionBarCodeDataRout.BarcodeAction.SPLIT
 
                     'Dancer is on this rotation
 
