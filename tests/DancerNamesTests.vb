@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Dancer names and the dancer table's adding jobs (issue 29): the single name of a dancer added
+''' Dancer names and the dancer table's adding jobs: the single name of a dancer added
 ''' in the edit form, an edited name reaching the rotations, the flag table, adding by a list of
 ''' Global IDs and importing from a text file.
 ''' </summary>

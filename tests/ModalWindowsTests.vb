@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Windows opened from the rotation window (issue 27): the rotation window as frmMain opens it,
+''' Windows opened from the rotation window: the rotation window as frmMain opens it,
 ''' under the window manager of the README's start, and the windows it
 ''' opens (tip display, scanner debugger, label window), each closed through its own path.
 ''' </summary>
@@ -184,7 +184,7 @@ Public Class ModalWindowsTests
         Assert.Equal(3, NumTipsInDatabase())
     End Sub
 
-    ''' <summary>Issue 35: a notice from a window shown as a dialog is modal and stays until it is closed.</summary>
+    ''' <summary>A notice from a window shown as a dialog is modal and stays until it is closed.</summary>
     <Fact>
     Public Sub ANoticeFromTheRotationWindowStaysUntilItIsClosed()
         Dim Notice As Func(Of frmNotification) = Function() Application.OpenForms.OfType(Of frmNotification).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)

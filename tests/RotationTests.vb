@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The rotation window (issue 18): a rotation of 8 couples, 2 of the dancers absent, opened the
+''' The rotation window: a rotation of 8 couples, 2 of the dancers absent, opened the
 ''' way frmMain opens it (DynamicRotationId), then the window's own tip jobs.
 ''' </summary>
 <Collection("Program")>

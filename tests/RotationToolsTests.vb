@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The rotation window's part-2 jobs (issue 19): the Status menu, a scanned dancer id, split and
+''' The rotation window's menu jobs: the Status menu, a scanned dancer id, split and
 ''' join all, Remote Access. Each test makes a rotation the way the program does (RotationCreateNew,
 ''' its preferences saved) with four couples, the dancer table knowing the same couples, and opens
 ''' the window as frmMain does (DynamicRotationId).

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The barcode scanner in the rotation window (issue 28): scans typed into the window as the keys
+''' The barcode scanner in the rotation window: scans typed into the window as the keys
 ''' Mono hands the program's message filters, a function code, an unknown Global ID, the Last Scan
 ''' window, and Scanner > Reset (with the debugger on). Each test makes a rotation of four dancers
 ''' and opens the window as frmMain does (DynamicRotationId).

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Small faults that stopped jobs (issue 30): the rotation window's recent rotations, the most
+''' Small faults that stopped jobs: the rotation window's recent rotations, the most
 ''' recent rotation made current, the registry export, the upgrade check against the web stand-in
 ''' and the QR code's image window.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The tip display (issue 21) and the rotation tools (issue 22): a rotation of eight boys and
+''' The tip display and the rotation tools: a rotation of eight boys and
 ''' eight girls, opened in the rotation window as frmMain opens it (DynamicRotationId), then the
 ''' jobs of the tip display, the add-square and statistics windows and the barcode sheet.
 ''' </summary>
