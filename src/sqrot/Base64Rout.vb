@@ -8,8 +8,7 @@ Module Base64Rout
    '****************************************************************************************************
    Public Function StringToBase64String(ByVal PassedStr As String) As String
       Try
-         Dim returnStr = Convert.ToBase64String(UTF8Encoding.UTF8.GetBytes(PassedStr))
-         Return returnStr
+         Return Convert.ToBase64String(UTF8Encoding.UTF8.GetBytes(PassedStr))
       Catch ex As Exception
          ExceptionMessage(ex, "")
       End Try
