@@ -71,17 +71,17 @@ Public Function RsGet_Font(ByRef Rst As dao.Recordset, _
                 Dim FontString As String = CType(.Value, Object).ToString
                 Dim Values As String() = Split(FontString, ";")
                 Dim LastIndex As Integer = Values.Length - 1
-                If LastIndex >= 0 Then FontName = CType(Values(0), String)
+                If LastIndex >= 0 Then FontName = Values(0)
                 If LastIndex >= 1 Then FontSize = NetMisc.ValSingle(Values(1))
                 If LastIndex >= 2 Then
                     ' Only the exact text of True.ToString ("True") sets the style; any other text
                     ' leaves it off.
-                    Select Case CType(Values(2), String)
+                    Select Case Values(2)
                         Case True.ToString : FontStyle = FontStyle Or FontStyle.Bold
                     End Select
                 End If
                 If LastIndex >= 3 Then
-                    Select Case CType(Values(3), String)
+                    Select Case Values(3)
                         Case True.ToString : FontStyle = FontStyle Or FontStyle.Italic
                     End Select
                 End If

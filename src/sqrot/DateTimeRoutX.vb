@@ -15,7 +15,7 @@ Module DateTimeRoutX
 
       ' Only the first three letters are compared, ignoring case, so "January" and "jan" both give
       ' 1. A null MonthStr throws at the length check above.
-      S = CType(MonthStr.Substring(0, 3).ToUpper, String)
+      S = MonthStr.Substring(0, 3).ToUpper
       If S = "JAN" Then
          Return 1
       ElseIf S = "FEB" Then
@@ -52,7 +52,7 @@ Module DateTimeRoutX
    Public Function GetTlmStr() As String
 
       ' Two spaces separate the date and the time, so the result is always 20 characters long.
-      Return CType(Format(Now, "yyyy-MM-dd  HH:mm:ss"), String)
+      Return Format(Now, "yyyy-MM-dd  HH:mm:ss")
 
    End Function
 

@@ -78,7 +78,7 @@ Module DecodeRangeToken4X
                If DashIndex = 1 Then   'SqSqXx210 one dash second minus sign token first character ok
                   FirstNum4 = MinNum4
                Else
-                  Str = CType(TokenStr.Substring(0, DashIndex - 1), String)
+                  Str = TokenStr.Substring(0, DashIndex - 1)
                   If (Str.Length > 11) Then
                      IER = 3
                   Else
@@ -90,7 +90,7 @@ Module DecodeRangeToken4X
                Else
                   ' The 1-based DashIndex starts just past the dash. With "20-24", DashIndex is 3,
                   ' so the parts are "20" and "24".
-                  Str = CType(TokenStr.Substring(DashIndex), String)
+                  Str = TokenStr.Substring(DashIndex)
                   If (Str.Length > 11) Then
                      IER = 4
                   Else
