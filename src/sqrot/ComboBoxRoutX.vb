@@ -546,7 +546,7 @@ Module ComboBoxRoutX
                             .SelectedIndex = 0
                         End If
                     Else
-                        .SelectedIndex = CInt(IdxFirst)
+                        .SelectedIndex = IdxFirst
                     End If
                 End If
             End With
@@ -602,7 +602,7 @@ Module ComboBoxRoutX
                             .SelectedIndex = 0
                         End If
                     Else
-                        .SelectedIndex = CInt(IdxFirst)
+                        .SelectedIndex = IdxFirst
                     End If
                 End If
             End With
