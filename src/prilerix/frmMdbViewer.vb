@@ -282,7 +282,7 @@ Friend Class frmMdbViewer
                     End Select
                 End If
                 PreviousFieldName = (ConvertFromCamelCase(ColumnFieldName) & " ").Replace(" Id ", " ID ").Trim
-                MeGridInfo.ColumnAdd(ColumnFieldName, DefaultColWidth, -1, DateFormatStr, GifIndex, PreviousFieldName)
+                MeGridInfo.ColumnAdd(ColumnFieldName, DefaultColWidth, GIF_NONE, DateFormatStr, GifIndex, PreviousFieldName)
             Next
             ' The DataTable is built from MeGridInfo, so the column order set up above decides the
             ' DataRow indexes used below.
