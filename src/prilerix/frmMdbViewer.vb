@@ -201,14 +201,14 @@ Friend Class frmMdbViewer
         Dim DesiredFontSize As Single
         Dim FieldCount As Int32
         Dim Fields() As String
-        Dim GifIndex As Int16
+        Dim ColumnOptionMask As Int16
         Dim GridDataRow As DataRow
         Dim I As Integer
         Dim IpForm As clsInProgress
         Dim MyGifImageList As ImageList
         Dim MyId As Int32
         Dim MyOptionMask As Int16
-        Dim PreviousFieldName As String
+        Dim ColumnCaption As String
         Dim R As Recordset
         Dim RowCount As Int32
 
@@ -266,23 +266,23 @@ Friend Class frmMdbViewer
                 If I = MY_ID_INDEX Then
                     DefaultColWidth = 0
                     ColumnFieldName = FIELDNAME_MY_ID
-                    GifIndex = 129
+                    ColumnOptionMask = 129
                 Else
                     DefaultColWidth = 1000
                     ColumnFieldName = RemoveSurroundingQuotes(R.Fields(I - 1).Name)
-                    GifIndex = 2
+                    ColumnOptionMask = 2
                     Select Case R.Fields(I - 1).Type
                         Case dao.DataTypeEnum.dbInteger, dao.DataTypeEnum.dbLong
-                            GifIndex = 129
+                            ColumnOptionMask = 129
                         Case dao.DataTypeEnum.dbDate
-                            GifIndex = 4
+                            ColumnOptionMask = 4
                             DateFormatStr = "yyyy-MM-dd HH:mm:ss"
                         Case dao.DataTypeEnum.dbMemo
-                            GifIndex = 1024
+                            ColumnOptionMask = 1024
                     End Select
                 End If
-                PreviousFieldName = (ConvertFromCamelCase(ColumnFieldName) & " ").Replace(" Id ", " ID ").Trim
-                MeGridInfo.ColumnAdd(ColumnFieldName, DefaultColWidth, GIF_NONE, DateFormatStr, GifIndex, PreviousFieldName)
+                ColumnCaption = (ConvertFromCamelCase(ColumnFieldName) & " ").Replace(" Id ", " ID ").Trim
+                MeGridInfo.ColumnAdd(ColumnFieldName, DefaultColWidth, GIF_NONE, DateFormatStr, ColumnOptionMask, ColumnCaption)
             Next
             ' The DataTable is built from MeGridInfo, so the column order set up above decides the
             ' DataRow indexes used below.
