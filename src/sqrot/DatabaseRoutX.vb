@@ -559,19 +559,19 @@ Public Function RecordsetLocateByUniqueId(ByRef Rst As dao.Recordset, _
                     ' With no index, Seek cannot be used, so a linear scan replaces it.
                     SeekError = True
                 End Try
-                Dim RstNoMatch As Boolean = False
+                Dim RstMatchFound As Boolean = False
                 If SeekError Then
-                    Dim IsEOF As Boolean = True
-                    While IsEOF = True And Not .EOF
+                    Dim StillSearching As Boolean = True
+                    While StillSearching = True And Not .EOF
                         ' A Null id reads as -1, so looking up Id = -1 stops on the first Null-id
                         ' record.
                         Dim rstId As Integer = RsGet_Int32OrNegOne(Rst, IndexFieldName)
                         If rstId = Id Then
-                            IsEOF = False
-                            ' RstNoMatch is set True here on a match. The function returns True
+                            StillSearching = False
+                            ' RstMatchFound is set True here on a match. The function returns True
                             ' only when it ends True. A match leaves the cursor on that record; a
                             ' miss leaves it at EOF.
-                            RstNoMatch = True
+                            RstMatchFound = True
                         Else
                             .MoveNext()
                         End If
@@ -580,9 +580,9 @@ Public Function RecordsetLocateByUniqueId(ByRef Rst As dao.Recordset, _
                     ' Seek matches Id against the recordset's current index, not against
                     ' IndexFieldName.
                     .Seek("=", Id)
-                    RstNoMatch = Not .NoMatch
+                    RstMatchFound = Not .NoMatch
                 End If
-                If RstNoMatch Then Return True
+                If RstMatchFound Then Return True
             End If
         End With
     Catch ex As Exception
