@@ -21,7 +21,7 @@ Public Function FindTok3(ByVal StrToSearch As String, ByVal DelimiterList As Str
     Dim StartChar As String
     Dim LastRealChar As Integer
     Dim IgnoreLeadingBlanks As Boolean
-    Dim IgnoreQuotes As Boolean
+    Dim SkipEmptyTokens As Boolean
 
 Try
     ArrayIndex = 0
@@ -34,7 +34,7 @@ Try
         ' Bit 1 trims blanks around each token. Bit 64 skips the empty tokens that come from
         ' adjacent, leading or trailing delimiters.
         IgnoreLeadingBlanks = CBool(OptionMask And 1)
-        IgnoreQuotes = CBool(OptionMask And 64)
+        SkipEmptyTokens = CBool(OptionMask And 64)
 
         StartingCol = 0
         loopIndex = 0
@@ -64,7 +64,7 @@ Try
                 ' StartChar is a delimiter
                 If StartingCol = 0 Then
                     ' not within searching range
-                    If Not IgnoreQuotes Then
+                    If Not SkipEmptyTokens Then
                         ArrayIndex = ArrayIndex + 1
                         ' resize the string array
                         If ArrayIndex > InitialSize Then
