@@ -45,7 +45,7 @@ Module DecodeRangeToken4X
          ' Every character is scanned, and a later error code overwrites an earlier one. "x-1-2"
          ' gives 1, but "1-2-x" gives 2.
          For I = 1 To N
-            DashChar = CType(TokenStr.Chars(I - 1), Char)
+            DashChar = TokenStr.Chars(I - 1)
             Select Case DashChar
                Case "-"c
                   If DashIndex <> 0 Then
