@@ -80,7 +80,7 @@ Module FileListX
             Dim FilePathname As String
             Dim FileMinLen As Integer
             Dim FileStringLen As Integer
-            Dim FileSWFOOS As Boolean
+            Dim FolderListedFlag As Boolean
 
             '******  loop checking if more folders to be checked
 
@@ -94,7 +94,7 @@ Module FileListX
                 ' StringArray is reused for each folder, holding only this folder's entries in
                 ' indices 1 to FileCnt.
                 FileCnt = 0
-                FileSWFOOS = True ' cleared if this folder cannot be listed
+                FolderListedFlag = True ' cleared if this folder cannot be listed
 
                 Try
 
@@ -147,7 +147,7 @@ Module FileListX
                     End If
 
                 Catch ex As Exception
-                    FileSWFOOS = False ' listing failed (typically no access rights), so its subfolders are not searched
+                    FolderListedFlag = False ' listing failed (typically no access rights), so its subfolders are not searched
                 End Try
 
                 '  put this folder's entries in order before storing them
@@ -202,7 +202,7 @@ Module FileListX
 
                 If SearchSubFoldersFlag Then
                     ' A folder whose listing failed is not descended into.
-                    If FileSWFOOS Then
+                    If FolderListedFlag Then
 
                         FileCnt = 0
                         Dim TmpFileList() As String
