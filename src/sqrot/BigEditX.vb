@@ -41,7 +41,7 @@ Module BigEditX
 
          ' &HFFFDS is the Short -3, so only bit value 2 is cleared. For example, a mask of 7
          ' becomes 5.
-         Dim NewOptionMask As Int16 = CType(OptionMask And &HFFFDS, Int16) 'remove load flag (prevent reload every time window is maximized)
+         Dim NewOptionMask As Int16 = OptionMask And &HFFFDS 'remove load flag (prevent reload every time window is maximized)
 
          Dim F As New frmBigEdit
          F.InitiallyReadFromFileFlag = True
