@@ -1331,7 +1331,7 @@ Friend Class frmMdbViewer
         Dim LineConcat As String
         Dim PercentFactor As Single
         Dim PseudoLineCount As Integer
-        Dim ReadOnlyFlag As Boolean
+        Dim LineBufferedFlag As Boolean
         Dim SqlFilePathname As String
 
         Try
@@ -1363,17 +1363,17 @@ Friend Class frmMdbViewer
             ErrCount = 0
             PseudoLineCount = 0
             LineConcat = String.Empty
-            ReadOnlyFlag = False
+            LineBufferedFlag = False
             LineBuffered = String.Empty
             Using StreamReader As New System.IO.StreamReader(SqlFilePathname)
                 ' The loop also continues past end of stream while a look-ahead line is still
                 ' buffered, so the last line read ahead is still processed.
-                Do Until StreamReader.EndOfStream And Not ReadOnlyFlag
+                Do Until StreamReader.EndOfStream And Not LineBufferedFlag
                     IpForm.TryDoEvents()
                     ' When the previous pass read one line ahead to decide where a statement ends,
                     ' that buffered line is used here instead of reading a new one.
-                    If ReadOnlyFlag Then
-                        ReadOnlyFlag = False
+                    If LineBufferedFlag Then
+                        LineBufferedFlag = False
                         Line = LineBuffered
                     Else
                         Line = StreamReader.ReadLine()
@@ -1405,7 +1405,7 @@ Friend Class frmMdbViewer
                             ' INSERT INTO, DROP TABLE or CREATE TABLE statement. Any other next
                             ' line means the ";" was inside the statement.
                             If Not StreamReader.EndOfStream Then
-                                ReadOnlyFlag = True
+                                LineBufferedFlag = True
                                 LineBuffered = StreamReader.ReadLine()
                             Else
                                 LineBuffered = String.Empty
