@@ -34,10 +34,10 @@ Module BrowseForImageFileX
             OptionMask2 = OptionMask2 Or 1S
          End If
 
-         Dim IsDefault As Boolean
+         Dim ReadonlyFlag As Boolean
 
          GetInputPathname(PromptStr, InitialPath, FileTypes, FilterIndexBase1, SelectedFlag,
-                          IsDefault, OptionMask2)
+                          ReadonlyFlag, OptionMask2)
 
          If SelectedFlag Then
             ImagePathname = InitialPath
