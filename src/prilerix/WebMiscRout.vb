@@ -174,7 +174,7 @@ L1:
                 End If
                 ' A TimeOutSeconds above 2147483 overflows Integer here and lands in the Catch;
                 ' the default of 100 gives 100000 ms.
-                .ReadWriteTimeout = CInt(TimeOutSeconds * 1000)
+                .ReadWriteTimeout = TimeOutSeconds * 1000
             End With
             End If
 
