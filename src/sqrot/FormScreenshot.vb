@@ -260,9 +260,9 @@ Public Function ContainerGetImage(ByVal Container As Object, ByVal IncludeBorder
         'Get the location of the client area's upper left corner relative to Container.Left
         Dim OuterBounds As Rectangle = CType(Container.Bounds, Rectangle)
         If Container.Parent IsNot Nothing Then OuterBounds = CType(Container.Parent.RectangleToScreen(OuterBounds), Rectangle)
-        X = CInt(PtBorder.X) - OuterBounds.X
+        X = PtBorder.X - OuterBounds.X
         'Get the location of the client area's upper left corner relative to Container.Top
-        Y = CInt(PtBorder.Y) - OuterBounds.Y
+        Y = PtBorder.Y - OuterBounds.Y
 
         g = Graphics.FromImage(CompositeBitmap)
         Try
