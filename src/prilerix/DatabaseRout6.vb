@@ -349,7 +349,7 @@ Module DatabaseRout6
             ' The writer appends straight into sbXml. Disposing it leaves the builder's text in
             ' place.
             Using strWrite As New System.IO.StringWriter(sbXml)
-                ds.WriteXml(CType(strWrite, System.IO.TextWriter))
+                ds.WriteXml(strWrite)
             End Using
 
         Catch ex As Exception

@@ -160,7 +160,7 @@ Module BigEditX
          F.FilePathname = String.Empty
          F.PromptStr = PromptStr
 
-         F.ShowDialog(CType(OwnerForm, System.Windows.Forms.IWin32Window))
+         F.ShowDialog(OwnerForm)
          If F.ReturnValue = MsgBoxResult.Ok Then
             ModifiedFlag = True
             TextBoxToModify.Text = F.TextToEdit
@@ -194,7 +194,7 @@ Module BigEditX
          F.CustomIconId = IndexIntoImageList
          F.PromptStr = PromptStr
 
-         F.ShowDialog(CType(OwnerForm, System.Windows.Forms.IWin32Window))
+         F.ShowDialog(OwnerForm)
          If F.ReturnValue = MsgBoxResult.Ok Then
             ModifiedFlag = True
             TextBoxToModify.Text = F.TextToEdit
@@ -262,7 +262,7 @@ Module BigEditX
          F.FilePathname = String.Empty
          F.PromptStr = PromptStr
 
-         F.ShowDialog(CType(OwnerForm, System.Windows.Forms.IWin32Window))
+         F.ShowDialog(OwnerForm)
          If F.ReturnValue = MsgBoxResult.Ok Then
             ModifiedFlag = True
             RtfBoxToModify.Text = F.TextToEdit
