@@ -16,7 +16,7 @@ Public Function RsGet_ByteArrayLongBinary(ByRef Rst As dao.Recordset,  _
                                           ByVal FieldName As String) As Byte()
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return TryCast(.Value, Byte())
         End With
     Catch ex As Exception
@@ -32,8 +32,8 @@ Public Function RsGet_ByteArrayMemo(ByRef Rst As dao.Recordset,  _
                                     ByVal FieldName As String) As Byte()
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return Convert.FromBase64String(CType(.Value, Object).ToString)
+            If Not IsDBNull(.Value) Then _
+                Return Convert.FromBase64String(.Value.ToString)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -46,8 +46,8 @@ Public Function RsGet_TextOrEmpty(ByRef Rst As dao.Recordset, _
                                   ByVal FieldName As String) As String
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return CType(.Value, Object).ToString
+            If Not IsDBNull(.Value) Then _
+                Return .Value.ToString
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -67,8 +67,8 @@ Public Function RsGet_Font(ByRef Rst As dao.Recordset, _
     Dim NewFont As Font = New Font(FontName, FontSize, FontStyle)
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then
-                Dim FontString As String = CType(.Value, Object).ToString
+            If Not IsDBNull(.Value) Then
+                Dim FontString As String = .Value.ToString
                 Dim Values As String() = Split(FontString, ";")
                 Dim LastIndex As Integer = Values.Length - 1
                 If LastIndex >= 0 Then FontName = Values(0)
@@ -103,7 +103,7 @@ Public Function RsGet_BooleanOrFalse(ByRef Rst As dao.Recordset,  _
                                      ByVal FieldName As String) As Boolean
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return CType(.Value, Boolean)
         End With
     Catch ex As Exception
@@ -116,7 +116,7 @@ Public Function RsGet_Int32OrZero(ByRef Rst As dao.Recordset, _
                                   ByVal FieldName As String) As Integer
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return CType(Val(.Value), Integer)
         End With
     Catch ex As Exception
@@ -129,7 +129,7 @@ Public Function RsGet_Int32OrNegOne(ByRef Rst As dao.Recordset, _
                                     ByVal FieldName As String) As Integer
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return CType(Val(.Value), Integer)
         End With
     Catch ex As Exception
@@ -143,7 +143,7 @@ Public Function RsGet_Int16OrZero(ByRef Rst As dao.Recordset, _
                                   ByVal FieldName As String) As Short
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return CType(Val(.Value), Short)
         End With
     Catch ex As Exception
@@ -157,7 +157,7 @@ Public Function RsGet_Int16OrNegOne(ByRef Rst As dao.Recordset, _
     Try
         With Rst.Fields(FieldName)
             ' Values outside -32768..32767 overflow, are reported, and return -1.
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return CType(Val(.Value), Short)
         End With
     Catch ex As Exception
@@ -171,8 +171,8 @@ Public Function RsGet_Int64StrOrZero(ByRef Rst As dao.Recordset, _
                                      ByVal FieldName As String) As Int64
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return Int64.Parse(CType(.Value, Object).ToString)
+            If Not IsDBNull(.Value) Then _
+                Return Int64.Parse(.Value.ToString)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -184,8 +184,8 @@ Public Function RsGet_Int64StrOrNegOne(ByRef Rst As dao.Recordset, _
                                        ByVal FieldName As String) As Int64
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return Int64.Parse(CType(.Value, Object).ToString)
+            If Not IsDBNull(.Value) Then _
+                Return Int64.Parse(.Value.ToString)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -197,8 +197,8 @@ Public Function RsGet_DoubleOrNegOne(ByRef Rst As dao.Recordset, _
                                      ByVal FieldName As String) As Double
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return CType(Val(.Value), Double)
+            If Not IsDBNull(.Value) Then _
+                Return Val(.Value)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -210,8 +210,8 @@ Public Function RsGet_DoubleOrZero(ByRef Rst As dao.Recordset, _
                                    ByVal FieldName As String) As Double
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return CType(Val(.Value), Double)
+            If Not IsDBNull(.Value) Then _
+                Return Val(.Value)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -223,8 +223,8 @@ Public Function RsGet_SingleOrNegOne(ByRef Rst As dao.Recordset, _
                                      ByVal FieldName As String) As Single
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return NetMisc.ValSingle(CType(.Value, Object).ToString)
+            If Not IsDBNull(.Value) Then _
+                Return NetMisc.ValSingle(.Value.ToString)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -236,8 +236,8 @@ Public Function RsGet_SingleOrZero(ByRef Rst As dao.Recordset, _
                                    ByVal FieldName As String) As Single
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
-                Return NetMisc.ValSingle(CType(.Value, Object).ToString)
+            If Not IsDBNull(.Value) Then _
+                Return NetMisc.ValSingle(.Value.ToString)
         End With
     Catch ex As Exception
         MeErrorOne(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName)
@@ -250,7 +250,7 @@ Public Function RsGet_UInt32StrOrZero(ByRef Rst As dao.Recordset, _
                                       ByVal FieldName As String) As UInt32
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then
+            If Not IsDBNull(.Value) Then
                 ' Despite the Str suffix, this goes through Val. A negative or over-range value
                 ' overflows, is reported, and returns 0.
                 Return CType(Val(.Value), UInt32)
@@ -266,13 +266,13 @@ Public Function RsGet_Date(ByRef Rst As dao.Recordset, _
                            ByVal FieldName As String) As DateTime
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then
+            If Not IsDBNull(.Value) Then
                 ' The inner catch reports a value that is present but not a date, along with its
                 ' raw text. Then execution falls through to the unset-date return.
                 Try
                     Return CType(.Value, DateTime)
                 Catch ex As Exception
-                    MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CType(.Value, Object).ToString)
+                    MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, .Value.ToString)
                 End Try
             End If
         End With
@@ -302,7 +302,7 @@ Public Function RsGet_ColorOrBlack(ByRef Rst As dao.Recordset, _
                               ByVal FieldName As String) As System.Drawing.Color
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return System.Drawing.ColorTranslator.FromOle(CType(Val(.Value), Integer))
         End With
     Catch ex As Exception
@@ -315,7 +315,7 @@ Public Function RsGet_ColorOrWhite(ByRef Rst As dao.Recordset, _
                               ByVal FieldName As String) As System.Drawing.Color
     Try
         With Rst.Fields(FieldName)
-            If Not IsDBNull(CType(.Value, Object)) Then _
+            If Not IsDBNull(.Value) Then _
                 Return System.Drawing.ColorTranslator.FromOle(CType(Val(.Value), Integer))
         End With
     Catch ex As Exception
@@ -328,7 +328,7 @@ Public Sub RsUpdate_Text(ByRef Rst As dao.Recordset, _
                          ByVal FieldName As String, _
                          ByVal CurValue As String)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Object)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         Dim DoReportError As Boolean = True
         ' When an empty string is assigned to a date field and raises error 3421, the error is not
@@ -349,7 +349,7 @@ Public Sub RsUpdate_Font(ByRef Rst As dao.Recordset, _
     Try
         ' This format must stay in step with the parser in RsGet_Font.
         Dim FontString As String = CurValue.Name & ";" & CurValue.Size & ";" & CurValue.Bold & ";" & CurValue.Italic
-        Rst.Fields.Item(FieldName).Value = CType(FontString, Object)
+        Rst.Fields.Item(FieldName).Value = FontString
     Catch ex As Exception
         Dim DoReportError As Boolean = True
         ' For a date field, error 3421 is never reported, whatever the font.
@@ -367,7 +367,7 @@ Public Sub RsUpdate_Boolean(ByRef Rst As dao.Recordset, _
                             ByVal FieldName As String, _
                             ByVal CurValue As Boolean)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Boolean)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -377,7 +377,7 @@ Public Sub RsUpdate_Double(ByRef Rst As dao.Recordset, _
                            ByVal FieldName As String, _
                            ByVal CurValue As Double)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Double)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -387,7 +387,7 @@ Public Sub RsUpdate_Single(ByRef Rst As dao.Recordset, _
                            ByVal FieldName As String, _
                            ByVal CurValue As Single)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Single)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -397,7 +397,7 @@ Public Sub RsUpdate_Int16(ByRef Rst As dao.Recordset, _
                           ByVal FieldName As String, _
                           ByVal CurValue As Int16)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Int16)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -407,7 +407,7 @@ Public Sub RsUpdate_Int32(ByRef Rst As dao.Recordset, _
                           ByVal FieldName As String, _
                           ByVal CurValue As Int32)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue, Int32)
+        Rst.Fields.Item(FieldName).Value = CurValue
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -418,7 +418,7 @@ Public Sub RsUpdate_Int64Str(ByRef Rst As dao.Recordset,
                              ByVal CurValue As Int64)
     Try
         ' Stored as text so RsGet_Int64StrOrZero/NegOne can read it back with Int64.Parse.
-        Rst.Fields.Item(FieldName).Value = CType(CurValue.ToString, Object)
+        Rst.Fields.Item(FieldName).Value = CurValue.ToString
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -428,7 +428,7 @@ Public Sub RsUpdate_UInt32Str(ByRef Rst As dao.Recordset, _
                               ByVal FieldName As String, _
                               ByVal CurValue As UInt32)
     Try
-        Rst.Fields.Item(FieldName).Value = CType(CurValue.ToString, Object)
+        Rst.Fields.Item(FieldName).Value = CurValue.ToString
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
     End Try
@@ -444,7 +444,7 @@ Public Sub RsUpdate_Date(ByRef Rst As dao.Recordset, _
         If Not ((OptionMask And 1) = 0) AndAlso CurValue.Year <= YEAR_STONE_AGE Then
             RsUpdate_Null(Rst, FieldName)
         Else
-            Rst.Fields.Item(FieldName).Value = CType(CurValue, DateTime)
+            Rst.Fields.Item(FieldName).Value = CurValue
         End If
     Catch ex As Exception
         MeErrorTwo(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, Rst, FieldName, CurValue.ToString)
@@ -478,7 +478,7 @@ Public Sub RsUpdate_ByteArrayMemo(ByRef Rst As dao.Recordset, _
                                   ByRef ByteArray As Byte())
     Try
         With Rst.Fields.Item(FieldName)
-            .AppendChunk(CType(Convert.ToBase64String(ByteArray), Object))
+            .AppendChunk(Convert.ToBase64String(ByteArray))
         End With
     Catch ex As Exception
         If Err.Number = 3049 Then   'Error = "Database is full." yes has happened
