@@ -83,12 +83,6 @@ Public Module FunctionBarCodeDataRout
         ONE = 1
         FIRST_OF_TWO = 2
         SECOND_OF_TWO = -2
-        ''' <summary>
-        ''' The names frmBarcodePopupPrompt shows its prompts by.
-        ''' </summary>
-        FIRST_CODE = FIRST_OF_TWO
-        SECOND_CODE = SECOND_OF_TWO
-        THIRD_CODE = ONE
     End Enum
 
     Public Structure FunctionBarCodeStruct

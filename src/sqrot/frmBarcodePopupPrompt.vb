@@ -102,11 +102,11 @@ Public Class frmBarcodePopupPrompt
             lblAction.Text = Prose
 
             Select Case NeedState
-                Case FunctionBarCodeDataRout.Need.FIRST_CODE
+                Case FunctionBarCodeDataRout.Need.FIRST_OF_TWO
                     lblHelp.Text = "Scan first dancer code..."
-                Case FunctionBarCodeDataRout.Need.SECOND_CODE
+                Case FunctionBarCodeDataRout.Need.SECOND_OF_TWO
                     lblHelp.Text = "Scan second dancer code..."
-                Case FunctionBarCodeDataRout.Need.THIRD_CODE
+                Case FunctionBarCodeDataRout.Need.ONE
                     lblHelp.Text = "Scan dancer code..."
                 Case Else
                     lblHelp.Text = "Unknown NeedState = " & CInt(NeedState)
