@@ -374,10 +374,10 @@ Module DataStructuresX
             F.NewFlag = True
             F.RotationId = NewRotationId
             F.ShowDialog()
-            ' Bcancel holds F.ModifiedFlag. True keeps the new rotation and saves the star-tip
+            ' BModified holds F.ModifiedFlag. True keeps the new rotation and saves the star-tip
             ' choice; False deletes the RotationTable row below.
-            Dim Bcancel As Boolean = F.ModifiedFlag
-            If Bcancel Then
+            Dim BModified As Boolean = F.ModifiedFlag
+            If BModified Then
                 R.DisplayStarTipsFlag = F.DisplayStarTipsFlag
                 DynamicRecWrite(R, NewRotationId)
             End If
@@ -387,7 +387,7 @@ Module DataStructuresX
 
             ' On the delete path NewRotationId becomes -1, which tells the caller no rotation was
             ' created. The DynamicTable row DynamicRecRead inserted goes with the RotationTable row.
-            If Not Bcancel Then
+            If Not BModified Then
                 Dim S As String = "DELETE FROM RotationTable WHERE RotationId = " & NewRotationId
                 Call DatabaseRout2X.SqlExecute(RotationDatabase, S, 0)
                 RotationDatabaseX.RotationDeleteByRotationId(NewRotationId)
