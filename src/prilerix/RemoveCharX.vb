@@ -27,15 +27,15 @@ Module RemoveCharX
         Dim sb As New System.Text.StringBuilder()
         Dim c As Char
         Dim SpaceFlag As Boolean
-        Dim LastCharWasAspaceFlag As Boolean
+        Dim SpaceAllowedFlag As Boolean
 
         Try
             If String.IsNullOrEmpty(PassedStr) Then Return String.Empty
             SpaceFlag = CBool(OptionMask And &H1S) ' Check status of bit 1 of the option mask.
-            ' LastCharWasAspaceFlag is True while a space may still be written. It starts True, so
+            ' SpaceAllowedFlag is True while a space may still be written. It starts True, so
             ' leading whitespace collapses to one space rather than vanishing: "  a   b " becomes
             ' " a b ".
-            LastCharWasAspaceFlag = True
+            SpaceAllowedFlag = True
 
             Dim i As Integer = 0
             For i = 0 To PassedStr.Length - 1
@@ -49,16 +49,16 @@ Module RemoveCharX
                     If (SpaceFlag AndAlso ((c = vbCr) Or (c = vbLf))) Then
                         ' After a kept CR or LF, the next whitespace run still yields one space:
                         ' "a" CR LF "  b" keeps the CR LF and then one space before "b".
-                        LastCharWasAspaceFlag = True
+                        SpaceAllowedFlag = True
                         sb.Append(c)
                     Else
-                        If (LastCharWasAspaceFlag) Then ' Place only one whitespace character in result.
-                            LastCharWasAspaceFlag = False
+                        If (SpaceAllowedFlag) Then ' Place only one whitespace character in result.
+                            SpaceAllowedFlag = False
                             sb.Append(" ")
                         End If
                     End If
                 Else
-                    LastCharWasAspaceFlag = True
+                    SpaceAllowedFlag = True
                     sb.Append(c)
                 End If
             Next
