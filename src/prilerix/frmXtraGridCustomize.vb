@@ -62,23 +62,22 @@ Public Class frmXtraGridCustomize
     '==================================
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' This holds the form caption being built, not a file path.
-        Dim FileName As String
+        Dim FormCaption As String
         Dim I As Integer
 
 
         Try
 
             '   Initialize the form caption.
-            FileName = "Customize Grid"
+            FormCaption = "Customize Grid"
 
             ' An empty GridName leaves the plain caption "Customize Grid". Otherwise the caption
             ' becomes, for example, "Customize Grid - Orders".
             If (GridName.Length > 0) Then
-                FileName &= " - " & GridName
+                FormCaption &= " - " & GridName
             End If
 
-            Me.Text = FileName
+            Me.Text = FormCaption
 
             ' Initialize blue/black colors.
             Call BlueOrBlackX.BlueOrBlackInitAll(Me, 25)
