@@ -77,7 +77,7 @@ Namespace sqrot
             Dim F As Form
             Dim I As Integer
             Dim S As String
-            Dim AllFormsUnloaded As Boolean
+            Dim AnyFormUnloaded As Boolean
             Dim IH As Integer, IX As Integer
 
             ' loop through all forms, unloading them if we haven't already
@@ -97,14 +97,14 @@ Namespace sqrot
                 End If
 
                 ' keeps looping as long as any forms unloaded last time
-                AllFormsUnloaded = True
+                AnyFormUnloaded = True
                 IX = 0
 
-                ' AllFormsUnloaded turns True when a close is attempted, even if the form stays
+                ' AnyFormUnloaded turns True when a close is attempted, even if the form stays
                 ' open. So a form that refuses to close keeps the passes going until IX exceeds
                 ' IH.
-                Do While AllFormsUnloaded
-                    AllFormsUnloaded = False
+                Do While AnyFormUnloaded
+                    AnyFormUnloaded = False
                     With System.Windows.Forms.Application.OpenForms
                         IX = IX + 1
                         I = -1
@@ -119,7 +119,7 @@ Namespace sqrot
                                 ElseIf F Is My.Forms.m_frmMyMsgBox2 Then
                                 Else
                                     ' keep the form from recursively unloading when forms are loading in the form load event
-                                    AllFormsUnloaded = True
+                                    AnyFormUnloaded = True
 
                                     ' hide to force an unload (search unload form)
                                     F.Hide()
