@@ -47,7 +47,7 @@ Public Class ScannerTests
     End Sub
 
     Private Shared Function StatusOf(DancerId As Integer) As Integer
-        Return SqrotDatabaseX.DancerGetStatus(CInt(RegistryReadInt32("DynamicRotationId", -1)), DancerId)
+        Return SqrotDatabaseX.DancerGetStatus(RegistryReadInt32("DynamicRotationId", -1), DancerId)
     End Function
 
     ''' <summary>
