@@ -277,7 +277,7 @@ Public Class frmBarcodeConfiguration
         Dim AllLines() As String
         Dim i As Integer
         Dim EqualPosition As Integer
-        Dim AllLinesExhausted As Boolean
+        Dim ReadonlyFlag As Boolean
         Dim Filename As String
         Dim AllLinesCount As Integer
         Dim FilterIndex As Integer
@@ -286,7 +286,7 @@ Public Class frmBarcodeConfiguration
         Try
             FilterIndex = -1
             Filename = String.Empty
-            GetInputPathname("file to import", Filename, "", FilterIndex, FilenameWasProvided, AllLinesExhausted, 0)
+            GetInputPathname("file to import", Filename, "", FilterIndex, FilenameWasProvided, ReadonlyFlag, 0)
             If Not FilenameWasProvided Then Exit Sub
             Buffer = FileContentsReadString(Filename, ErrorFlag)
             If ErrorFlag Then Exit Sub
