@@ -818,29 +818,29 @@ Friend Class frmMdbViewer
         Dim Modified As Boolean
         Dim PrimaryFieldId As Int32
         Dim PrimaryFieldName As String = String.Empty
-        Dim ReadOnlyFlag As Boolean
+        Dim NoPrimaryFieldAndOneRowFlag As Boolean
         Dim SelectId As Boolean
         Dim TempStr As String
         Dim TempStr2 As String = String.Empty
         Dim R As Recordset
         Dim FieldCount2 As Int32
         Dim FieldCount3 As Int32
-        Dim SelectCancelledFlag As Boolean
+        Dim SelectOkFlag As Boolean
 
         Try
             If XtraGridSelectedCount(GridControl1) <> 1 Then
                 MyMsgBox2NoReturn("Please select exactly one row")
                 Exit Sub
             End If
-            ReadOnlyFlag = False
+            NoPrimaryFieldAndOneRowFlag = False
             '-- Attempt to calculate PrimaryFieldName
             PrimaryFieldName = TablePrimaryFieldGetName(dbs, CurrentTableName, 0)
             If PrimaryFieldName.Length <= 0 Then
                 R = RecordsetOpenTable(dbs, CurrentTableName, ErrorFlag, 0)
                 If ErrorFlag Then Exit Sub
-                ReadOnlyFlag = R.RecordCount = 1
+                NoPrimaryFieldAndOneRowFlag = R.RecordCount = 1
                 RecordsetClose(R)
-                If Not ReadOnlyFlag Then
+                If Not NoPrimaryFieldAndOneRowFlag Then
                     ' With more than one row and no primary field, the user picks a column whose
                     ' integer value identifies the selected row.
                     TempStr = "Table does not have a primary field" & vbCrLf & vbCrLf & "Select column to use as primary field?"
@@ -855,7 +855,7 @@ Friend Class frmMdbViewer
                     PrimaryFieldName = TempStr
                 End If
             End If
-            If ReadOnlyFlag Then
+            If NoPrimaryFieldAndOneRowFlag Then
                 R = RecordsetOpenTable(dbs, CurrentTableName, ErrorFlag, 0)
                 If ErrorFlag Then Exit Sub
                 R.MoveFirst()
@@ -891,8 +891,8 @@ Friend Class frmMdbViewer
                 FieldIndex = PassedFieldIndex
             Else
                 CollectionSelectItemFromStringArray("Select cell to edit (current row)", BDHeaderArray, 0, FieldCount3 - 1, "Index:Column",
-                                                    TempStr2, SelectCancelledFlag, MMB2.FIND_RECORD, 529, 0, "")
-                If SelectCancelledFlag Then
+                                                    TempStr2, SelectOkFlag, MMB2.FIND_RECORD, 529, 0, "")
+                If SelectOkFlag Then
                     FieldIndex = ValInt32(TempStr2)
                 Else
                     FieldIndex = -1
@@ -903,7 +903,7 @@ Friend Class frmMdbViewer
                 RecordsetClose(R)
                 Exit Sub
             End If
-            MeCellEditTwo(R, FieldIndex, BDArray(FieldIndex), BDTypeArray(FieldIndex), BDValueArray(FieldIndex), ReadOnlyFlag, Modified)
+            MeCellEditTwo(R, FieldIndex, BDArray(FieldIndex), BDTypeArray(FieldIndex), BDValueArray(FieldIndex), NoPrimaryFieldAndOneRowFlag, Modified)
             RecordsetClose(R)
             Exit Sub
         Catch ex As Exception
