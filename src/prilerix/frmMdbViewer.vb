@@ -1314,7 +1314,7 @@ Friend Class frmMdbViewer
     Private Sub MeExecuteSqlFile()
         Dim BadFileFlag As Boolean
         Dim BadFlag As Boolean
-        Dim CancelledFlag As Boolean
+        Dim ReadonlyFlag As Boolean
         Dim GoodFlag As Boolean
         Dim ErrCount As Int32
         Dim GoodCount As Int32
@@ -1336,7 +1336,7 @@ Friend Class frmMdbViewer
 
         Try
             SqlFilePathname = RegistryReadString("InputSqlPathname", "")
-            GetInputPathname("SQL File to Execute", SqlFilePathname, "", -1, GoodFlag, CancelledFlag, 0)
+            GetInputPathname("SQL File to Execute", SqlFilePathname, "", -1, GoodFlag, ReadonlyFlag, 0)
             If Not GoodFlag Then Exit Sub
             RegistryWriteString("InputSqlPathname", SqlFilePathname)
             NRecord = CInt(FileLen(SqlFilePathname))
@@ -1822,14 +1822,14 @@ Friend Class frmMdbViewer
 
     Private Sub mnuTableImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTableImport.Click
 
-        Dim CancelledFlag As Boolean
+        Dim ReadonlyFlag As Boolean
         Dim InputPathname As String = ""
         Dim SelectPathnameFlag As Boolean = Nothing
 
 
         Try
             Dim Sel As String = "CSV and TSV Files (*.csv;*.tsv)|*.csv;*.tsv"
-            GetInputPathname("CSV or TSV File", InputPathname, Sel, 1, SelectPathnameFlag, CancelledFlag, 0)
+            GetInputPathname("CSV or TSV File", InputPathname, Sel, 1, SelectPathnameFlag, ReadonlyFlag, 0)
             If Not SelectPathnameFlag Then Return
 
             Dim BypassFlag As Boolean
