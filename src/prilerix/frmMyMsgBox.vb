@@ -151,8 +151,8 @@ Partial Friend Class frmMyMsgBox
 
         Try
 
-            Dim cCoursierNew As New Drawing.Font("Courier New", 8, FontStyle.Regular)
-            lblHiddenLineNumberWidth.Font = cCoursierNew
+            Dim cCourierNew As New Drawing.Font("Courier New", 8, FontStyle.Regular)
+            lblHiddenLineNumberWidth.Font = cCourierNew
             ' Layout is suspended so that adding 100 labels triggers one layout pass instead of
             ' one per label.
             Me.SuspendLayout()
@@ -174,14 +174,14 @@ Partial Friend Class frmMyMsgBox
                     .Size = sizMainButtonLine
                     .Text = "lbl" & i
                     .Location = pntMainButtonLine
-                    .Font = cCoursierNew
+                    .Font = cCourierNew
                     .Visible = True
                 End With
                 Me.Controls.Add(lblLineNumber(i))
             Next
 
-            ToolStripStatusLabel1.Font = cCoursierNew
-            lblNRow.Font = cCoursierNew
+            ToolStripStatusLabel1.Font = cCourierNew
+            lblNRow.Font = cCourierNew
 
             Me.ResumeLayout()
 
