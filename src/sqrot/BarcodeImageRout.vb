@@ -34,7 +34,7 @@ Module BarcodeImageRout
         Try
             Dim BarcodeText As String = String.Empty
             Dim BarcodeProseText As String = String.Empty
-            Dim BarcodeReadabeText As String = String.Empty
+            Dim BarcodeReadableText As String = String.Empty
 
             ' Only one source is used, checked in bit order: 1 (function index) wins over 2
             ' (dancer ID), which wins over 4 (GID).
@@ -43,7 +43,7 @@ Module BarcodeImageRout
                 If (PassedIndex >= 1) And (PassedIndex <= FunctionBarCodeDataRout.N_FUNCTION_BAR_CODE) Then
                     BarcodeText = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(PassedIndex)
                     BarcodeProseText = FunctionBarCodeDataRout.FunctionBarCodeData(PassedIndex).Prose
-                    BarcodeReadabeText = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(PassedIndex)
+                    BarcodeReadableText = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(PassedIndex)
                 Else
                     Return Nothing
                 End If
@@ -52,7 +52,7 @@ Module BarcodeImageRout
                 If (OptionMask And 8) Then
                     DisplayId = 1
                 End If
-                Call FunctionBarCodeDataRout.GetBarcodeInfoFromDancerId(PassedIndex, BarcodeText, BarcodeProseText, BarcodeReadabeText, DisplayId)
+                Call FunctionBarCodeDataRout.GetBarcodeInfoFromDancerId(PassedIndex, BarcodeText, BarcodeProseText, BarcodeReadableText, DisplayId)
                 If (BarcodeText.Length <= 0) Then
                     Return Nothing
                 End If
@@ -64,7 +64,7 @@ Module BarcodeImageRout
             ElseIf (OptionMask And 4) Then ' gid passed
                 BarcodeText = FunctionBarCodeDataRout.BarCodeTextFromGlobalId(PassedIndex)
                 BarcodeProseText = GlobalDatabaseX.GlobalFullNameFromGlobalId(PassedIndex)
-                BarcodeReadabeText = "GID: " + PassedIndex.ToString
+                BarcodeReadableText = "GID: " + PassedIndex.ToString
                 If (BarcodeText.Length <= 0) Then
                     Return Nothing
                 End If
@@ -110,11 +110,11 @@ Module BarcodeImageRout
                                 ' The right edge of the ID sits 10 pixels inside the label width.
                                 ' y stays 4, so the ID shares the caption row.
                                 x = LabelWidthForUpperRight - 10
-                                Dim d As SizeF = g.MeasureString(BarcodeReadabeText, IdNumberFont)
+                                Dim d As SizeF = g.MeasureString(BarcodeReadableText, IdNumberFont)
                                 x -= d.Width
                                 SizeY = 16
                         End Select
-                        Call g.DrawString(BarcodeReadabeText, IdNumberFont, brush, New RectangleF(x, y, SizeX, SizeY))
+                        Call g.DrawString(BarcodeReadableText, IdNumberFont, brush, New RectangleF(x, y, SizeX, SizeY))
                     End If
                     g.Dispose()
                     Return GifImage
@@ -165,11 +165,11 @@ Module BarcodeImageRout
                                 SizeY = 16
                             Case 2 ' id on upper right
                                 x = LabelWidthForUpperRight - 10
-                                Dim d As SizeF = g.MeasureString(BarcodeReadabeText, IdNumberFont)
+                                Dim d As SizeF = g.MeasureString(BarcodeReadableText, IdNumberFont)
                                 x -= d.Width
                                 SizeY = 16
                         End Select
-                        Call g.DrawString(BarcodeReadabeText, IdNumberFont, brush, New RectangleF(x, y, SizeX, SizeY))
+                        Call g.DrawString(BarcodeReadableText, IdNumberFont, brush, New RectangleF(x, y, SizeX, SizeY))
                     End If
                     g.Dispose()
                     Return GifImage

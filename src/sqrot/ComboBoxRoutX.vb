@@ -899,7 +899,7 @@ Module ComboBoxRoutX
     Private Sub ComboBoxDrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs)
         'this logic is doing the owner-drawing
         Dim lItemIndex As Int32
-        Dim OrigBurshBack As Brush, OrigBrushFore As Brush
+        Dim OrigBrushBack As Brush, OrigBrushFore As Brush
         Dim RectFig As Rectangle
         Dim myComboBox As ComboBox
         Dim DrawingGDI As Graphics
@@ -917,10 +917,10 @@ Module ComboBoxRoutX
             ' Selected is a flag inside State, so it is masked out rather than compared to the
             ' whole State value.
             If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-                OrigBurshBack = SystemBrushes.Highlight
+                OrigBrushBack = SystemBrushes.Highlight
                 OrigBrushFore = SystemBrushes.HighlightText
             Else
-                OrigBurshBack = SystemBrushes.Window
+                OrigBrushBack = SystemBrushes.Window
                 OrigBrushFore = SystemBrushes.WindowText
             End If
 
@@ -929,7 +929,7 @@ Module ComboBoxRoutX
                 'select colors for text box
                 DrawingGDI = e.Graphics
                 With DrawingGDI
-                    .FillRectangle(OrigBurshBack, RectFig)
+                    .FillRectangle(OrigBrushBack, RectFig)
                     ' The row text comes from ComboBoxGetItemText, so items that are not
                     ' clsTextAndId draw as an empty row.
                     .DrawString(ComboBoxGetItemText(myComboBox, lItemIndex), myComboBox.Font, OrigBrushFore, RectFig.X, RectFig.Y)
