@@ -570,7 +570,7 @@ Module SQROTX
    Public Const REG_NEWROT_STUDENTS_EVEN_DISTRIBUTION As String = "NewRotStudentsEvenFlag"
    Public Const REG_NEWROT_STUDENTS_MUST_DANCE As String = "NewRotStudentsMustDanceFlag"
    Public Const REG_NEWROT_ANGELS_EVEN_DISTRIBUTION As String = "NewRotAngelsEvenFlag"
-   Public Const REG_NEWROT_AGNELS_WILL_SITOUT As String = "NewRotAngelsWillSitoutFlag"
+   Public Const REG_NEWROT_ANGELS_WILL_SITOUT As String = "NewRotAngelsWillSitoutFlag"
    Public Const REG_NEWROT_SHOW_PAID As String = "NewRotShowPaidFlag"
    Public Const REG_NEWROT_SHOW_VACCINATED As String = "NewRotShowVaccinatedFlag"
    Public Const REG_NEWROT_LIMIT_SQUARES As String = "NewRotLimitSquaresFlag"
@@ -882,7 +882,7 @@ Module SQROTX
          NewRotationDefaults.StudentsEvenFlag = RegistryReadBoolean(REG_NEWROT_STUDENTS_EVEN_DISTRIBUTION, True)
          NewRotationDefaults.StudentsMustDanceFlag = RegistryReadBoolean(REG_NEWROT_STUDENTS_MUST_DANCE, False)
          NewRotationDefaults.AngelsEvenFlag = RegistryReadBoolean(REG_NEWROT_ANGELS_EVEN_DISTRIBUTION, True)
-         NewRotationDefaults.AngelsWillSitoutFlag = RegistryReadBoolean(REG_NEWROT_AGNELS_WILL_SITOUT, False)
+         NewRotationDefaults.AngelsWillSitoutFlag = RegistryReadBoolean(REG_NEWROT_ANGELS_WILL_SITOUT, False)
          NewRotationDefaults.ShowPaidFlag = RegistryReadBoolean(REG_NEWROT_SHOW_PAID, False)
          NewRotationDefaults.ShowVaccinatedFlag = RegistryReadBoolean(REG_NEWROT_SHOW_VACCINATED, True)
          NewRotationDefaults.LimitSquaresFlag = RegistryReadBoolean(REG_NEWROT_LIMIT_SQUARES, False)

@@ -238,7 +238,7 @@ Partial Friend Class frmPreferencesGlobal
                 RegistryWriteInt32(REG_NEWROT_LIMIT_SQUARES_VALUE, .LimitSquaresValue)
                 RegistryWriteBoolean(REG_NEWROT_STUDENTS_MUST_DANCE, .StudentsMustDanceFlag)
                 RegistryWriteBoolean(REG_NEWROT_STUDENTS_EVEN_DISTRIBUTION, .StudentsEvenFlag)
-                RegistryWriteBoolean(REG_NEWROT_AGNELS_WILL_SITOUT, .AngelsWillSitoutFlag)
+                RegistryWriteBoolean(REG_NEWROT_ANGELS_WILL_SITOUT, .AngelsWillSitoutFlag)
                 RegistryWriteBoolean(REG_NEWROT_ANGELS_EVEN_DISTRIBUTION, .AngelsEvenFlag)
                 RegistryWriteBoolean(REG_NEWROT_SHOW_PAID, .ShowPaidFlag)
                 RegistryWriteBoolean(REG_NEWROT_SHOW_VACCINATED, .ShowVaccinatedFlag)
