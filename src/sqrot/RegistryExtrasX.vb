@@ -112,7 +112,7 @@ Module RegistryExtrasX
                             "Restart the Program?"
 
                 MsgBTNresult = MyMsgBox2(MsgString, _
-                                         CType(MsgBoxStyle.OkCancel, MsgBoxStyle), _
+                                         MsgBoxStyle.OkCancel, _
                                          "Registry Import", _
                                          MMB2.ME, _
                                          4611, _
@@ -122,7 +122,7 @@ Module RegistryExtrasX
 
             Else
                 MyMsgBox2NoReturn(MsgString, _
-                                  CType(MsgBoxStyle.OkOnly, MsgBoxStyle), _
+                                  MsgBoxStyle.OkOnly, _
                                   "Registry Import", _
                                   MMB2.NONE, _
                                   0, _
@@ -173,7 +173,7 @@ Module RegistryExtrasX
             ' Two confirmations are required. Each defaults to the button that does nothing (No,
             ' then Cancel).
             MsgBTNresult = MyMsgBox2(MsgString, _
-                                     CType((MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question), MsgBoxStyle), _
+                                     MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question, _
                                      MsgTitle, _
                                      Mmb2IconId, _
                                      512, _
@@ -188,7 +188,7 @@ Module RegistryExtrasX
                             "Do you want to continue?"
 
                 MsgBTNresult = MyMsgBox2(MsgString, _
-                                         CType((MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2), MsgBoxStyle), _
+                                         MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2, _
                                          "Last Chance Warning", _
                                          Mmb2IconId, _
                                          18, _

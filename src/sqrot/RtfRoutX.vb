@@ -693,9 +693,9 @@ Friend Module RtfRoutX
         Try
             Dim uStyle As FontStyle = FontStyle.Regular
             ' Bold and italic are combined, so both flags together give a bold italic font.
-            If FontBoldFlag = True Then uStyle = CType(uStyle, FontStyle) _
+            If FontBoldFlag = True Then uStyle = uStyle _
                     Or FontStyle.Bold
-            If FontItalicFlag = True Then uStyle = CType(uStyle, FontStyle) _
+            If FontItalicFlag = True Then uStyle = uStyle _
                     Or FontStyle.Italic
 
             RichTextBox1.Font = New Font(FontName, FontSize, uStyle)

@@ -499,8 +499,8 @@ Public Sub WebBrowserScrollToTop(ByVal WebBrowser1 As WebBrowser)
     If WebBrowser1.Document Is Nothing Then Exit Sub
 
     WebBrowser1.Document.DomDocument.parentWindow.scrollTo( _
-      CType(0, Integer), _
-      CType(0, Integer))
+      0, _
+      0)
 
   Catch ex As Exception
     ExceptionRout.ExceptionMessage(ex, "")

@@ -56,7 +56,7 @@ Public Sub XtraGridGroupButtonsResize(ByVal GridControl1 As DevExpress.XtraGrid.
             If cmdGridCollapseAll.Tag Is Nothing Then
                 ToolTipNeedsSet = True
             Else
-                If Not (CStr(cmdGridCollapseAll.Tag.ToString) = "tooltipset") Then ToolTipNeedsSet = True
+                If Not (cmdGridCollapseAll.Tag.ToString = "tooltipset") Then ToolTipNeedsSet = True
             End If
             If (ToolTipNeedsSet) Then
                 cmdGridCollapseAll.Tag = "tooltipset"
