@@ -538,8 +538,7 @@ Public Function WebBrowserScrollPositionGet(ByVal WebBrowser1 As WebBrowser) As 
   ' This has no guard for a missing control or document, so exceptions here reach the caller.
   Dim doc As HtmlDocument = WebBrowser1.Document
   Dim e As HtmlElement = doc.GetElementsByTagName("HTML")(0)
-  Dim Position As Integer = e.ScrollTop
-  Return Position
+  Return e.ScrollTop
 End Function
 
 '******************************************************************************
@@ -864,8 +863,7 @@ Public Function WebBrowserTopLineGet(ByVal WebBrowser1 As WebBrowser) As Integer
       If WebBrowser1.Document IsNot Nothing Then
         Dim doc As HtmlDocument = WebBrowser1.Document
         Dim e As HtmlElement = doc.GetElementsByTagName("HTML")(0)
-        Dim TopLine As Integer = e.ScrollTop
-        Return TopLine
+        Return e.ScrollTop
       End If
     End If
   Catch ex As Exception
