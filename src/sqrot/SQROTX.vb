@@ -1090,9 +1090,9 @@ Module SQROTX
    ''' </summary>
    Public Function PreferredRoleStr(ByVal PassedRole As Int32) As String
       Select Case PassedRole
-         Case 1
+         Case ROLE_BOY
             PreferredRoleStr = "Boy"
-         Case 2
+         Case ROLE_GIRL
             PreferredRoleStr = "Girl"
          Case Else
             PreferredRoleStr = ""
@@ -1104,11 +1104,11 @@ Module SQROTX
    ''' </summary>
    Public Function RoleChar(ByVal PassedRole As Int32) As String
       Select Case PassedRole
-         Case 1
+         Case ROLE_BOY
             RoleChar = "B"
-         Case 2
+         Case ROLE_GIRL
             RoleChar = "G"
-         Case 3
+         Case ROLE_ANY
             RoleChar = "A"
          Case Else
             RoleChar = "?"
