@@ -250,18 +250,18 @@ Partial Module GenNextX
                                 For IDancer = 1 To NumberOfDancers
                                     If ThisTipRec(IDancer).InTipFlag Then
                                         If DancerInfoRec(IDancer).DancerId = PartnerId Then
-                                            ' Despite its name, this counts how many of the pair
-                                            ' are not OK with dancing single: 0, 1 or 2.
-                                            Dim DancerWithSingleOkayCount As Integer = 0
+                                            ' How many of the pair are not OK with dancing single: 0,
+                                            ' 1 or 2.
+                                            Dim DancerNotOkWithSingleCount As Integer = 0
 
                                             If Not DancerInfoRec(DancerPtr).OkWithSingleFlag Then
-                                                DancerWithSingleOkayCount = DancerWithSingleOkayCount + 1
+                                                DancerNotOkWithSingleCount = DancerNotOkWithSingleCount + 1
                                             End If
                                             If Not DancerInfoRec(IDancer).OkWithSingleFlag Then
-                                                DancerWithSingleOkayCount = DancerWithSingleOkayCount + 1
+                                                DancerNotOkWithSingleCount = DancerNotOkWithSingleCount + 1
                                             End If
 
-                                            Select Case DancerWithSingleOkayCount
+                                            Select Case DancerNotOkWithSingleCount
                                                 ' Neither can dance single, so they sit out together
                                                 ' or not at all. If one role no longer needs
                                                 ' removals, the dancer is skipped.
