@@ -726,12 +726,12 @@ GetOut:
     Dim GotPath As Boolean
     Dim Temp As String
     Dim GlobalId As Integer
-    Dim Name As String
+    Dim Id As String
     Dim OkFlag As Boolean
     Dim Pos As Integer
     Dim Value As Integer
     Dim PathName As String
-    Dim Id As String
+    Dim Name As String
     Dim FullName As String
     Dim S As String
     Dim Tw As TextWriter
@@ -750,8 +750,8 @@ GetOut:
       SelectedWhat = What
 
       Temp = String.Empty
-      Name = String.Empty
       Id = String.Empty
+      Name = String.Empty
 
       ' The shared ISelectedArray is used as the loop variable here, so this routine overwrites
       ' the print resume state. LocalTopTenOnlyFlag is not set here and keeps the value from the
@@ -790,27 +790,24 @@ GetOut:
             FullName = SelectedArray(Pos)
             Pos = InStr(FullName, ":")
             Value = Convert.ToInt32(Mid(FullName, 1, Pos - 1))
-            ' Compared with MePrintPage, this call passes its last two text arguments in the
-            ' opposite order. So here Id holds the label's name text and Name holds its ID text,
-            ' as in the other cases.
-            FunctionBarCodeDataRout.GetBarcodeInfoFromDancerId(Value, Temp, Id, Name, 0)
+            FunctionBarCodeDataRout.GetBarcodeInfoFromDancerId(Value, Temp, Name, Id, 0)
           Case EnumWhat.FunctionCode
             Temp = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(ISelectedArray)
-            Id = FunctionBarCodeDataRout.FunctionBarCodeData(ISelectedArray).Prose
-            Name = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(ISelectedArray)
+            Name = FunctionBarCodeDataRout.FunctionBarCodeData(ISelectedArray).Prose
+            Id = FunctionBarCodeDataRout.BarCodeTextFromFunctionIndex(ISelectedArray)
           Case EnumWhat.GlobalDatabase
             FullName = SelectedArray(Pos)
             Pos = InStr(FullName, ":")
             GlobalId = Convert.ToInt32(Mid(FullName, 1, Pos - 1))
             Temp = FunctionBarCodeDataRout.BarCodeTextFromGlobalId(GlobalId)
-            Id = GlobalDatabaseX.GlobalFullNameFromGlobalId(GlobalId)
-            Name = "GID: " & GlobalId.ToString
+            Name = GlobalDatabaseX.GlobalFullNameFromGlobalId(GlobalId)
+            Id = "GID: " & GlobalId.ToString
           Case Else
             MsgBox("SelectedWhat = " & SelectedWhat)
         End Select
 
         ' Each line holds the barcode text, the name and the ID, separated by tabs.
-        S = Temp & vbTab & Id & vbTab & Name
+        S = Temp & vbTab & Name & vbTab & Id
         Tw.WriteLine(S)
 #End Region
 
