@@ -333,7 +333,7 @@ Partial Module GenNextX
             ' remaining dancers without preferences and without a partner
             ' equalize the roles, or toss a coin when the roles are even
             '
-            If GenDebugFlag(LONG_TIME_AGO) Then
+            If GenDebugFlag(20) Then
                 Dim NumberrTemp As Integer = 0
                 For i = 1 To NumberOfDancers
                     If ThisTipRec(i).InTipFlag _
@@ -345,7 +345,7 @@ Partial Module GenNextX
                 Dim DebugText As String = "NumReadyBoy  = " & NumReadyBoy _
                         & vbCrLf & "NumReadyGirl = " & NumReadyGirl _
                         & vbCrLf & "NumReadyAny  = " & NumberrTemp
-                DebugTypeC(LONG_TIME_AGO, "", DebugText)
+                DebugTypeC(20, "", DebugText)
 
             End If
             ' Unpartnered dancers still open here, whether their preference could not be paired or
