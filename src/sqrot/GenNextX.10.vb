@@ -54,8 +54,8 @@ Partial Module GenNextX
             SetNy = SetNx
             ' A candidate counts only when it is a different dancer, in the tip, with the same
             ' Category and Role. A candidate in the same set leaves SetNy equal to SetNx, and the
-            ' search goes on for at most LONG_TIME_AGO (20) random draws.
-            Do While SetNy = SetNx And NRepeats < LONG_TIME_AGO
+            ' search goes on for at most 20 random draws.
+            Do While SetNy = SetNx And NRepeats < 20
                 NRepeats = NRepeats + 1
                 s = RandomClass.Next(1, NumberOfDancers + 1)
                 If s <> i Then
@@ -69,9 +69,9 @@ Partial Module GenNextX
                 End If
             Loop
 
-            ' A different set found on the twentieth draw also leaves NRepeats at LONG_TIME_AGO,
+            ' A different set found on the twentieth draw also leaves NRepeats at 20,
             ' so no swap is made.
-            AllOK = NRepeats < LONG_TIME_AGO
+            AllOK = NRepeats < 20
 
             ' While AlwaysInSetOneDancerIndex is set, no swap is made if MustBeSquareN holds for
             ' either dancer.
