@@ -162,7 +162,7 @@ Partial Module GenNextX
                             ThisTipRec(DanC).SetNumber(NextTip) = SetNumber2
                             ThisTipRec(DCP).SetNumber(NextTip) = SetNumber2
 
-                            If GenDebugFlag(GID_EH) Then
+                            If GenDebugFlag(36) Then
                                 Dim TS As String = "Moved from " & SetNumber2 & " to " & SetNumber1 &
                                 vbNewLine & DancerInfoRec(D2).LongName &
                                 vbNewLine & DancerInfoRec(DP2).LongName &
@@ -170,7 +170,7 @@ Partial Module GenNextX
                                 "Moved from " & SetNumber1 & " to " & SetNumber2 &
                                 vbNewLine & DancerInfoRec(DanC).LongName &
                                 vbNewLine & DancerInfoRec(DCP).LongName
-                                GenDebug(GID_EH, TS)
+                                GenDebug(36, TS)
                             End If
                         End If
 
