@@ -207,7 +207,7 @@ Partial Module GenNextX
             ' wins. An index of -1 means that dancer is not present.
             For IDancer = 1 To SQROTX.NumberOfDancers
                 Select Case GlobalDatabaseX.DancerIdToGlobalId(SQROTX.DancerInfoRec(IDancer).DancerId)
-                    Case 1
+                    Case GID_VDC
                         FirstPairDancerIdx = IDancer
                     Case GID_SHERI
                         SecondPairDancerIdx = IDancer

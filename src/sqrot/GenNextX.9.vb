@@ -40,7 +40,7 @@ Partial Module GenNextX
             If TipType <> GenNextTipWrapperX.TIPTYPE.A_MIX Then
                 For IDan = 1 To NumberOfDancers
                     Select Case DancerIdToGlobalId(DancerInfoRec(IDan).DancerId)
-                        Case 1
+                        Case GID_VDC
                             If ThisTipRec(IDan).InTipFlag = True AndAlso ThisTipRec(IDan).PartnerIndex <= 0 Then
 
                                 'now we look for someone with this assign to ME as their partner
@@ -55,7 +55,7 @@ Partial Module GenNextX
                                 For K1 = 1 To NumberOfDancers
                                     I1 = RandomArray(K1)
                                     Select Case DancerIdToGlobalId(DancerInfoRec(I1).DancerId)
-                                        Case 2, GID_EH, GID_CAT, GID_CRC, GID_SHERI
+                                        Case GID_DLA, GID_EH, GID_CAT, GID_CRC, GID_SHERI
                                             If ThisTipRec(I1).InTipFlag = True AndAlso ThisTipRec(I1).PartnerIndex <= 0 Then
                                                 ' A couple is made only from dancers with different
                                                 ' current roles, and every pairing pass keeps this
