@@ -895,17 +895,17 @@ Module SQROTX
          '
          '   Optimization limit and scanner fade out
          '
-         GenTipMaxOptimizationNumberOfSeconds = RegistryReadInt32WithRange(REG_LIMIT_OPTIMIZATION_NSEC, 3, LIMIT_OPTIMIZATION_NSEC_MAX, 20)
-         ScannerPopupFadeOutNumberOfSeconds = RegistryReadInt32WithRange(REG_SCANNER_FADE_OUT_NSEC, 2, 1800, 20)
+         GenTipMaxOptimizationNumberOfSeconds = RegistryReadInt32WithRange(REG_LIMIT_OPTIMIZATION_NSEC, LIMIT_OPTIMIZATION_NSEC_MIN, LIMIT_OPTIMIZATION_NSEC_MAX, LIMIT_OPTIMIZATION_NSEC_DEFAULT)
+         ScannerPopupFadeOutNumberOfSeconds = RegistryReadInt32WithRange(REG_SCANNER_FADE_OUT_NSEC, SCANNER_FADE_OUT_NSEC_MIN, SCANNER_FADE_OUT_NSEC_MAX, SCANNER_FADE_OUT_NSEC_DEFAULT)
          '
          '   Ignore In n Out m Minutes
          '
-         IgnoreInNOutMNumberOfMinutes = RegistryReadInt32WithRange(REG_IGNORE_IN_N_OUT_M_NMINUTES, IGNORE_IN_N_OUT_M_NMINUTES_MIN, 1800, IGNORE_IN_N_OUT_M_NMINUTES_DEFAULT)
+         IgnoreInNOutMNumberOfMinutes = RegistryReadInt32WithRange(REG_IGNORE_IN_N_OUT_M_NMINUTES, IGNORE_IN_N_OUT_M_NMINUTES_MIN, IGNORE_IN_N_OUT_M_NMINUTES_MAX, IGNORE_IN_N_OUT_M_NMINUTES_DEFAULT)
          '
          '   Tip display auto close
          '
          TipDispAutoCloseEnabled = RegistryReadBoolean(REG_TIP_DISP_AUTO_CLOSE_ENABLED, False)
-         TipDispAutoCloseNumberOfMinutes = RegistryReadInt32WithRange(REG_TIP_DISP_AUTO_CLOSE_MINUTES, 4, TIP_DISP_AUTO_CLOSE_MINUTES_MAX, 8)
+         TipDispAutoCloseNumberOfMinutes = RegistryReadInt32WithRange(REG_TIP_DISP_AUTO_CLOSE_MINUTES, TIP_DISP_AUTO_CLOSE_MINUTES_MIN, TIP_DISP_AUTO_CLOSE_MINUTES_MAX, TIP_DISP_AUTO_CLOSE_MINUTES_DEFAULT)
          '
          '   Dynamic scanner popup font
          '
