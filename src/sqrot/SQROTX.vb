@@ -886,7 +886,7 @@ Module SQROTX
          NewRotationDefaults.ShowPaidFlag = RegistryReadBoolean(REG_NEWROT_SHOW_PAID, False)
          NewRotationDefaults.ShowVaccinatedFlag = RegistryReadBoolean(REG_NEWROT_SHOW_VACCINATED, True)
          NewRotationDefaults.LimitSquaresFlag = RegistryReadBoolean(REG_NEWROT_LIMIT_SQUARES, False)
-         NewRotationDefaults.LimitSquaresValue = RegistryReadInt32(REG_NEWROT_LIMIT_SQUARES_VALUE, LIMIT_OPTIMIZATION_NSEC_MAX)
+         NewRotationDefaults.LimitSquaresValue = RegistryReadInt32(REG_NEWROT_LIMIT_SQUARES_VALUE, 180)
          '
          '   Print output format
          '
