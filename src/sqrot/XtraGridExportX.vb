@@ -43,7 +43,7 @@ Module XtraGridExportX
         Dim EntireFolder As String
         Dim ApprovedFlag As Boolean
         Dim InitialSaveDate As Integer
-        Const ROWS_AT_A_TIME As Integer = 256
+        Const XLS_MAX_COLUMNS As Integer = 256
         Dim cardView As CardView
         Dim cardOptionsPrint As CardOptionsPrint
         Dim gridView As GridView
@@ -140,10 +140,9 @@ Module XtraGridExportX
                     If NoAskFlag Then LaunchFileViewer(pathname, "RTF Output", "", 3)
 
                 Case XgExportType.XLS
-                    ' The 256 limit here counts columns, not rows. A grid with 257 columns is
-                    ' refused before any file is written.
-                    If NumCols > ROWS_AT_A_TIME Then
-                        Dim Message As String = "XLS format is limited to " & ROWS_AT_A_TIME & " columns." & vbCrLf & _
+                    ' A grid with 257 columns is refused before any file is written.
+                    If NumCols > XLS_MAX_COLUMNS Then
+                        Dim Message As String = "XLS format is limited to " & XLS_MAX_COLUMNS & " columns." & vbCrLf & _
                                                 "This grid has " & NumCols & " columns."
                         MsgBox(Message)
                         Exit Sub
