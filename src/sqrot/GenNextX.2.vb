@@ -46,7 +46,7 @@ Partial Module GenNextX
         Dim TipTypeStr As String
         Dim WasWeightedFlag As Boolean
         Dim tmpyn As Boolean
-        Dim BoysOnSitoutCount As Integer
+        Dim DancersOnSitoutCount As Integer
         Dim GirlsOnSitoutCount As Integer
         Dim IDancer1 As Integer
         Dim IDancer2 As Integer
@@ -562,15 +562,14 @@ Partial Module GenNextX
                 ' This applies only when the counts fill whole squares exactly. Adding 4 to each
                 ' side makes one full square sit out.
                 If GirlsStillNeedSitout = 0 And BoysStillNeedSitout = 0 Then
-                    BoysOnSitoutCount = 0
+                    DancersOnSitoutCount = 0
                     For IDancer = 1 To SQROTX.NumberOfDancers
-                        ' This counts dancers of either role, despite the variable name.
                         Select Case SQROTX.DancerInfoRec(IDancer).Status
                             Case -6, -5, -1
-                                BoysOnSitoutCount += 1
+                                DancersOnSitoutCount += 1
                         End Select
                     Next
-                    If BoysOnSitoutCount = 0 Then
+                    If DancersOnSitoutCount = 0 Then
                         BoysStillNeedSitout = BoysStillNeedSitout + 4
                         GirlsStillNeedSitout = GirlsStillNeedSitout + 4
                     End If
