@@ -520,15 +520,14 @@ NotCheckedExitPoint:
             ' also shows a message box to the user.
             If ToolStrip1.ImageList Is Nothing Then GoTo SubExitPoint
 
-            ' This holds the image count, so the last valid index is one less than it.
-            Dim LastImageIndex As Integer = ToolStrip1.ImageList.Images.Count
-            If LastImageIndex <= 0 Then
-                MsgBox("Tb, ImageList is empty = " & LastImageIndex)
+            Dim ImageCount As Integer = ToolStrip1.ImageList.Images.Count
+            If ImageCount <= 0 Then
+                MsgBox("Tb, ImageList is empty = " & ImageCount)
                 GoTo SubExitPoint
             End If
 
-            If ImageIndex < 0 Or ImageIndex > LastImageIndex - 1 Then
-                MsgBox("Tb, LastImageIndex = " & LastImageIndex - 1 & " but ImageIndex = " & ImageIndex)
+            If ImageIndex < 0 Or ImageIndex > ImageCount - 1 Then
+                MsgBox("Tb, LastImageIndex = " & ImageCount - 1 & " but ImageIndex = " & ImageIndex)
                 GoTo SubExitPoint
             End If
 
