@@ -243,7 +243,7 @@ Module NetMisc
     End Function
     '_______________________________________________________________________________________
     Public Sub FormResizeWidthOnly(ByVal PassedForm As Form, ByVal MinWidth As Int32, ByVal MaxWidth As Int32)
-        Dim BorderExtraWidth, TitlebarExtraHeight As Int32
+        Dim BorderExtraWidth, OuterHeight As Int32
 
         Try
             With PassedForm
@@ -258,9 +258,9 @@ Module NetMisc
                 BorderExtraWidth = .Width - .ClientRectangle.Width
                 ' The minimum and maximum heights are both the current outer height, so the height
                 ' is locked. Set the form's final height before calling this.
-                TitlebarExtraHeight = .Height
-                .MinimumSize = New Size(MinWidth + BorderExtraWidth, TitlebarExtraHeight)
-                .MaximumSize = New Size(MaxWidth, TitlebarExtraHeight)
+                OuterHeight = .Height
+                .MinimumSize = New Size(MinWidth + BorderExtraWidth, OuterHeight)
+                .MaximumSize = New Size(MaxWidth, OuterHeight)
                 'End make window resizeable
             End With
         Catch ex As Exception
@@ -269,20 +269,19 @@ Module NetMisc
     End Sub
     '_______________________________________________________________________________________
     Public Sub FormResizeHeightOnly(ByVal PassedForm As Form, ByVal MinHeight As Int32, ByVal MaxHeight As Int32)
-        Dim BorderExtraWidth, TitlebarExtraHeight As Int32
+        Dim TitlebarExtraHeight, OuterWidth As Int32
 
         Try
             With PassedForm
                 'Start make window resizeable
                 .FormBorderStyle = FormBorderStyle.Sizable
                 .SizeGripStyle = Windows.Forms.SizeGripStyle.Show
-                ' Here BorderExtraWidth holds the vertical frame size and TitlebarExtraHeight
-                ' holds the current outer width. That width is used as both the minimum and
-                ' maximum width, which locks it.
-                BorderExtraWidth = .Height - .ClientRectangle.Height
-                TitlebarExtraHeight = .Width
-                .MinimumSize = New Size(TitlebarExtraHeight, MinHeight + BorderExtraWidth)
-                .MaximumSize = New Size(TitlebarExtraHeight, MaxHeight)
+                ' The current outer width is used as both the minimum and maximum width, which
+                ' locks it.
+                TitlebarExtraHeight = .Height - .ClientRectangle.Height
+                OuterWidth = .Width
+                .MinimumSize = New Size(OuterWidth, MinHeight + TitlebarExtraHeight)
+                .MaximumSize = New Size(OuterWidth, MaxHeight)
                 'End make window resizeable
             End With
         Catch ex As Exception
