@@ -87,8 +87,7 @@ Public Module WebExecSql
                 Dim ResponseAsBytes As Byte() = MeWebClient.UploadValues(WebHostMap("https://www.sqlhost.example/admin2/web_exec_sql.php"), "POST", MeData)
                 ' The reply is decoded as UTF-8 and compared with the literals below, so a reply
                 ' with extra characters, such as a trailing newline, falls to Case Else.
-                Dim ResponseText As String = New UTF8Encoding().GetString(ResponseAsBytes)
-                ResultStr = ResponseText.ToString
+                ResultStr = New UTF8Encoding().GetString(ResponseAsBytes)
               End Using
               I = 3
             Catch ex As Exception
