@@ -727,7 +727,7 @@ GetOut:
     Dim Temp As String
     Dim GlobalId As Integer
     Dim Id As String
-    Dim OkFlag As Boolean
+    Dim OpenErrorFlag As Boolean
     Dim Pos As Integer
     Dim Value As Integer
     Dim PathName As String
@@ -741,9 +741,9 @@ GetOut:
       GetPathX.GetOutputPathname("output file", PathName, ".TSV", 1, GotPath, 0)
       If Not GotPath Then Exit Sub
 
-      Tw = TextWriterRout.TextWriterOpen(PathName, OkFlag, 0)
+      Tw = TextWriterRout.TextWriterOpen(PathName, OpenErrorFlag, 0)
       ' A True flag from opening the file ends the routine before anything is written.
-      If OkFlag Then Exit Sub
+      If OpenErrorFlag Then Exit Sub
 
       SelectedArray = Split(SelectedStr, vbTab)
       NSelectedArray = SelectedArray.Length
