@@ -392,7 +392,7 @@ Module RotationDatabaseX
     ''' </summary>
     Public Sub RotationDatabaseOpen(Optional ByVal PassedPathname As String = "")
 
-        Dim Done As Boolean
+        Dim OpenErrorFlag As Boolean
         Dim SqlString As String
         Dim TempFlag As Boolean
         Dim VersionNumber As Integer
@@ -433,7 +433,7 @@ Module RotationDatabaseX
             If (TempFlag = False) Then Exit Sub
 
             ' Open the database
-            RotationDatabase = MdbDatabaseOpen(RotationDatabasePathname, Done)
+            RotationDatabase = MdbDatabaseOpen(RotationDatabasePathname, OpenErrorFlag)
 
             ' Verify the tables
             DatabaseVerifyTables()
@@ -965,7 +965,7 @@ Module RotationDatabaseX
         ' Creates the database
         '-----------------------------------------------------------
 
-        Dim Done As Boolean
+        Dim OpenErrorFlag As Boolean
 
         Try
             SuccessFlag = False
@@ -974,10 +974,9 @@ Module RotationDatabaseX
             If (FileCanBeCreated(DatabasePathname) = False) Then Exit Sub
 
             ' Create the database
-            RotationDatabase = MdbDatabaseCreate(DatabasePathname, Done, "")
-            ' Done set True means the create did not succeed, so SuccessFlag stays False and the
-            ' caller stops opening.
-            If (Done = True) Then Exit Sub
+            RotationDatabase = MdbDatabaseCreate(DatabasePathname, OpenErrorFlag, "")
+            ' On a failed create SuccessFlag stays False and the caller stops opening.
+            If (OpenErrorFlag = True) Then Exit Sub
 
             ' Create the version table and set the current version
             MdbVersionTableCreate(RotationDatabase, ROTATION_DATABASE_VERSION,
@@ -2741,14 +2740,14 @@ Module RotationDatabaseX
         ' Updates the time last modified for this database
         '-----------------------------------------------------------
 
-        Dim Done As Boolean
+        Dim OpenErrorFlag As Boolean
         Dim LRs As dao.Recordset
         Dim ExceptionValue As String
 
         Try
             If (SlaveLostCount > 0) Then Exit Sub
-            LRs = RecordsetOpenTable(RotationDatabase, TABLE_MISC, Done, 0)
-            If (Done = True) Then Exit Sub
+            LRs = RecordsetOpenTable(RotationDatabase, TABLE_MISC, OpenErrorFlag, 0)
+            If (OpenErrorFlag = True) Then Exit Sub
             With LRs
                 ' Editing the first row, and adding one only when none exists, keeps MiscTable at
                 ' one row.

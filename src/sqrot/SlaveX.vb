@@ -328,11 +328,11 @@ Finally1:
             s = "DELETE FROM MasterTable"
             SqlExecute(RotationDatabase, s, 0)
 
-            Dim ok As Boolean
-            Dim rs As dao.Recordset = RecordsetOpenTable(RotationDatabase, "MasterTable", ok, 0)
+            Dim OpenErrorFlag As Boolean
+            Dim rs As dao.Recordset = RecordsetOpenTable(RotationDatabase, "MasterTable", OpenErrorFlag, 0)
             ' As in SlaveInit, the flag from RecordsetOpenTable is True on a failed open, so the
             ' row is added only when the table opened.
-            If Not ok Then
+            If Not OpenErrorFlag Then
                 With rs
                     .AddNew()
                     MasterComputerName = Net.Dns.GetHostName
@@ -460,11 +460,11 @@ Finally1:
         Try
             NSlave = 0
 
-            Dim ok As Boolean
-            Dim rs As dao.Recordset = RecordsetOpenTable(RotationDatabase, "SlaveTable", ok, 0)
+            Dim OpenErrorFlag As Boolean
+            Dim rs As dao.Recordset = RecordsetOpenTable(RotationDatabase, "SlaveTable", OpenErrorFlag, 0)
             ' The flag is True on a failed open. NSlave is already 0, so callers' loops then send
             ' nothing.
-            If ok Then Exit Sub
+            If OpenErrorFlag Then Exit Sub
 
             With rs
                 NSlave = .RecordCount
