@@ -86,8 +86,8 @@ Friend Class frmEditText
     End Sub
 
     Private Sub Me_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim LeftButton As Integer, TopButton As Integer, HeightSpacing As Integer
-        Dim HasResetFtt As Boolean
+        Dim LeftButton As Integer, TopButton As Integer, ButtonSpacing As Integer
+        Dim ButtonVisibleFlag As Boolean
         Dim WidthText As Integer, HeightText As Integer, WidthForm As Integer, HeightForm As Integer
         Dim XscaleFactor As Single, YscaleFactor As Single
         '
@@ -131,32 +131,32 @@ Friend Class frmEditText
             End With
             '
             'Buttons
-            HeightSpacing = 8
+            ButtonSpacing = 8
             LeftButton = 16
             TopButton = cmdOK.Top
-            ' HasResetFtt is reused for each optional button; visible ones are laid out left to
+            ' ButtonVisibleFlag is reused for each optional button; visible ones are laid out left to
             ' right from x=16. With all three shown: 16, 105, 194.
-            HasResetFtt = ResetStr.Length > 0 OrElse (OptionMask And 16) <> 0
-            cmdReset.Visible = HasResetFtt
-            If HasResetFtt Then
+            ButtonVisibleFlag = ResetStr.Length > 0 OrElse (OptionMask And 16) <> 0
+            cmdReset.Visible = ButtonVisibleFlag
+            If ButtonVisibleFlag Then
                 ButtonMove(cmdReset, LeftButton, TopButton, -1)
-                LeftButton += cmdReset.Width + HeightSpacing
+                LeftButton += cmdReset.Width + ButtonSpacing
                 ToolTip1.SetToolTip(cmdReset, "Reset to '" & ResetStr & "'")
             End If
             '
-            HasResetFtt = DefaultStr.Length > 0
-            cmdDefault.Visible = HasResetFtt
-            If HasResetFtt Then
+            ButtonVisibleFlag = DefaultStr.Length > 0
+            cmdDefault.Visible = ButtonVisibleFlag
+            If ButtonVisibleFlag Then
                 ButtonMove(cmdDefault, LeftButton, TopButton, -1)
-                LeftButton += cmdDefault.Width + HeightSpacing
+                LeftButton += cmdDefault.Width + ButtonSpacing
                 ToolTip1.SetToolTip(cmdDefault, "Set to '" & DefaultStr & "'")
             End If
             '
-            HasResetFtt = (OptionMask And 32) <> 0
-            cmdUndoAll.Visible = HasResetFtt
-            If HasResetFtt Then
+            ButtonVisibleFlag = (OptionMask And 32) <> 0
+            cmdUndoAll.Visible = ButtonVisibleFlag
+            If ButtonVisibleFlag Then
                 ButtonMove(cmdUndoAll, LeftButton, TopButton, -1)
-                LeftButton += cmdUndoAll.Width + HeightSpacing
+                LeftButton += cmdUndoAll.Width + ButtonSpacing
                 ToolTip1.SetToolTip(cmdUndoAll, "Undo all changes, and close this window")
             End If
             '
