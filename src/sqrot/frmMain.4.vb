@@ -158,7 +158,7 @@ Partial Friend Class frmMain
     '************************* RotationHistoryUpdateMenu() ****************************************************
 
     Private Sub RotationHistoryUpdateMenu()
-        Dim Mset As Boolean
+        Dim ErrFlag As Boolean
         Dim MenuText As String
         Dim MenuCheck As Boolean
         Dim MapColString() As String
@@ -166,7 +166,7 @@ Partial Friend Class frmMain
 
         Dim MapColNum As Integer
         Dim icount As Integer
-        Dim Tsms As String
+        Dim SqlString As String
         Dim Rs10 As dao.Recordset
         Dim SMapDescription As String
         Dim SMapMenuText As String
@@ -190,12 +190,12 @@ Partial Friend Class frmMain
 
             ' Rows come back sorted by TLM descending, so the highest TLM takes slot 1 and the
             ' access key "&1".
-            Tsms = "SELECT * FROM RotationTable ORDER BY TLM DESC"
-            Rs10 = DatabaseRout2X.RecordsetOpenSql(RotationDatabase, Tsms, Mset, RosOptionMask)
+            SqlString = "SELECT * FROM RotationTable ORDER BY TLM DESC"
+            Rs10 = DatabaseRout2X.RecordsetOpenSql(RotationDatabase, SqlString, ErrFlag, RosOptionMask)
 
-            ' When Mset comes back set, the routine leaves before anything is changed, so the
+            ' When ErrFlag comes back set, the routine leaves before anything is changed, so the
             ' menus keep their previous contents.
-            If Mset Then
+            If ErrFlag Then
                 Exit Sub
             End If
 
