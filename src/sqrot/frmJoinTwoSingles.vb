@@ -266,10 +266,10 @@ Friend Class frmJoinTwoSingles
 
                     Dim Sql As String = "SELECT * FROM DancerTable WHERE DancerId = " & OtherDancerId
                     Dim RecSet As DAO.Recordset
-                    Dim Reason As Boolean
+                    Dim OpenErrorFlag As Boolean
                     Dim NRecords As Int32
-                    RecSet = RecordsetOpenSql(RotationDatabase, Sql, Reason, 0)
-                    If Reason Then Exit Try
+                    RecSet = RecordsetOpenSql(RotationDatabase, Sql, OpenErrorFlag, 0)
+                    If OpenErrorFlag Then Exit Try
                     With RecSet
                         NRecords = .RecordCount
                         If NRecords = 1 Then
