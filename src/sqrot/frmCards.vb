@@ -404,7 +404,7 @@ Friend Class frmCards
         Dim I As Int32
         Dim IpIndex As Int32
         Dim IpEnd As Int32
-        Dim IstringData As String = ""
+        Dim OutputPathname As String = ""
         Dim J As Int32
         Dim L As Int32
         Dim LeadingSpaceCpl As Int32
@@ -421,7 +421,7 @@ Friend Class frmCards
         Dim ItipChar As String
         Dim ItipCharIndex As Int32
         Dim ItipString As String
-        Dim IUnkey As Int32
+        Dim FileNumber As Int32
         Dim CardFileOpen As Boolean
         Dim TempFlag As Boolean
         Dim IpInProgress As clsInProgress
@@ -484,20 +484,20 @@ Friend Class frmCards
             If (MaxIndex > 0) Then Header = Header & Space(MaxIndex)
             Header = Header & PcHeader
 
-            OpenFile(CardPathname, IUnkey, 1, 2, ErrFlag, 0)
+            OpenFile(CardPathname, FileNumber, 1, 2, ErrFlag, 0)
             If (ErrFlag) Then
                 Exit Try
             End If
             CardFileOpen = True
 
             ' The default file name is the range text, for example "5 to 25 couples, 10 tips.txt".
-            IstringData = FolderAndFilename(OutputFolder, DefaultStr() & ".txt")
+            OutputPathname = FolderAndFilename(OutputFolder, DefaultStr() & ".txt")
 
-            GetOutputPathname("Output file", IstringData, "", 1, TempFlag, 0)
+            GetOutputPathname("Output file", OutputPathname, "", 1, TempFlag, 0)
             If (Not TempFlag) Then
                 ' The card file was opened before the output dialog, so it must be closed here
                 ' when the user cancels.
-                FileClose(IUnkey)
+                FileClose(FileNumber)
                 Exit Try
             End If
 
@@ -589,7 +589,7 @@ Friend Class frmCards
                             ' 10*3 = 31 and record 2 + 40*31 + 4 = 1246.
                             MaxIndex = ItipIndex - 1 + (PcMaxNTip * (ACoupleIndex - PcMinNCouple))
                             IpIndex = LineLpp - 1 + PcMaxNCouple * MaxIndex + 4
-                            FileGet(IUnkey, Ch, IpIndex)
+                            FileGet(FileNumber, Ch, IpIndex)
                             ' A stored value of -1 is shown as a dash rather than a couple number.
                             If (Ch = -1) Then
                                 IpCouple = " -"
@@ -630,7 +630,7 @@ Friend Class frmCards
             Loop
 
             StringBuilderData.AppendLine(New String("-"c, NColsNeeded))
-            FileClose(IUnkey)
+            FileClose(FileNumber)
             CardFileOpen = False
 
             Dim Safety As Boolean
@@ -641,14 +641,14 @@ Friend Class frmCards
             IpInProgress = Nothing
 
             If (Not Safety) Then
-                FileContentsWriteString(IstringData, StringBuilderData.ToString, ErrFlag)
+                FileContentsWriteString(OutputPathname, StringBuilderData.ToString, ErrFlag)
                 If (Not ErrFlag) Then
-                    OutputFileCreated("", Text, IstringData, 0)
+                    OutputFileCreated("", Text, OutputPathname, 0)
                 End If
             End If
         Catch ex
             ExceptionMessage(ex, "")
-            If (CardFileOpen) Then FileClose(IUnkey)
+            If (CardFileOpen) Then FileClose(FileNumber)
             If (IpInProgress IsNot Nothing) Then IpInProgress.EndForm()
         End Try
         FormSetFocus(Me)
@@ -978,28 +978,28 @@ ExitPoint:
         'Read max N tip, min couple, and max couple from card file
         Dim Ch As Int16
         Dim ErrFlag As Boolean
-        Dim IUnkey As Int32
+        Dim FileNumber As Int32
         Dim OpenedFlag As Boolean
         Dim ex As Exception
 
         Try
-            OpenFile(CardPathname, IUnkey, 1, 2, ErrFlag, 0)
+            OpenFile(CardPathname, FileNumber, 1, 2, ErrFlag, 0)
             If (ErrFlag) Then Exit Sub
             OpenedFlag = True
 
-            FileGet(IUnkey, Ch, 1)
+            FileGet(FileNumber, Ch, 1)
             PcMaxNTip = Ch
 
-            FileGet(IUnkey, Ch, 2)
+            FileGet(FileNumber, Ch, 2)
             PcMinNCouple = Ch
 
-            FileGet(IUnkey, Ch, 3)
+            FileGet(FileNumber, Ch, 3)
             PcMaxNCouple = Ch
 
-            FileClose(IUnkey)
+            FileClose(FileNumber)
         Catch ex
             ExceptionMessage(ex, "")
-            If (OpenedFlag) Then FileClose(IUnkey)
+            If (OpenedFlag) Then FileClose(FileNumber)
         End Try
     End Sub
 
