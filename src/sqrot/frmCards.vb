@@ -408,7 +408,7 @@ Friend Class frmCards
         Dim J As Int32
         Dim L As Int32
         Dim LeadingSpaceCpl As Int32
-        Dim LineLpp As Int32
+        Dim CardCoupleIndex As Int32
         Dim M As String
         Dim MaxIndex As Int32
         Dim Msg As String
@@ -517,16 +517,16 @@ Friend Class frmCards
 
             Refresh()
             NLine = 0
-            LineLpp = NLine
+            CardCoupleIndex = NLine
             Dim DeltaPercent As Single = GetDeltaPercent(PcEndCoupleIndex)
 
             ' Cards run from couple 1 up to PcEndCoupleIndex. The columns on each card run from
             ' PcBegCoupleIndex to PcEndCoupleIndex.
-            Do While LineLpp < PcEndCoupleIndex And Not IpInProgress.IsCancelled
+            Do While CardCoupleIndex < PcEndCoupleIndex And Not IpInProgress.IsCancelled
 
                 IpInProgress.TryDoEvents()
 
-                LineLpp = LineLpp + 1
+                CardCoupleIndex = CardCoupleIndex + 1
                 ' Rows this card adds: rule, header, blank, couple row, sub-rule, one per tip and
                 ' a blank, plus one dashed line after every 4th tip except the last. For example,
                 ' 10 tips give 10 + 6 + 9\4 = 18 rows. If that would pass the lines per page, the
@@ -542,20 +542,20 @@ Friend Class frmCards
                 StringBuilderData.AppendLine(New String("-"c, NColsNeeded))
                 NLine = NLine + 1
 
-                M = "Couple # " & LineLpp
+                M = "Couple # " & CardCoupleIndex
                 L = NColsNeeded - Header.Length - M.Length
                 StringBuilderData.AppendLine(Header & Space(L) & M)
                 StringBuilderData.AppendLine()
                 NLine = NLine + 2
 
-                StringBuilderData.Append(" " & RightJustify(Str(LineLpp), 3) & "|")
+                StringBuilderData.Append(" " & RightJustify(Str(CardCoupleIndex), 3) & "|")
                 J = 0
 
                 For I = PcBegCoupleIndex To PcEndCoupleIndex
                     ' With left justify, columns for couples below the card's couple are dropped
                     ' so the row shifts left. With right justify they stay as blank space so
                     ' columns line up across cards.
-                    If (LineLpp <= I Or Not LeftJustifyFlag) Then
+                    If (CardCoupleIndex <= I Or Not LeftJustifyFlag) Then
                         StringBuilderData.Append(RightJustify(Str(I), LeadingSpaceCpl))
                         J = J + LeadingSpaceCpl
                     End If
@@ -579,7 +579,7 @@ Friend Class frmCards
 
                     StringBuilderData.Append(ItipChar & "  " & Chr(64 + ItipIndex) & "|")
                     For ACoupleIndex = PcBegCoupleIndex To PcEndCoupleIndex
-                        If (LineLpp <= ACoupleIndex) Then
+                        If (CardCoupleIndex <= ACoupleIndex) Then
                             ' The card file is read as Int16 records. Records 1 to 3 hold the
                             ' limits read by MeReadSpecsFromCardFile, and data starts at record 4.
                             ' The record for a card's couple, a tip and a column couple is (card
@@ -588,7 +588,7 @@ Friend Class frmCards
                             ' and maximum couple 40, card 3, tip 2 and column 5 give MaxIndex 1 +
                             ' 10*3 = 31 and record 2 + 40*31 + 4 = 1246.
                             MaxIndex = ItipIndex - 1 + (PcMaxNTip * (ACoupleIndex - PcMinNCouple))
-                            IpIndex = LineLpp - 1 + PcMaxNCouple * MaxIndex + 4
+                            IpIndex = CardCoupleIndex - 1 + PcMaxNCouple * MaxIndex + 4
                             FileGet(FileNumber, Ch, IpIndex)
                             ' A stored value of -1 is shown as a dash rather than a couple number.
                             If (Ch = -1) Then
@@ -626,21 +626,21 @@ Friend Class frmCards
                 StringBuilderData.AppendLine()
                 NLine = NLine + 1
 
-                IpInProgress.GaugePercent = LineLpp * DeltaPercent
+                IpInProgress.GaugePercent = CardCoupleIndex * DeltaPercent
             Loop
 
             StringBuilderData.AppendLine(New String("-"c, NColsNeeded))
             FileClose(FileNumber)
             CardFileOpen = False
 
-            Dim Safety As Boolean
+            Dim CancelledFlag As Boolean
             ' The cancel state is read before the progress form is ended and released. The text is
             ' built in memory, so a cancel writes no file at all.
-            Safety = IpInProgress.IsCancelled
+            CancelledFlag = IpInProgress.IsCancelled
             IpInProgress.EndForm()
             IpInProgress = Nothing
 
-            If (Not Safety) Then
+            If (Not CancelledFlag) Then
                 FileContentsWriteString(OutputPathname, StringBuilderData.ToString, ErrFlag)
                 If (Not ErrFlag) Then
                     OutputFileCreated("", Text, OutputPathname, 0)
