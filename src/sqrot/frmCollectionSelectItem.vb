@@ -259,9 +259,9 @@ Friend Class frmCollectionSelectItem
         Dim X As Integer
         Dim Wid As Integer
         Dim Hgt As Integer
-        Dim Ttop As Integer
-        Dim Bottom As Integer
-        Dim H As Integer
+        Dim GridTop As Integer
+        Dim GridHeight As Integer
+        Dim GridWidth As Integer
         Dim Ytop As Integer
         Dim LabelX As Integer
 
@@ -269,17 +269,17 @@ Friend Class frmCollectionSelectItem
             GetScaleWidthHeight(Me, Wid, MIN_WIDTH, Hgt, MIN_HEIGHT)
             ToolbarMove(Toolbar1, 8, 0, -1)
 
-            Ttop = Toolbar1.Top + Toolbar1.Height + 4
+            GridTop = Toolbar1.Top + Toolbar1.Height + 4
             X = 8
-            H = Wid - 16
+            GridWidth = Wid - 16
 
             ' The grid fills the space between the toolbar and the buttons. With a client height
-            ' of 495, Ttop 29 and buttons 31 high, the grid is 419 high and the buttons sit at
+            ' of 495, GridTop 29 and buttons 31 high, the grid is 419 high and the buttons sit at
             ' 456.
-            Bottom = Hgt - Ttop - cmdCancel.Height - 16
-            GridControl1.SetBounds(X, Ttop, H, Bottom)
+            GridHeight = Hgt - GridTop - cmdCancel.Height - 16
+            GridControl1.SetBounds(X, GridTop, GridWidth, GridHeight)
 
-            Ytop = Ttop + Bottom + 8
+            Ytop = GridTop + GridHeight + 8
             cmdOK.Top = Ytop
             cmdCancel.Top = Ytop
             cmdSelectAll.Top = Ytop
@@ -288,12 +288,12 @@ Friend Class frmCollectionSelectItem
             With lblNRec
                 ' The row-count label sits just above the grid, right-aligned 8 pixels inside its
                 ' right edge.
-                LabelX = X + H - .Width - 8
-                Ytop = Ttop - .Height - 4
+                LabelX = X + GridWidth - .Width - 8
+                Ytop = GridTop - .Height - 4
             End With
             LabelMove(lblNRec, LabelX, Ytop, -1)
 
-            LabelMove(lblNSelected, X, Ttop + Bottom + 4, -1)
+            LabelMove(lblNSelected, X, GridTop + GridHeight + 4, -1)
 
         Catch excep As Exception
             ExceptionMessage(excep, "")
