@@ -409,7 +409,7 @@ GetOut:
 
         Dim Response As MsgBoxResult
         Dim Msg As String
-        Dim Xflag As Boolean
+        Dim SavedFlag As Boolean
 
         Try
 
@@ -434,10 +434,10 @@ GetOut:
                         ' open.
                         Call PopulateSingleRecord()
                     Case MsgBoxResult.Yes
-                        SaveCurrentRecord(Xflag)
-                        ' Xflag still False after the save keeps the form open so the user can
+                        SaveCurrentRecord(SavedFlag)
+                        ' SavedFlag still False after the save keeps the form open so the user can
                         ' correct the record.
-                        If Xflag = False Then
+                        If SavedFlag = False Then
                             PromptToSaveChangesOnExit = True
                         End If
                 End Select
