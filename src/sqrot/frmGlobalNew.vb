@@ -131,10 +131,10 @@ Public Class frmGlobalNew
             Dim rs As dao.Recordset
             Dim sqlX As String
 
-            Dim j1 As Boolean
+            Dim OpenErrorFlag As Boolean
             ' When the open fails, the sub returns without a message and the dialog stays open.
-            rs = RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "GlobalTable", j1, 0)
-            If j1 Then Exit Sub
+            rs = RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "GlobalTable", OpenErrorFlag, 0)
+            If OpenErrorFlag Then Exit Sub
 
             Try
             With rs
