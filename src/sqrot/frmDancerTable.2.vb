@@ -329,7 +329,7 @@ Partial Friend Class frmDancerTable
         LoadDataIpFlag = True
         EnableMenus(False)
 
-        Dim NewRsFlag As Boolean
+        Dim OpenErrorFlag As Boolean
         Dim JustOnePhone As Boolean
         Dim DancerId As Integer
         Dim FlagData As String = String.Empty
@@ -353,8 +353,8 @@ Partial Friend Class frmDancerTable
                 ' If caller passed a rotation ID, show those dancers not already selected in current rotation
                 ' as identified by the ignore rotation Id.
                 SqlQuery = "SELECT * FROM RotDancerTable WHERE RotationId = " & IgnoreRotationId & " AND Status <> " & -7
-                Dim Rs As dao.Recordset = DatabaseRout2X.RecordsetOpenSql(RotationDatabaseX.RotationDatabase, SqlQuery, NewRsFlag, 0)
-                If Not NewRsFlag Then
+                Dim Rs As dao.Recordset = DatabaseRout2X.RecordsetOpenSql(RotationDatabaseX.RotationDatabase, SqlQuery, OpenErrorFlag, 0)
+                If Not OpenErrorFlag Then
                     NRec = Rs.RecordCount
                     If NRec > 0 Then
                         ' Slot 0 is unused and Ids go into 1 to NRec. The idr check stops the fill
@@ -377,7 +377,7 @@ Partial Friend Class frmDancerTable
             DatabaseRout2X.RecordsetClose(MainRecordSet)
             ' The old MainRecordSet is closed first. Every other method here reads and locates
             ' records through this recordset.
-            MainRecordSet = DatabaseRout2X.RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "DancerTable", NewRsFlag, 0)
+            MainRecordSet = DatabaseRout2X.RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "DancerTable", OpenErrorFlag, 0)
 
             ' Desired Id from what's passed, or current highlight.
             DesiredId = PassedDesiredId
@@ -672,7 +672,7 @@ Partial Friend Class frmDancerTable
         '=======================================================
 
         Dim EditCancelledFlag As Boolean
-        Dim UpdateBeforeFlag As Boolean
+        Dim OpenErrorFlag As Boolean
 
         Try
             ' Uses the selection arrays as already filled; they are not refreshed here. The ByRef
@@ -695,11 +695,11 @@ Partial Friend Class frmDancerTable
                             For ii As Integer = 1 To NArraySelectedUniqueId
                                 Dim DancerId As Integer = ArraySelectedUniqueId(ii)
                                 Dim SqlQuery As String = "SELECT * FROM DancerTable WHERE DancerId = " & DancerId
-                                Dim Rs As dao.Recordset = DatabaseRout2X.RecordsetOpenSql(RotationDatabaseX.RotationDatabase, SqlQuery, UpdateBeforeFlag, 0)
+                                Dim Rs As dao.Recordset = DatabaseRout2X.RecordsetOpenSql(RotationDatabaseX.RotationDatabase, SqlQuery, OpenErrorFlag, 0)
                                 ' A True flag means the query gave no usable recordset. The whole
                                 ' update stops here: dancers earlier in the list are already saved
                                 ' and later ones are left untouched.
-                                If UpdateBeforeFlag Then Exit Sub
+                                If OpenErrorFlag Then Exit Sub
                                 ' Only a single matching row is edited. Otherwise the dancer is
                                 ' skipped, but its grid row is still refreshed below.
                                 If Rs.RecordCount = 1 Then

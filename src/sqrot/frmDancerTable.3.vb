@@ -195,7 +195,7 @@ Partial Friend Class frmDancerTable
             Dim EditFlag As Boolean
             Dim AnyChangesFlag As Boolean
             Dim ARs As DAO.Recordset
-            Dim AIntOriginalRead As Boolean
+            Dim OpenErrorFlag As Boolean
 
             ' The request is ignored while a load is in progress.
             If LoadDataIpFlag Then Exit Sub
@@ -210,8 +210,8 @@ Partial Friend Class frmDancerTable
             AFoundFlag = False
 
             AStr = "SELECT * FROM DancerTable WHERE DancerId = " & ADancerId
-            ARs = RecordsetOpenSql(RotationDatabase, AStr, AIntOriginalRead, 0)
-            If AIntOriginalRead Then Exit Sub
+            ARs = RecordsetOpenSql(RotationDatabase, AStr, OpenErrorFlag, 0)
+            If OpenErrorFlag Then Exit Sub
 
             With ARs
                 If .RecordCount = 1 Then
@@ -233,8 +233,8 @@ Partial Friend Class frmDancerTable
             If AnyChangesFlag = False Then Exit Sub
 
             ' This runs the same query as the read above, this time to write the edited notes.
-            ARs = RecordsetOpenSql(RotationDatabase, AStr, AIntOriginalRead, 0)
-            If AIntOriginalRead Then Exit Sub
+            ARs = RecordsetOpenSql(RotationDatabase, AStr, OpenErrorFlag, 0)
+            If OpenErrorFlag Then Exit Sub
 
             Try
                 With ARs

@@ -121,7 +121,7 @@ Partial Friend Class frmDancerTableItemEdit
 
         Dim RSx As DAO.Recordset
         Dim SqlString As String
-        Dim Rb As Boolean
+        Dim OpenErrorFlag As Boolean
         Dim Found As Boolean
         Dim IsNewRecord As Boolean
         Dim TempStr As String
@@ -144,11 +144,11 @@ Partial Friend Class frmDancerTableItemEdit
 
             ' DancerId is an Integer, so only a plain number goes into the query text.
             SqlString = "SELECT * FROM DancerTable WHERE DancerId = " & CStr(DancerId)
-            RSx = RecordsetOpenSql(RotationDatabase, SqlString, Rb, 0)
+            RSx = RecordsetOpenSql(RotationDatabase, SqlString, OpenErrorFlag, 0)
 
             ' A failed open jumps straight to cleanup with Count still 0, so the "not found"
             ' message shows and the form closes.
-            If Rb = True Then GoTo GetOut
+            If OpenErrorFlag = True Then GoTo GetOut
             With RSx
 
                 Count = .RecordCount

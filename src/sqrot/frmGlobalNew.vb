@@ -210,10 +210,10 @@ Public Class frmGlobalNew
             Dim PartnerGidX As Int32 = ValInt32(txtPartnerGID.Text)
             Dim Selection As String = String.Empty
 
-            Dim x1 As Boolean
+            Dim OpenErrorFlag As Boolean
             Dim rs1 As dao.Recordset
-            rs1 = RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "GlobalTable", x1, 0)
-            If x1 Then Exit Sub
+            rs1 = RecordsetOpenTable(RotationDatabaseX.RotationDatabase, "GlobalTable", OpenErrorFlag, 0)
+            If OpenErrorFlag Then Exit Sub
 
             Dim Item As Int32 = 0
             ' Entries are filled from index 1 to match the 1-based Collection, so slot 0 stays
