@@ -330,7 +330,7 @@ Partial Friend Class frmDancerTable
         EnableMenus(False)
 
         Dim OpenErrorFlag As Boolean
-        Dim JustOnePhone As Boolean
+        Dim ShowDancerFlag As Boolean
         Dim DancerId As Integer
         Dim FlagData As String = String.Empty
         Dim DesiredId As Integer
@@ -434,16 +434,16 @@ Partial Friend Class frmDancerTable
                 IpClass.TryDoEvents()
 
                 DancerId = DatabaseRoutX.RsGet_Int32OrNegOne(MainRecordSet, "DancerId")
-                JustOnePhone = True
+                ShowDancerFlag = True
 
                 If NRec > 0 Then
                     ' A result above 0 means found. Found dancers are left out of the grid and
                     ' list, so only dancers not yet in the rotation are offered.
                     nri = ArraySearchX.IndexOfValueInInt32Array(DancerId, IgnoreDancerIds, 1, NRec)
-                    If nri > 0 Then JustOnePhone = False
+                    If nri > 0 Then ShowDancerFlag = False
                 End If
 
-                If JustOnePhone Then
+                If ShowDancerFlag Then
                     MeDatasetRecordUpdate(True, DancerId, FlagData)
                 End If
                 NRecProcessed += 1
