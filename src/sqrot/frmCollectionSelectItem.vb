@@ -343,17 +343,17 @@ Friend Class frmCollectionSelectItem
             ColumnCaption(1) = ColumnTitle
             IntegerColumnFlag(1) = False
             RColFlag(1) = False
-            Dim OldHeight As Integer
+            Dim IdColumnWidth As Integer
             Dim I As Integer
             If FormatIsIdAndTextFlag = False Then
-                OldHeight = 0
+                IdColumnWidth = 0
             Else
                 If ((OptionMask And 64) <> 0) Then
-                    OldHeight = 0
+                    IdColumnWidth = 0
                 Else
                     ' The ID column is added with size 0 unless items are in ID:Text form and
                     ' OptionMask bit 64 is clear, in which case it is 36.
-                    OldHeight = 36
+                    IdColumnWidth = 36
                 End If
                 ' The colon count in ColumnTitle sets the column count. "ID:Name:<R>Qty" has two
                 ' colons, so NCol = 3. More than one colon needs OptionMask bit 8.
@@ -417,7 +417,7 @@ Friend Class frmCollectionSelectItem
             End If
 
             With MeGridInfo
-                .ColumnAdd(FIELDNAME_ID, OldHeight, -1, "", 129, ColumnCaption(0))
+                .ColumnAdd(FIELDNAME_ID, IdColumnWidth, -1, "", 129, ColumnCaption(0))
                 .ColumnAdd(FIELDNAME_TEXT, 200, -1, "", 2, ColumnCaption(1))
                 For I = 2 To NCol - 1
                     Dim MyColFlag As Short
