@@ -423,7 +423,6 @@ Public Class frmExceptionFileViewer
     Private Sub MeResize()
         Try
             Dim YY As Integer
-            Dim RemainingHeight As Integer
             Dim GridHeight As Integer
             Dim XX As Integer
             Dim Wid, Hit As Integer
@@ -437,9 +436,7 @@ Public Class frmExceptionFileViewer
             YY = txtFilePathname.Top + txtFilePathname.Height + 4
             ' 4 pixels below the path box and 8 at the bottom. The grid also gets 8 on each side,
             ' hence Wid - 16.
-            RemainingHeight = Hit - YY - 8
-
-            GridHeight = RemainingHeight
+            GridHeight = Hit - YY - 8
             GridControl1.SetBounds(8, YY, Wid - 16, GridHeight)
 
             XX = Toolbar1.Left + Toolbar1.Width + 32
@@ -888,7 +885,6 @@ Public Class frmExceptionFileViewer
 
     Private Sub GridControl1_DoubleClick(sender As Object, e As System.EventArgs) Handles GridControl1.DoubleClick
         Try
-            Dim ConfirmText As String
             Dim FocusUniqueId As Integer
             Dim DateTime As DateTime
             Dim TextData, VersionString As String
@@ -907,11 +903,9 @@ Public Class frmExceptionFileViewer
 
             TextData = Format(DateTime, FORMAT_DATE_TIME) & "  " & VersionString & vbCrLf & vbCrLf & TextData
 
-            ConfirmText = TextData
-
             ' Shows the entry in the same dialog style as an unexpected error, with the title
             ' marking it as simulated.
-            MyMsgBox2NoReturn(ConfirmText, MsgBoxStyle.Exclamation, "Simulated Unexpected Error - " & ProgramName, MMB2.NONE, 2057, 16, 0, "", "", "")
+            MyMsgBox2NoReturn(TextData, MsgBoxStyle.Exclamation, "Simulated Unexpected Error - " & ProgramName, MMB2.NONE, 2057, 16, 0, "", "", "")
 
 
         Catch ex As Exception
@@ -958,8 +952,6 @@ Public Class frmExceptionFileViewer
         Dim UploadComplete As Boolean
         Dim HasTimedOut As Boolean
 
-        Dim UploadFinished As Boolean = False
-
         ' UploadIpFlag stays True from here until the end of the method.
         UploadIpFlag = True
 
@@ -990,8 +982,6 @@ Public Class frmExceptionFileViewer
             ' Exit Try jumps past End Try, so the Me.Enabled = True line below runs on every path,
             ' including errors.
             Me.Enabled = False
-
-            UploadFinished = True
 
             HttpUploadAndWait(Me, "Upload error log to uploads.example",
                  "https://www.uploads.example/helpdb/helpdbupload.php",
