@@ -337,7 +337,6 @@ Partial Friend Class frmDancerTable
         Dim NRec As Integer
         Dim SqlQuery As String
         Dim IgnoreDancerIds() As Integer
-        Dim AddedDancerId As Integer
         Dim IpClass As clsInProgress = Nothing
         Dim ListUpdateFlag As Boolean = False
 

@@ -63,7 +63,6 @@ Partial Friend Class frmMain
         Dim FileList() As String
 
         Dim FilesFound As Integer
-        Dim icount As Integer
 
         Dim S As String
         Dim dindex As Integer
@@ -165,14 +164,11 @@ Partial Friend Class frmMain
         Dim MapColId() As Integer
 
         Dim MapColNum As Integer
-        Dim icount As Integer
         Dim SqlString As String
         Dim Rs10 As dao.Recordset
-        Dim SMapDescription As String
         Dim SMapMenuText As String
 
         Dim mapindex As Integer
-        Dim S As String
         Dim dindex As Integer
         Dim M0 As Integer
         Dim Mmax As Integer
@@ -305,12 +301,9 @@ Partial Friend Class frmMain
 
     Private Sub Me_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        Dim M As Boolean
-        Dim Mtemp As String
 
         Dim ex1 As Exception
         Dim ex2 As Exception
-        Dim ex3 As Exception
 
         Try
 
