@@ -197,11 +197,11 @@ Partial Friend Class frmDancerTableItemEdit
                     ' TC(2). Any other value, including -1, checks no role button.
                     Select Case RsGet_Int32OrNegOne(RSx, "Role") - 1
                         Case 0
-                            TbButtonChecked(ToolbarRole, TC(0), True, 0)
+                            TbButtonChecked(ToolbarRole, TC(JM.BOY), True, 0)
                         Case 1
-                            TbButtonChecked(ToolbarRole, TC(1), True, 0)
+                            TbButtonChecked(ToolbarRole, TC(JM.GIRL), True, 0)
                         Case 2
-                            TbButtonChecked(ToolbarRole, TC(2), True, 0)
+                            TbButtonChecked(ToolbarRole, TC(JM.ANY), True, 0)
                     End Select
 
                     ComboBoxSetListIndexByItemData(ComboPreferredRole, RsGet_Int32OrNegOne(RSx, "PreferredRole"), 1)
@@ -210,11 +210,11 @@ Partial Friend Class frmDancerTableItemEdit
                     ' category button.
                     Select Case RsGet_Int32OrNegOne(RSx, "Category") + 1
                         Case 1
-                            TbButtonChecked(ToolbarCategory, TK(0), True, 0)
+                            TbButtonChecked(ToolbarCategory, TK(KM.NORMAL), True, 0)
                         Case 0
-                            TbButtonChecked(ToolbarCategory, TK(1), True, 0)
+                            TbButtonChecked(ToolbarCategory, TK(KM.STUDENT), True, 0)
                         Case 2
-                            TbButtonChecked(ToolbarCategory, TK(2), True, 0)
+                            TbButtonChecked(ToolbarCategory, TK(KM.ANGEL), True, 0)
                     End Select
 
                     ' A stored value outside the Short range throws here and lands in the Catch,
@@ -383,9 +383,9 @@ GetOut:
 
             cmdSave.Enabled = DirtyFlag
 
-            TbButtonEnable(Toolbar1, TB(0), DirtyFlag)
+            TbButtonEnable(Toolbar1, TB(IM.SAVE), DirtyFlag)
             t = DirtyFlag
-            TbButtonEnable(Toolbar1, TB(1), t)
+            TbButtonEnable(Toolbar1, TB(IM.RESET), t)
             ' New stays enabled after a save as long as ModifiedFlag is set, even when there are
             ' no pending edits.
             cmdNew.Enabled = (DirtyFlag Or ModifiedFlag)

@@ -424,16 +424,16 @@ Partial Friend Class frmDancerTableItemEdit
                 Call ToolbarRoutX.TbButtonChecked(ToolbarRole, Button, (Index = Button), 1)
             Next Button
 
-            PreferredRoleIsEnabled = TbButtonIsChecked(ToolbarRole, TC(2))
+            PreferredRoleIsEnabled = TbButtonIsChecked(ToolbarRole, TC(JM.ANY))
             lblPreferredRole.Enabled = PreferredRoleIsEnabled
             ComboPreferredRole.Enabled = PreferredRoleIsEnabled
 
             ' Unless TC(2) is checked, the preferred role is locked and forced to 1 for TC(0) or 2
             ' for TC(1).
             If Not PreferredRoleIsEnabled Then
-                If TbButtonIsChecked(ToolbarRole, TC(0)) Then
+                If TbButtonIsChecked(ToolbarRole, TC(JM.BOY)) Then
                     TbDancerRole = 1
-                ElseIf TbButtonIsChecked(ToolbarRole, TC(1)) Then
+                ElseIf TbButtonIsChecked(ToolbarRole, TC(JM.GIRL)) Then
                     TbDancerRole = 2
                 Else
                     ' When neither TC(0) nor TC(1) is checked, the preferred role is left
