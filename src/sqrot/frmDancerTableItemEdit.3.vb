@@ -364,7 +364,6 @@ GetOut:
         ' Only do anything if the DirtyFlag is changed
         '
         Dim v As Boolean
-        Dim t As Boolean
 
         Try
 
@@ -384,8 +383,7 @@ GetOut:
             cmdSave.Enabled = DirtyFlag
 
             TbButtonEnable(Toolbar1, TB(IM.SAVE), DirtyFlag)
-            t = DirtyFlag
-            TbButtonEnable(Toolbar1, TB(IM.RESET), t)
+            TbButtonEnable(Toolbar1, TB(IM.RESET), DirtyFlag)
             ' New stays enabled after a save as long as ModifiedFlag is set, even when there are
             ' no pending edits.
             cmdNew.Enabled = (DirtyFlag Or ModifiedFlag)
