@@ -555,8 +555,8 @@ Partial Friend Class frmDancerTable
           ListView1.Visible = False
           ' The checkbox panel belongs to grid mode only.
           panelCheckboxes.Visible = True
-          TbButtonChecked(Toolbar1, TB(13), True, 0)
-          TbButtonChecked(Toolbar1, TB(14), False, 0)
+          TbButtonChecked(Toolbar1, TB(IM.SHOW_STANDARD), True, 0)
+          TbButtonChecked(Toolbar1, TB(IM.SHOW_CONDENSED), False, 0)
           MeDisplayType = 1
           ' Scrolls so the carried-over selection is on screen.
           XtraGridSelectedRowMakeVisible(GridControl1)
@@ -570,8 +570,8 @@ Partial Friend Class frmDancerTable
           GridControl1.Visible = False
           ListView1.Visible = True
           panelCheckboxes.Visible = False
-          TbButtonChecked(Toolbar1, TB(13), False, 0)
-          TbButtonChecked(Toolbar1, TB(14), True, 0)
+          TbButtonChecked(Toolbar1, TB(IM.SHOW_STANDARD), False, 0)
+          TbButtonChecked(Toolbar1, TB(IM.SHOW_CONDENSED), True, 0)
           MeDisplayType = 2
         Case Else
           MsgBox("RotationDatabase.SetDisplay, Bad DisplayType = " & DisplayType)
