@@ -83,7 +83,7 @@ Partial Friend Class frmMyMsgBox
     ''' </summary>
     Private Sub Me_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         Try
-            Dim A As Boolean = ThisFormFtt
+            Dim FirstActivationFlag As Boolean = ThisFormFtt
             If ThisFormFtt Then
                 ThisFormFtt = False
                 InitializeLineNumbers()
@@ -149,7 +149,7 @@ Partial Friend Class frmMyMsgBox
                 DoEvents()
                 SetFocusTo(RichTextBox1)
                 DoEvents()
-                If A Then
+                If FirstActivationFlag Then
 
                     ' Until this point InitIpFlag makes the key handlers ignore all input, so
                     ' keystrokes during setup cannot pick an answer.
