@@ -87,7 +87,7 @@ Friend Class frmAppFolder
             If Not String.IsNullOrEmpty(FolderPathname) Then
                 ComboBox1.Text = FolderPathname
             Else
-                ComboBoxSetListIndexByItemData(ComboBox1, 1, CShort(1))
+                ComboBoxSetListIndexByItemData(ComboBox1, 1, 1)
             End If
             SelectAllOnEnterComboBox(ComboBox1)
             ToolbarInitialize()

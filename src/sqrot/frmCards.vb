@@ -928,7 +928,7 @@ Friend Class frmCards
 
             If (PwMaxNCol < 6 + PwNCoupleCol * PwColsPerEntry) Then
                 ' This gives how many couples would fit, shown only in the message.
-                NCol = CInt(PwMaxNCol - 6) \ PwColsPerEntry
+                NCol = (PwMaxNCol - 6) \ PwColsPerEntry
                 Msg = CStr(PwNCoupleCol) & " couples have been selected." & vbCrLf
                 Msg = Msg & "Only " & NCol & " couples can fit on a line." & vbCrLf & vbCrLf
                 Msg = Msg & "Do one or more of the following:" & vbCrLf
