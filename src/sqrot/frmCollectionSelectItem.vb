@@ -417,8 +417,8 @@ Friend Class frmCollectionSelectItem
             End If
 
             With MeGridInfo
-                .ColumnAdd(FIELDNAME_ID, IdColumnWidth, -1, "", 129, ColumnCaption(0))
-                .ColumnAdd(FIELDNAME_TEXT, 200, -1, "", 2, ColumnCaption(1))
+                .ColumnAdd(FIELDNAME_ID, IdColumnWidth, GIF_NONE, "", 129, ColumnCaption(0))
+                .ColumnAdd(FIELDNAME_TEXT, 200, GIF_NONE, "", 2, ColumnCaption(1))
                 For I = 2 To NCol - 1
                     Dim MyColFlag As Short
                     If IntegerColumnFlag(I) Then
@@ -427,7 +427,7 @@ Friend Class frmCollectionSelectItem
                         MyColFlag = 2
                     End If
                     If RColFlag(I) Then MyColFlag = MyColFlag Or 128
-                    .ColumnAdd(FIELDNAME_EXTRA & I, 200, -1, "", MyColFlag, ColumnCaption(I))
+                    .ColumnAdd(FIELDNAME_EXTRA & I, 200, GIF_NONE, "", MyColFlag, ColumnCaption(I))
                 Next I
             End With
             Dim FlagFlag As Short = 2
