@@ -155,10 +155,8 @@ Friend Class frmCards
             PcFontSize = RegistryReadSingleWithRange(REG_FONT_SIZE, 6, 18, 10)
             LeftJustifyFlag = RegistryReadBoolean(REG_LEFT_JUSTIFY_FLAG, True)
             PcHeader = RegistryReadString(REG_HEADER, "")
-            ' These ranges repeat TEXT_MIN_CPL/TEXT_MAX_CPL and TEXT_MIN_LPP/TEXT_MAX_LPP as
-            ' literals, and the two must agree.
-            PcTextCpl = RegistryReadInt16WithRange(REG_TEXT_CPL, 20, 9999, 80)
-            PcTextLpp = RegistryReadInt16WithRange(REG_TEXT_LPP, 20, 9999, 63)
+            PcTextCpl = RegistryReadInt16WithRange(REG_TEXT_CPL, TEXT_MIN_CPL, TEXT_MAX_CPL, 80)
+            PcTextLpp = RegistryReadInt16WithRange(REG_TEXT_LPP, TEXT_MIN_LPP, TEXT_MAX_LPP, 63)
             DestinationPrinterFlag = RegistryReadBoolean(REG_DESTINATION_PRINTER_FLAG, True)
 
             NumericUpDownInit(NumericUpDownStartCouple, PcMinNCouple, PcMaxNCouple, PcBegCoupleIndex)
