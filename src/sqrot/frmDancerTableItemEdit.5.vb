@@ -202,7 +202,7 @@ Partial Friend Class frmDancerTableItemEdit
                 Gi = GridInfo(i)
                 ' Column "N" holds the 1-based position of the row in its list. The Move routines
                 ' use this as an array index.
-                Gi.ColumnAdd("N", 40, FieldWidthMatchMode.NONE, "", FormatTypeX.IntegerNoCommas, "#")
+                Gi.ColumnAdd(FIELDNAME_ORDINAL, 40, FieldWidthMatchMode.NONE, "", FormatTypeX.IntegerNoCommas, "#")
                 Gi.ColumnAdd(FIELDNAME_NAME, 200, FieldWidthMatchMode.WIDEST_VALUE, "", FormatTypeX.Text, "")
                 Gi.ColumnAdd(FIELDNAME_ID, 40, FieldWidthMatchMode.NONE, "", FormatTypeX.IntegerNoCommas, _
                              FIELDNAME_ID)
@@ -222,7 +222,7 @@ Partial Friend Class frmDancerTableItemEdit
                 End Select
                 XtraGridInitGridView(G, "", 513, 20)
                 '   Create DataTable
-                GridDataTable(i) = XtraGridCreateFromGridInfo(G, GridInfo(i), GifImageList, "N")
+                GridDataTable(i) = XtraGridCreateFromGridInfo(G, GridInfo(i), GifImageList, FIELDNAME_ORDINAL)
                 '   Hide the column headers to save screen real estate
                 XtraGridColumnHeadersVisiblePut(G, False)
                 '   Size the grid column widths to fill the grid view
@@ -273,7 +273,7 @@ Partial Friend Class frmDancerTableItemEdit
                     i += 1
                     ' The numbering follows list order, so the N value of a row equals its index
                     ' in the array from GetListIntArray.
-                    dr.Item("N") = i
+                    dr.Item(FIELDNAME_ORDINAL) = i
                     dr.Item(FIELDNAME_NAME) = DancerNameFromDancerId(DancerId)
                     .Rows.Add(dr)
                 End With
@@ -403,7 +403,7 @@ Partial Friend Class frmDancerTableItemEdit
         Try
             '   Convert the list to and integer array
             A = GetListIntArray(GetCurList(IGrid))
-            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), "N")
+            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ORDINAL)
             DancerId = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ID)
             N = A.Length - 1
             ' An ordinal past the end of the list means the grid and the list are out of step, so
@@ -465,7 +465,7 @@ Partial Friend Class frmDancerTableItemEdit
         Try
             '   Convert the list to and integer array
             A = GetListIntArray(GetCurList(IGrid))
-            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), "N")
+            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ORDINAL)
             DancerId = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ID)
             N = A.Length - 1
             If i > A.Length - 1 Then
@@ -494,7 +494,7 @@ Partial Friend Class frmDancerTableItemEdit
         Try
             '   Convert the list to and integer array
             A = GetListIntArray(GetCurList(IGrid))
-            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), "N")
+            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ORDINAL)
             DancerId = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ID)
             N = A.Length - 1
             If i > A.Length - 1 Then
@@ -527,7 +527,7 @@ Partial Friend Class frmDancerTableItemEdit
         Try
             '   Convert the list to and integer array
             A = GetListIntArray(GetCurList(IGrid))
-            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), "N")
+            i = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ORDINAL)
             DancerId = XtraGridGetCellValueIntegerFromFirstSelectedRow(GetCurGrid(IGrid), FIELDNAME_ID)
             N = A.Length - 1
             If i > A.Length - 1 Then
