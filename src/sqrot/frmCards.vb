@@ -421,7 +421,7 @@ Friend Class frmCards
         Dim ItipString As String
         Dim FileNumber As Int32
         Dim CardFileOpen As Boolean
-        Dim TempFlag As Boolean
+        Dim SelectedFlag As Boolean
         Dim IpInProgress As clsInProgress
         Dim ex As Exception
 
@@ -491,8 +491,8 @@ Friend Class frmCards
             ' The default file name is the range text, for example "5 to 25 couples, 10 tips.txt".
             OutputPathname = FolderAndFilename(OutputFolder, DefaultStr() & ".txt")
 
-            GetOutputPathname("Output file", OutputPathname, "", 1, TempFlag, 0)
-            If (Not TempFlag) Then
+            GetOutputPathname("Output file", OutputPathname, "", 1, SelectedFlag, 0)
+            If (Not SelectedFlag) Then
                 ' The card file was opened before the output dialog, so it must be closed here
                 ' when the user cancels.
                 FileClose(FileNumber)
