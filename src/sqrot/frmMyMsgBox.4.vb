@@ -311,14 +311,14 @@ Partial Friend Class frmMyMsgBox
         Static ReplaceMatchCase As Boolean = False
         Static ReplaceString1 As String = String.Empty
         Static ReplaceString2 As String = String.Empty
-        Static ReplaceStart As Integer = -1
-        Static ReplaceCount As Integer = -1
+        Static ReplaceFormLeft As Integer = -1
+        Static ReplaceFormTop As Integer = -1
         Try
             ' Replace is offered only when the contents may be edited.
             If UserCanEditContentsFlag = False Then Exit Sub 'does not use show edit
             Dim OkayPressedFlag As Boolean
             Dim ReplaceMode As CompareMethod
-            ReplaceDialogX.ReplaceDialog(ReplaceStart, ReplaceCount, FormCaption, ReplaceString1, ReplaceString2, ReplaceMatchCase, OkayPressedFlag, 0)
+            ReplaceDialogX.ReplaceDialog(ReplaceFormLeft, ReplaceFormTop, FormCaption, ReplaceString1, ReplaceString2, ReplaceMatchCase, OkayPressedFlag, 0)
             If OkayPressedFlag = False Then Exit Sub
             MousePointerX.MousePush(Me, True)
             If ReplaceMatchCase = True Then ReplaceMode = CompareMethod.Binary Else ReplaceMode = CompareMethod.Text
