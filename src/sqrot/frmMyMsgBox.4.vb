@@ -53,9 +53,9 @@ Partial Friend Class frmMyMsgBox
     End Sub
 
     Private Sub MeRefresh()
-        Dim Unicode As Boolean
+        Dim ReadErrorFlag As Boolean
         ' MessageStr holds the file path here, and the file is reread on every refresh.
-        RtfContentsStr = FileRoutX.FileContentsReadString(MessageStr, Unicode)
+        RtfContentsStr = FileRoutX.FileContentsReadString(MessageStr, ReadErrorFlag)
         UpdateRtf()
     End Sub
 
