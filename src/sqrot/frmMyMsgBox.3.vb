@@ -705,14 +705,14 @@ Partial Friend Class frmMyMsgBox
     End Sub
 
     Private Sub MeEditText()
-        Dim bUnused As Boolean, bChanged As Boolean, s As String
+        Dim ErrFlag As Boolean, bChanged As Boolean, s As String
 
         Try
 
-            s = FileRoutX.FileContentsReadString(MessageStr, bUnused)
-            ' If the read reports bUnused = True, the edit is abandoned before anything is
+            s = FileRoutX.FileContentsReadString(MessageStr, ErrFlag)
+            ' If the read reports ErrFlag = True, the edit is abandoned before anything is
             ' changed.
-            If bUnused Then Exit Sub
+            If ErrFlag Then Exit Sub
 
             Me.txtHidden.Text = s
 
@@ -725,8 +725,8 @@ Partial Friend Class frmMyMsgBox
                 If VdcMisc.ExistFile(MessageStr) Then Exit Sub
                 s = Me.txtHidden.Text
                 Me.txtHidden.Text = ""
-                FileRoutX.FileContentsWriteString(MessageStr, s, bUnused)
-                If bUnused Then Exit Sub
+                FileRoutX.FileContentsWriteString(MessageStr, s, ErrFlag)
+                If ErrFlag Then Exit Sub
 
                 MeRefresh()
             End If
@@ -758,14 +758,14 @@ Partial Friend Class frmMyMsgBox
 
     Private Sub MeSaveAsRtf()
 
-        Dim bUserPressedCancel As Boolean, bUnused As Boolean
+        Dim WasSavedFlag As Boolean, CloseParentFlag As Boolean
 
         Try
 
-            ' The last argument selects the format: 7 here, 6 for text. When bUnused comes back
+            ' The last argument selects the format: 7 here, 6 for text. When CloseParentFlag comes back
             ' True, bits &H800 and &H400 of OptionMaskTwo are cleared before the form closes.
-            RtfRoutX.RtfSaveAs(RichTextBox1, OutputFolder, FormCaption, bUserPressedCancel, bUnused, 7)
-            If bUnused Then
+            RtfRoutX.RtfSaveAs(RichTextBox1, OutputFolder, FormCaption, WasSavedFlag, CloseParentFlag, 7)
+            If CloseParentFlag Then
                 OptionMaskTwo = OptionMaskTwo And Not (2048 Or &H400)
                 Me.Close()
             End If
@@ -776,11 +776,11 @@ Partial Friend Class frmMyMsgBox
     End Sub
 
     Private Sub MeSaveAsText()
-        Dim bUserPressedCancel As Boolean, bUnused As Boolean
+        Dim WasSavedFlag As Boolean, CloseParentFlag As Boolean
 
         Try
-            RtfRoutX.RtfSaveAs(RichTextBox1, OutputFolder, FormCaption, bUserPressedCancel, bUnused, 6)
-            If bUnused Then
+            RtfRoutX.RtfSaveAs(RichTextBox1, OutputFolder, FormCaption, WasSavedFlag, CloseParentFlag, 6)
+            If CloseParentFlag Then
                 OptionMaskTwo = OptionMaskTwo And Not (2048 Or &H400)
 
                 Me.Close()
