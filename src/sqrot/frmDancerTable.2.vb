@@ -670,15 +670,15 @@ Partial Friend Class frmDancerTable
         ' Updates the attributes for the selected dancers.
         '=======================================================
 
-        Dim EditCancelledFlag As Boolean
+        Dim AddAnotherFlag As Boolean
         Dim OpenErrorFlag As Boolean
 
         Try
             ' Uses the selection arrays as already filled; they are not refreshed here. The ByRef
             ' results from MeEditItem are not used.
             If NArraySelectedUniqueId = 1 Then
-                Dim FullName As String = String.Empty
-                MeEditItem(False, EditCancelledFlag, FullName)
+                Dim FlagData As String = String.Empty
+                MeEditItem(False, AddAnotherFlag, FlagData)
             Else
                 If NArraySelectedUniqueId > 1 Then
                     ' Only fields whose Change flag is set on the form are written; the other

@@ -66,8 +66,8 @@ Partial Friend Class frmDancerTable
             '***************************
             Dim InputPathname As String = String.Empty
             Dim DidSelectFlag As Boolean
-            Dim OtherFlag As Boolean
-            GetInputPathname("Input " & DancerWord & " File", InputPathname, "", -1, DidSelectFlag, OtherFlag, 0)
+            Dim ReadonlyFlag As Boolean
+            GetInputPathname("Input " & DancerWord & " File", InputPathname, "", -1, DidSelectFlag, ReadonlyFlag, 0)
             If DidSelectFlag = False Then Exit Sub
 
             '***************************
@@ -492,7 +492,7 @@ Partial Friend Class frmDancerTable
         Public Vaccinated2 As Boolean
     End Structure
     Private Sub mnuImportFromCsvOrTsv_Click(sender As Object, e As EventArgs) Handles mnuImportFromCsvOrTsv.Click
-        Dim OtherFlag As Boolean
+        Dim ReadonlyFlag As Boolean
         Try
             '******************************
             'find out which file the user wants to read
@@ -500,7 +500,7 @@ Partial Friend Class frmDancerTable
             Dim InputPathname As String = ""
             Dim FilenameSelection As String = "CSV and TSV Files (*.csv;*.tsv)|*.csv;*.tsv"
             Dim DidSelectFlag As Boolean
-            GetInputPathname("CSV or TSV File", InputPathname, FilenameSelection, 1, DidSelectFlag, OtherFlag, 0)
+            GetInputPathname("CSV or TSV File", InputPathname, FilenameSelection, 1, DidSelectFlag, ReadonlyFlag, 0)
             If DidSelectFlag = False Then Exit Sub
 
             '******************************

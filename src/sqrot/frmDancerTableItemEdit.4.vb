@@ -378,7 +378,7 @@ Partial Friend Class frmDancerTableItemEdit
     End Sub
     Private Sub MeEditNotes()
         Dim Title As String
-        Dim CancelFlag As Boolean
+        Dim NotesModifiedFlag As Boolean
 
         Try
             If GetCurrentName().Length > 0 Then
@@ -386,7 +386,7 @@ Partial Friend Class frmDancerTableItemEdit
             Else
                 Title = "Notes"
             End If
-            Call BigEditX.BigEditTextBox(Title, Me.txtNotes, BigEditX.EnumBigEditIconIndex.ADD_NOTE, CancelFlag, 16, "")
+            Call BigEditX.BigEditTextBox(Title, Me.txtNotes, BigEditX.EnumBigEditIconIndex.ADD_NOTE, NotesModifiedFlag, 16, "")
         Catch ex As Exception
             Call ExceptionMessage(ex, "")
         End Try

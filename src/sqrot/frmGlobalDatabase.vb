@@ -556,13 +556,13 @@ Public Class frmGlobalDatabase
 
         Dim returnPathname As String = ""
         Dim BackupHasBeenMadeFlag As Boolean
-        Dim CancelledFlag As Boolean
+        Dim ReadonlyFlag As Boolean
         Dim PathOkFlag As Boolean
         Dim filter As String
         Try
 
             filter = "CSV and TSV Files (*.csv;*.tsv)|*.csv;*.tsv"
-            GetPathX.GetInputPathname("CSV or TSV File", returnPathname, filter, 1, PathOkFlag, CancelledFlag, 0)
+            GetPathX.GetInputPathname("CSV or TSV File", returnPathname, filter, 1, PathOkFlag, ReadonlyFlag, 0)
             ' Returns before anything is changed when no usable path was chosen, including when
             ' the dialog is cancelled.
             If Not PathOkFlag Then Exit Sub

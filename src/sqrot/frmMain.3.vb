@@ -23,7 +23,7 @@ Partial Friend Class frmMain
         Dim Sql As String
         Dim Rst As dao.Recordset
         Dim ErrFlag As Boolean
-        Dim CancelledFlag As Boolean
+        Dim UpdatedCurrentFlag As Boolean
 
         '----- One procedure open at a time
         Static BusyFlag As Boolean = False
@@ -74,10 +74,10 @@ Partial Friend Class frmMain
                 End If
 
                 If Action = ActionEnum.SelectRotation Or EntryId <= 0 Then
-                    ' CancelledFlag is not consulted here. Only EntryId decides what happens next:
+                    ' UpdatedCurrentFlag is not consulted here. Only EntryId decides what happens next:
                     ' if it is still zero or below after the prompt, the check that follows leaves
                     ' without opening anything.
-                    SQROTX.RotationSelect(EntryId, -1, CancelledFlag, RotationAdminLevelEnum.PUBLIC_ROTATION)
+                    SQROTX.RotationSelect(EntryId, -1, UpdatedCurrentFlag, RotationAdminLevelEnum.PUBLIC_ROTATION)
                 End If
 
             End If
