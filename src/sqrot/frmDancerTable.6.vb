@@ -541,9 +541,9 @@ Partial Friend Class frmDancerTable
         Try
 
             'loop to get string of GIDs
-            Dim __AgainFlag As Boolean = True
-            While __AgainFlag
-                __AgainFlag = False
+            Dim AskAgainFlag As Boolean = True
+            While AskAgainFlag
+                AskAgainFlag = False
                 Dim ok As Boolean
                 BigEditString("Add dancers by list of Global IDs", errorText, -1, BigEditX.EnumBigEditIconIndex.PENCIL, ok, _
                               10832, "Enter Global IDs, separated by commas:")
@@ -635,7 +635,7 @@ Partial Friend Class frmDancerTable
                 If sb2.Length > 0 Then
                     MyMsgBox2OwnerNoReturn(Me, sb2.ToString, vbOKOnly, "Errors Found", MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
                     If errorText.Length > 0 Then
-                        __AgainFlag = True
+                        AskAgainFlag = True
                     End If
                 End If
 
