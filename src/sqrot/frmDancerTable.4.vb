@@ -609,8 +609,8 @@ Partial Friend Class frmDancerTable
                 SelectedFlagId(i) = ValInt32(tempArray(i - 1).ToString)
             Next
 
-            Dim IpFlag As New clsInProgress()
-            With IpFlag
+            Dim IpClass As New clsInProgress()
+            With IpClass
                 .SetCallingForm(Me)
                 .FormCaption = Me.Text
                 .IpMsgFontSize = 10
@@ -629,7 +629,7 @@ Partial Friend Class frmDancerTable
             '********************************************
             Dim FlagsStr As String = String.Empty
             For i = 1 To NArraySelectedUniqueId
-                IpFlag.TryDoEvents()
+                IpClass.TryDoEvents()
 
                 DancerId = ArraySelectedUniqueId(i)
 
@@ -708,7 +708,7 @@ Partial Friend Class frmDancerTable
                 '******************************
                 '*update gauge and message
                 '******************************
-                IpFlag.GaugeValue = i
+                IpClass.GaugeValue = i
 
                 ' Each dancer's row is refreshed right after its flags are written.
                 RefreshById(DancerId)
@@ -717,8 +717,8 @@ Partial Friend Class frmDancerTable
             '******************************
             '*end of form
             '******************************
-            IpFlag.EndForm()
-            IpFlag = Nothing
+            IpClass.EndForm()
+            IpClass = Nothing
         Catch Ex As Exception
             ExceptionMessage(Ex, "")
         End Try
