@@ -241,11 +241,11 @@ Friend Class frmBrowseForDatabase
                             , ByVal e As System.EventArgs _
                             ) Handles Me.Resize
         Try
-            Dim ScaleEnd As Int32
+            Dim ScaleHeight As Int32
             Dim ScaleWidth As Int32
             Dim Pixels As Int32
 
-            GetScaleWidthHeight(Me, ScaleWidth, MIN_WIDTH, ScaleEnd, 200)
+            GetScaleWidthHeight(Me, ScaleWidth, MIN_WIDTH, ScaleHeight, 200)
 
             ' Position right end of toolbar (it autosizes)
             Pixels = ScaleWidth - 16 - Me.Toolbar1.Width
