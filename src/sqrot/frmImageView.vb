@@ -140,10 +140,9 @@ Public Class frmImageView
 
 	Private Sub MePrint()
 		Try
-			Dim ESCMB As String = "Print image?"
 			Dim MB As MsgBoxResult
 			' The second button is the default, so pressing Enter cancels the print.
-			MB = MyMsgBox2(ESCMB, vbYesNo Or vbQuestion Or vbDefaultButton2, "Confirm Print", MMB2.NONE, 512, 0, 0, "Print", "Cancel", "")
+			MB = MyMsgBox2("Print image?", vbYesNo Or vbQuestion Or vbDefaultButton2, "Confirm Print", MMB2.NONE, 512, 0, 0, "Print", "Cancel", "")
 			If MB <> vbYes Then
 				Return
 			End If
