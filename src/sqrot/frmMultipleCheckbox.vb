@@ -127,8 +127,6 @@ Friend Class frmMultipleCheckbox
             ' Rows per column, rounded up: 7 boxes in 3 columns give (7+2)\3 = 3 rows. NCol must
             ' be at least 1, or this divides by zero.
             Dim NRow As Integer = (NBox + NCol - 1) \ NCol
-            Dim H As Font = New Font("Microsoft Sans Serif", 8.25F, FontStyle.Bold)
-            H.Dispose()
             Dim CheckHStep As Integer = CtlDefaultWidth + CtlDefaultHSpacing
             Dim CheckVStep As Integer = CtlDefaultHeight
             Dim CheckBoxXStart As Integer = CheckLeftStart
