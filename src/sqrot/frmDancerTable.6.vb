@@ -208,14 +208,14 @@ Partial Friend Class frmDancerTable
     End Sub
 
     ''' <summary>
-    ''' The -2 status is in effect only for this one MeAddToRotation call. The previous value is put
+    ''' The STATUS_ABSENT status is in effect only for this one MeAddToRotation call. The previous value is put
     ''' back right after it.
     ''' </summary>
     Private Sub MeAddAsAbsent()
         Dim hold As Integer
 
         hold = StatusOnAddToRotation
-        StatusOnAddToRotation = -2
+        StatusOnAddToRotation = STATUS_ABSENT
 
         MeAddToRotation()
 
