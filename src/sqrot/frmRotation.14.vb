@@ -36,8 +36,8 @@ Partial Friend Class frmRotation
                 .RegistryKey = "RotationWindowHistory"
                 .RegistryRead("")
             End With
-            ReDim Macaroni(MAX_N_ROTATION_HISTORY)
-            History2X.HistoryMenuCreate(mnuFile, mnuFileHistoryPlaceHolder, Macaroni, AddressOf MenuRotationHistoryClick)
+            ReDim mnuFileHistory(MAX_N_ROTATION_HISTORY)
+            History2X.HistoryMenuCreate(mnuFile, mnuFileHistoryPlaceHolder, mnuFileHistory, AddressOf MenuRotationHistoryClick)
 
             Grid2NCol = RegistryReadInt32WithRange(REG_CONDENSED_NCOL, CONDENSED_NCOL_MIN, CONDENSED_NCOL_MAX, CONDENSED_NCOL_DEFAULT)
             Grid2FontSize = RegistryReadSingle(REG_CONDENSED_FONTSIZE, Grid2FontSize)

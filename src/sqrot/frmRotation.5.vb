@@ -728,9 +728,9 @@ Partial Class frmRotation
                 End If
             Next i
 
-            ' Macaroni holds the history menu items that History2X.HistoryMenuUpdate fills beside
+            ' mnuFileHistory holds the history menu items that History2X.HistoryMenuUpdate fills beside
             ' mnuDashFileHistory.
-            History2X.HistoryMenuUpdate(RotationHistory, Macaroni, mnuDashFileHistory)
+            History2X.HistoryMenuUpdate(RotationHistory, mnuFileHistory, mnuDashFileHistory)
 
         Catch ex As Exception
             ExceptionRout.ExceptionMessage(ex)

@@ -327,7 +327,7 @@ Partial Friend Class frmRotation
     ''' An array field with no size is Nothing. Indexing it or taking UBound before it is sized or
     ''' assigned throws.
     ''' </summary>
-    Private Macaroni() As ToolStripMenuItem
+    Private mnuFileHistory() As ToolStripMenuItem
 
     Private InitIpFlag As Boolean
     Private ShowToolbarFlag As Boolean
