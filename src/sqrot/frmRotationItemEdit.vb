@@ -977,11 +977,11 @@ Exit_PopulatePartnerList:
     End Sub
 
     Private Sub RoleCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Static ReEnterFlagMan As Boolean = False
+        Static ReEnterFlagRole As Boolean = False
         Dim NewIndex As Integer
         Dim Index As Integer
 
-        If (ReEnterFlagMan) Then Exit Sub Else ReEnterFlagMan = True
+        If (ReEnterFlagRole) Then Exit Sub Else ReEnterFlagRole = True
 
         Try
 
@@ -998,15 +998,15 @@ Exit_PopulatePartnerList:
             ExceptionMessage(excp, "")
         End Try
 
-        ReEnterFlagMan = False
+        ReEnterFlagRole = False
     End Sub
 
     Private Sub CategoryCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Static ReEnterFlagWoman As Boolean = False
+        Static ReEnterFlagCategory As Boolean = False
         Dim NewIndex As Integer
         Dim Index As Integer
 
-        If (ReEnterFlagWoman) Then Exit Sub Else ReEnterFlagWoman = True
+        If (ReEnterFlagCategory) Then Exit Sub Else ReEnterFlagCategory = True
 
         Try
 
@@ -1020,7 +1020,7 @@ Exit_PopulatePartnerList:
             ExceptionMessage(excp, "")
         End Try
 
-        ReEnterFlagWoman = False
+        ReEnterFlagCategory = False
     End Sub
 
     Private Sub StatusCheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
