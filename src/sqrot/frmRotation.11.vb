@@ -61,7 +61,7 @@ Partial Friend Class frmRotation
         Dim Ira As Integer
         Dim DancerIdAle As Integer = 0
         Dim CoupleNameAle As String = ""
-        Dim DancerIdAle2 As Integer = 0
+        Dim DancerIndexLena As Integer = 0
         Dim CoupleNameNew As String = ""
         Dim FirstNameAle As String = ""
         Dim LastNameAle As String = ""
@@ -83,8 +83,8 @@ Partial Friend Class frmRotation
                 ' Dancers with no desired partner, or whose partner is not loaded in this event,
                 ' are left unchanged.
                 If DancerIdLena <= 0 Then Exit Sub
-                DancerIdAle2 = DancerIdToDancerIndex(DancerIdLena)
-                If DancerIdAle2 <= 0 Then Exit Sub
+                DancerIndexLena = DancerIdToDancerIndex(DancerIdLena)
+                If DancerIndexLena <= 0 Then Exit Sub
 
                 SqrotDatabaseX.FirstAndLastNameFromDancerId(DancerIdAle, FirstNameAle, LastNameAle)
 
@@ -95,7 +95,7 @@ Partial Friend Class frmRotation
                 End With
 
                 SqrotDatabaseX.FirstAndLastNameFromDancerId(DancerIdLena, FirstNameLena, LastNameLena)
-                With DancerInfoRec(DancerIdAle2)
+                With DancerInfoRec(DancerIndexLena)
                     RoleLena = ValidRole(.Role)
                     PreferredRoleLena = ValidRole(.PreferredRole)
                 End With
