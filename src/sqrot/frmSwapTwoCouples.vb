@@ -380,11 +380,11 @@ Friend Class frmSwapTwoCouples
             Call GridControl2.SetBounds(Left, Top, Width, Height)
 
             Top = Top + Height + Margin
-            X = ScaleWidth - Margin - CType(cmdCancel.Width, Integer)
+            X = ScaleWidth - Margin - cmdCancel.Width
 
             Call ButtonMove(cmdCancel, X, Top, -1)
 
-            X = X - Margin - CType(cmdOK.Width, Integer)
+            X = X - Margin - cmdOK.Width
 
             Call ButtonMove(cmdOK, X, Top, -1)
 

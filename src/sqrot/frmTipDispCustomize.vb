@@ -519,7 +519,7 @@ Public Class frmTipDispCustomize
         IpFlag = True
         Try
             ' The inverted mapping again: value 66 stores a 12 point size.
-            PassedStyleStruct.NumberFontSize = CInt(FONT_DELTA - VScrollBarNumber.Value)
+            PassedStyleStruct.NumberFontSize = FONT_DELTA - VScrollBarNumber.Value
             UpdateAll()
             TimerUpdate.Start()
         Catch ex As Exception
@@ -535,7 +535,7 @@ Public Class frmTipDispCustomize
         If IpFlag Then Exit Sub
         IpFlag = True
         Try
-            PassedStyleStruct.TextFontSize = CInt(FONT_DELTA - VScrollBarText.Value)
+            PassedStyleStruct.TextFontSize = FONT_DELTA - VScrollBarText.Value
             UpdateAll()
             TimerUpdate.Start()
         Catch ex As Exception
@@ -551,7 +551,7 @@ Public Class frmTipDispCustomize
         If IpFlag Then Exit Sub
         IpFlag = True
         Try
-            PassedStyleStruct.HeaderFontSize = CInt(FONT_DELTA - VScrollBarHeader.Value)
+            PassedStyleStruct.HeaderFontSize = FONT_DELTA - VScrollBarHeader.Value
             UpdateAll()
             TimerUpdate.Start()
         Catch ex As Exception
