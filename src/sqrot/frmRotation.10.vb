@@ -194,7 +194,7 @@ Partial Class frmRotation
 			Dim UpdatedFlag As Boolean
 			Dim SplitData1() As String
 			Dim StatusVal As Integer
-			Dim TempStatus As Integer
+			Dim PartnerId As Integer
 
 			Dim MsgBoxValue As String
 
@@ -333,10 +333,10 @@ Partial Class frmRotation
 								' only if that partner is also present. TraceAddOkayFlag is
 								' cleared only for the JoinNew call.
 								If SplitData1.Length > 2 Then
-									TempStatus = ValInt32(SplitData1(2))
-									If SQROTX.DancerIdToDancerIndex(TempStatus) > 0 Then
+									PartnerId = ValInt32(SplitData1(2))
+									If SQROTX.DancerIdToDancerIndex(PartnerId) > 0 Then
 										TraceAddOkayFlag = False
-										JoinNew(DancerId, TempStatus)
+										JoinNew(DancerId, PartnerId)
 										TraceAddOkayFlag = True
 
 									End If
