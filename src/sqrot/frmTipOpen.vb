@@ -218,8 +218,7 @@ Friend Class frmTipOpen
 
             OpenTipLoadPicture()
 
-            ' The default position, 2, is POSITION_CENTERED.
-            OpenTipCaptionPosition = RegistryReadInt32(REG_CAPTION_POSITION, 2)
+            OpenTipCaptionPosition = RegistryReadInt32(REG_CAPTION_POSITION, POSITION_CENTERED)
 
             OpenTipShowBubbleFlag = RegistryReadBoolean(REG_SHOW_BUBBLE_FLAG, True)
 
