@@ -361,9 +361,9 @@ Friend Class frmPreviousVersionSelect
 
             With MeGridInfo
                 ' Hidden column holding the row's unique ID, used by MeDelete.
-                .ColumnAdd(FIELDNAME_ID, 0, -1, "", EnumColumnOptions.Hide, "")
-                .ColumnAdd(FIELDNAME_FILE, 60, -1, "", EnumColumnOptions.SortAscending, "")
-                .ColumnAdd(FIELDNAME_DATE, 100, -1, DateFormatGrid, EnumColumnOptions.Default, "")
+                .ColumnAdd(FIELDNAME_ID, 0, GIF_NONE, "", EnumColumnOptions.Hide, "")
+                .ColumnAdd(FIELDNAME_FILE, 60, GIF_NONE, "", EnumColumnOptions.SortAscending, "")
+                .ColumnAdd(FIELDNAME_DATE, 100, GIF_NONE, DateFormatGrid, EnumColumnOptions.Default, "")
             End With
 
             XtraGridInitGridView(GridControl1, "", 3, 2)
