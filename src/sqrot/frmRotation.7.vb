@@ -527,11 +527,11 @@ Partial Class frmRotation
 
             Dim NTips As Integer
             ' The count defaults to 20 the first time and is limited to between 1 and
-            ' MAX_N_KEY_DEBUG when asked.
+            ' MAX_NUMBER_OF_TIPS when asked.
             NTips = RegistryReadInt32(REG_GENERATE_N_TIPS, 20)
 
             AskInt32("Generate N Tips", "Enter Tips to Generate:", _
-                            NTips, OkayFlag, 1, MAX_N_KEY_DEBUG, 6)
+                            NTips, OkayFlag, 1, MAX_NUMBER_OF_TIPS, 6)
 
             If OkayFlag Then
 

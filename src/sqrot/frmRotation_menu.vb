@@ -62,11 +62,11 @@ Partial Friend Class frmRotation
                 MyMsgBox2X.MyMsgBox2NoReturn("NumberOfDancers too large (B): " & SQROTX.NumberOfDancers, MsgBoxStyle.OkOnly, "", MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
                 SQROTX.NumberOfDancers = 600
             End If
-            ' The tip count is clamped to the same MAX_N_KEY_DEBUG limit that disables tip
+            ' The tip count is clamped to the same MAX_NUMBER_OF_TIPS limit that disables tip
             ' generation in UpdateButtons.
-            If SQROTX.NumberOfTips > MAX_N_KEY_DEBUG Then
+            If SQROTX.NumberOfTips > MAX_NUMBER_OF_TIPS Then
                 MyMsgBox2X.MyMsgBox2NoReturn("NumberOfTips too large: " & SQROTX.NumberOfTips, MsgBoxStyle.OkOnly, "", MyMsgBox2X.MMB2.NONE, 0, 0, 0, "", "", "")
-                SQROTX.NumberOfTips = MAX_N_KEY_DEBUG
+                SQROTX.NumberOfTips = MAX_NUMBER_OF_TIPS
             End If
 
             Dim dancerid As Integer
@@ -352,7 +352,7 @@ Loop1End:
 
             ' Generating a tip needs at least one full square of 8 dancers and room for another
             ' tip. Actions on existing tips need at least one tip. Slave mode disables both.
-            Dim TipEnable1 As Boolean = NumDancers >= 8 And SQROTX.NumberOfTips < MAX_N_KEY_DEBUG And Not SlaveX.SlaveModeFlag
+            Dim TipEnable1 As Boolean = NumDancers >= 8 And SQROTX.NumberOfTips < MAX_NUMBER_OF_TIPS And Not SlaveX.SlaveModeFlag
             Dim TipEnable2 As Boolean = NumDancers >= 8 And SQROTX.NumberOfTips > 0 And Not SlaveX.SlaveModeFlag
 
             mnuTipGenerate.Enabled = TipEnable1
@@ -652,8 +652,8 @@ StatusBarUpdateCountsExit:
                 .Left = MeScaleWidth - lblTip.Width - 8
                 .Width = lblTip.Width
                 .Height = lblTip.Height + 4
-                ' The panel is disabled once the tip count reaches MAX_N_KEY_DEBUG.
-                Dim TipEnable As Boolean = SQROTX.NumberOfTips < MAX_N_KEY_DEBUG
+                ' The panel is disabled once the tip count reaches MAX_NUMBER_OF_TIPS.
+                Dim TipEnable As Boolean = SQROTX.NumberOfTips < MAX_NUMBER_OF_TIPS
                 .Visible = True
                 .Enabled = TipEnable
                 .BringToFront()
