@@ -289,7 +289,7 @@ Partial Class frmRotation
         'cmdCondensedFontPlus
         '
         Me.cmdCondensedFontPlus.Image = CType(resources.GetObject("cmdCondensedFontPlus.Image"), System.Drawing.Image)
-        Me.cmdCondensedFontPlus.Location = New System.Drawing.Point(CONDENSED_NCOL_MAX, 15)
+        Me.cmdCondensedFontPlus.Location = New System.Drawing.Point(40, 15)
         Me.cmdCondensedFontPlus.Margin = New System.Windows.Forms.Padding(4)
         Me.cmdCondensedFontPlus.Name = "cmdCondensedFontPlus"
         Me.cmdCondensedFontPlus.Size = New System.Drawing.Size(31, 28)
@@ -781,7 +781,7 @@ Partial Class frmRotation
         Me.mnuStatusTop.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuReady, Me.mnuSitout, Me.mnuAbsent, Me.mnuMustDance, Me.mnuDashQQQIII, Me.mnuEditAny, Me.mnuEditBoy, Me.mnuEditGirl, Me.ToolStripMenuItem13, Me.mnuEditNormal, Me.mnuEditAngel, Me.mnuEditStudent, Me.ToolStripMenuItem14, Me.mnuEditPaidNo, Me.mnuEditPaidYes, Me.ToolStripMenuItem15, Me.mnuEditOkWithSingle, Me.mnuEditNotOkWithSingle, Me.ToolStripMenuItem16, Me.mnuEditStarTipA, Me.mnuEditStarTipB, Me.mnuEditStarTipC, Me.mnuDashB, Me.mnuAllReady, Me.mnuAllAbsent, Me.mnuAllNotPaid})
         Me.mnuStatusTop.Name = "mnuStatusTop"
         Me.mnuStatusTop.Size = New System.Drawing.Size(61, 24)
-        Me.mnuStatusTop.Text = FIELDNAME_STATUS
+        Me.mnuStatusTop.Text = "Status"
         '
         'mnuReady
         '
@@ -887,7 +887,7 @@ Partial Class frmRotation
         '
         Me.mnuEditPaidYes.Name = "mnuEditPaidYes"
         Me.mnuEditPaidYes.Size = New System.Drawing.Size(200, 24)
-        Me.mnuEditPaidYes.Text = FIELDNAME_PAID
+        Me.mnuEditPaidYes.Text = "Paid"
         '
         'ToolStripMenuItem15
         '
@@ -1814,7 +1814,7 @@ Partial Class frmRotation
         '
         'TimerKeyDebug
         '
-        Me.TimerKeyDebug.Interval = MAX_N_KEY_DEBUG
+        Me.TimerKeyDebug.Interval = 500
         '
         'TimerRemoteAccessUpload
         '
@@ -1864,7 +1864,7 @@ Partial Class frmRotation
         '
         Me.cmdTestScannerDebug.Location = New System.Drawing.Point(767, 97)
         Me.cmdTestScannerDebug.Name = "cmdTestScannerDebug"
-        Me.cmdTestScannerDebug.Size = New System.Drawing.Size(171, CONDENSED_NCOL_MAX)
+        Me.cmdTestScannerDebug.Size = New System.Drawing.Size(171, 40)
         Me.cmdTestScannerDebug.TabIndex = 141
         Me.cmdTestScannerDebug.Text = "Test Scanner Debug"
         Me.cmdTestScannerDebug.UseVisualStyleBackColor = True
@@ -1923,7 +1923,7 @@ Partial Class frmRotation
         Me.Name = "frmRotation"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = GRID_SAVE
+        Me.Text = "Rotation"
         Me.MainMenu1.ResumeLayout(False)
         Me.MainMenu1.PerformLayout()
         Me.panelTip.ResumeLayout(False)
