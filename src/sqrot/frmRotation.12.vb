@@ -118,7 +118,7 @@ Partial Friend Class frmRotation
             Dim Url As String = "https://www.ellavan.net/helpdb/after_global_request.php?Filename=" _
                 & FilenameFromPathname(Filename)
             Dim FetchError As Boolean
-            Dim Response As String = WebMiscRout.GetUrlContentsText(Url, FetchError, 0, MAX_N_SCANNER_BUFFER, "", "").Trim
+            Dim Response As String = WebMiscRout.GetUrlContentsText(Url, FetchError, 0, 100, "", "").Trim
             Dim Result As String
             Dim Icon As Short = 0
             ' Success is judged only by the response text containing SUCCESS. Any other reply, or

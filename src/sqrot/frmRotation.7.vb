@@ -633,7 +633,7 @@ Partial Class frmRotation
                 If DancerInfoRec(DancerIdx).DesiredPartnerId > 0 Then
                     DancerId = DancerInfoRec(DancerIdx).DancerId
 
-                    DancerRec = RotDancerRecRead(MAX_N_SCANNER_BUFFER, CurRotationRec.RotationId, DancerId, 1)
+                    DancerRec = RotDancerRecRead(100, CurRotationRec.RotationId, DancerId, 1)
 
                     ' Cnt is increased only for records actually rewritten, so the message reports
                     ' stored changes rather than in-memory clears.
