@@ -192,7 +192,7 @@ Partial Friend Class frmTipDisplay
             SetPictureRout.MenuSetIcon(mnuEditThisRotation2, 22)
             SetPictureRout.MenuSetIcon(mnuEditRotationDatabase1, 97)
             SetPictureRout.MenuSetIcon(mnuEditRotationDatabase2, 97)
-            SetPictureRout.MenuSetIcon(mnuUndoLastTip, CONTENT_DELTA)
+            SetPictureRout.MenuSetIcon(mnuUndoLastTip, 10)
             SetPictureRout.MenuSetIcon(mnuAutoResize, 51)
 
             TimerRemoteAccess.Interval = 3000

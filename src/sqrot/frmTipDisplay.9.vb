@@ -128,7 +128,7 @@ Partial Friend Class frmTipDisplay
         Dim ResultFlag As Boolean
         Try
             ' Integer division truncates: 3000 ms shows as 3, and 2500 ms would show as 2.
-            Dim RateSeconds As Int32 = PageRateMs \ PAGE_RATE_MIN
+            Dim RateSeconds As Int32 = PageRateMs \ 1000
 
             AskIntTwoValuesX.AskIntTwoValuesWithCheckBox("Pagination active", PaginationActiveFlag,
                                                          "Pagination parameters",
@@ -141,7 +141,7 @@ Partial Friend Class frmTipDisplay
             End If
 
             ' Example: 4 seconds is stored as 4000 ms.
-            PageRateMs = RateSeconds * PAGE_RATE_MIN
+            PageRateMs = RateSeconds * 1000
             RegistryX.RegistryWriteInt32(REG_PAGE_RATE, PageRateMs)
             RegistryX.RegistryWriteInt32(REG_PAGE_OVERLAP, PageOverlap)
             AfterPageChange()

@@ -287,7 +287,7 @@ Friend Class frmTipOpen
                 Exit Sub
             End If
 
-            GetScaleWidthHeight(Me, MeScaleWidth, 300, MeScaleHeight, MAX_FONT_SIZE)
+            GetScaleWidthHeight(Me, MeScaleWidth, 300, MeScaleHeight, 200)
 
             ' Buttons are laid out from the right, starting with Close, using a 16 px margin and 8
             ' px gaps. Minus and Plus are 2 px apart and sit 1 px lower.
@@ -851,7 +851,7 @@ Friend Class frmTipOpen
 
             ' MeScaleWidth is recalculated here so the right-hand squares follow the current
             ' width.
-            GetScaleWidthHeight(Me, MeScaleWidth, 300, MeScaleHeight, MAX_FONT_SIZE)
+            GetScaleWidthHeight(Me, MeScaleWidth, 300, MeScaleHeight, 200)
 
             ' Four 33 px squares are drawn on every paint, two near the top-left corner and two
             ' mirrored near the top-right.
