@@ -141,10 +141,10 @@ Partial Friend Class frmPreferencesGlobal
 
 #Region "Variables - file scope"
     ''' <summary>
-    ''' Public so the caller can pick the tab before showing the form. The default of 0 matches
-    ''' PREFERENCES_TAB_TIP_GENERATION, so the form opens on that tab unless told otherwise.
+    ''' Public so the caller can pick the tab before showing the form. By default the form opens on
+    ''' PREFERENCES_TAB_TIP_GENERATION.
     ''' </summary>
-    Public TabToShow As Integer = 0
+    Public TabToShow As Integer = PREFERENCES_TAB_TIP_GENERATION
     Private CurrencyChangedFlag As Boolean = False
     Private FormatChangedFlag As Boolean = False
     ''' <summary>

@@ -84,13 +84,13 @@ Partial Friend Class frmRotation
     ''' <summary>
     ''' VB array bounds are upper indices, so this holds 501 keys (0 to 500).
     ''' </summary>
-    Dim KeyDebug(500) As Keys
+    Dim KeyDebug(MAX_N_KEY_DEBUG) As Keys
     Dim ScannerBufferLastFilled As Integer = 0
     Dim ScannerBufferLastProcessed As Integer = 0
     ''' <summary>
     ''' This holds 101 entries, indices 0 to 100.
     ''' </summary>
-    Dim ScannerBuffer(100) As String
+    Dim ScannerBuffer(MAX_N_SCANNER_BUFFER) As String
 
     ''these are the components that define a VDT grid 
     Dim Grid2Bptr(600) As Integer              'Used to correlate  displayed rows with database rows

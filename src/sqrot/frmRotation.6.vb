@@ -438,8 +438,7 @@ Partial Friend Class frmRotation
 
         Try
 
-            ' The column count is limited to the range 2 to CONDENSED_NCOL_MAX.
-            AskIntNewX.AskInt32("Condensed Grid", "Number of Columns", Grid2NCol, ItemModifiedFlag, 2, CONDENSED_NCOL_MAX, 6, AskIntNewX.Ask2IconIndex.NONE)
+            AskIntNewX.AskInt32("Condensed Grid", "Number of Columns", Grid2NCol, ItemModifiedFlag, CONDENSED_NCOL_MIN, CONDENSED_NCOL_MAX, 6, AskIntNewX.Ask2IconIndex.NONE)
 
             If (ItemModifiedFlag = True) Then
                 LoadData(LoadDataX.LOAD_CODE.COND2)

@@ -181,8 +181,7 @@ Partial Friend Class frmTipDisplay
 
             ' Stored values are clamped to the given range. A missing value takes the default.
             PageRateMs = RegistryX.RegistryReadInt32WithRange(REG_PAGE_RATE, PAGE_RATE_MIN, PAGE_RATE_MAX, PAGE_RATE_DEFAULT)
-            ' The overlap is limited to 0..PAGE_OVERLAP_MAX and defaults to 50.
-            PageOverlap = RegistryX.RegistryReadInt32WithRange(REG_PAGE_OVERLAP, 0, PAGE_OVERLAP_MAX, 50)
+            PageOverlap = RegistryX.RegistryReadInt32WithRange(REG_PAGE_OVERLAP, PAGE_OVERLAP_MIN, PAGE_OVERLAP_MAX, PAGE_OVERLAP_DEFAULT)
             RotateColorsFlag = RegistryX.RegistryReadBoolean(REG_ROTATE_COLORS_FLAG, False)
             mnuDisplayUseRotatingColors.Checked = RotateColorsFlag
 

@@ -133,7 +133,7 @@ Partial Friend Class frmTipDisplay
             AskIntTwoValuesX.AskIntTwoValuesWithCheckBox("Pagination active", PaginationActiveFlag,
                                                          "Pagination parameters",
                                                          "Rate (sec)", 1, 15, RateSeconds,
-                                                         "Overlap (pixels)", 0, PAGE_OVERLAP_MAX, PageOverlap,
+                                                         "Overlap (pixels)", PAGE_OVERLAP_MIN, PAGE_OVERLAP_MAX, PageOverlap,
                                                          ResultFlag, 0, AskIntTwoValuesX.AskTwoValuesIconIndex.NONE)
             ' On cancel nothing is saved and the current pagination keeps running.
             If Not ResultFlag Then
