@@ -218,7 +218,7 @@ Friend Class frmSwapTwoSquares
         Dim ControlHeight As Integer
         Dim ControlTop As Integer
         Dim ControlWidth As Integer
-        Dim LEFT_MARGIN As Integer = 16
+        Dim Margin As Integer = 16
         Dim ScaleWidth As Integer
         Dim ScaleHeight As Integer
         Try
@@ -226,25 +226,25 @@ Friend Class frmSwapTwoSquares
 
             ' Leaves the label's top gap again below it; top 10 and height 22 give 42.
             ControlTop = lblHelp.Top * 2 + lblHelp.Height
-            ControlLeft = LEFT_MARGIN
+            ControlLeft = Margin
             ' The three margins are left, between and right; a client width of 465 gives (465 -
             ' 48) \ 2 = 208 per grid.
-            ControlWidth = (ScaleWidth - 3 * LEFT_MARGIN) \ 2
+            ControlWidth = (ScaleWidth - 3 * Margin) \ 2
             ' Leaves room for two margins and the button row below the grids.
-            ControlHeight = ScaleHeight - ControlTop - LEFT_MARGIN * 2 - cmdOK.Height
+            ControlHeight = ScaleHeight - ControlTop - Margin * 2 - cmdOK.Height
             GridControl1.SetBounds(ControlLeft, ControlTop, ControlWidth, ControlHeight)
 
-            ControlLeft = ControlLeft + ControlWidth + LEFT_MARGIN
+            ControlLeft = ControlLeft + ControlWidth + Margin
             GridControl2.SetBounds(ControlLeft, ControlTop, ControlWidth, ControlHeight)
 
-            ControlTop = ControlTop + ControlHeight + LEFT_MARGIN
+            ControlTop = ControlTop + ControlHeight + Margin
             ' Cancel sits at the right edge and OK to its left; Font Size stays at the left
             ' margin.
-            ControlLeft = ScaleWidth - LEFT_MARGIN - cmdCancel.Width
+            ControlLeft = ScaleWidth - Margin - cmdCancel.Width
             Call ButtonMove(cmdCancel, ControlLeft, ControlTop, -1)
-            ControlLeft = ControlLeft - LEFT_MARGIN - cmdOK.Width
+            ControlLeft = ControlLeft - Margin - cmdOK.Width
             Call ButtonMove(cmdOK, ControlLeft, ControlTop, -1)
-            Call ButtonMove(cmdFontSize, LEFT_MARGIN, ControlTop, -1)
+            Call ButtonMove(cmdFontSize, Margin, ControlTop, -1)
 
         Catch ex As Exception
             Call ExceptionMessage(ex, "")
