@@ -12,10 +12,6 @@ Partial Module HelpDatabaseX
     ''' </summary>
     Public Enum EnumHelpId
         HLP_ROTATION = 4
-        ''' <summary>
-        ''' Also passed as EditTextOwner's OptionMask by the password prompt of frmRotation.8, where
-        ''' 2 selects the text on focus.
-        ''' </summary>
         HLP_REMOTE_ACCESS_SET_PASSWORD = 2
         HLP_SCANNER = 302
         HLP_REMOTE_ACCESS = 1005

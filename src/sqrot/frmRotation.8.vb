@@ -59,7 +59,7 @@ Partial Friend Class frmRotation
                         Response = CurRotationRec.WebPassword
 
                         Prompt = "Enter password for remote access" & vbNewLine & "Leave blank for no password"
-                        EditTextX.EditTextOwner(Me, "Remote Access - Password", Prompt, Response, True, False, EditTextX.EnumEditTextIconIndex.NONE, "", EnumHelpId.HLP_REMOTE_ACCESS_SET_PASSWORD)
+                        EditTextX.EditTextOwner(Me, "Remote Access - Password", Prompt, Response, True, False, EditTextX.EnumEditTextIconIndex.NONE, "", 2)
                         CurRotationRec.WebPassword = Response
                         DataStructuresX.RotationRecWrite(CurRotationRec)
                     End If
