@@ -257,7 +257,7 @@ GenerateHaltLabel:
         Dim MisEntryIdx As Integer
         Dim ButtonIdx As Integer
         Dim AIdx As Integer
-        Dim MisnamedDancerIdx As Integer
+        Dim MisnamedDancerId As Integer
         Dim NewFlag As Boolean
         Dim NewName As String
         Dim OriginalName As String
@@ -355,10 +355,10 @@ GenerateHaltLabel:
                                 ' Edit the name of the dancer selected from the "DuplicateNames" ButtonBox()
                                 '
                                 MisEntryIdx = DuplicateDancerIdx(ButtonIdx)
-                                MisnamedDancerIdx = DancerInfoRec(MisEntryIdx).DancerId
-                                RotDancerRec = RotDancerRecRead(1, PassedRotationRec.RotationId, MisnamedDancerIdx, 0)
+                                MisnamedDancerId = DancerInfoRec(MisEntryIdx).DancerId
+                                RotDancerRec = RotDancerRecRead(1, PassedRotationRec.RotationId, MisnamedDancerId, 0)
                                 NewName = RotDancerRec.LongName
-                                OriginalName = SqrotDatabaseX.DancerNameFromDancerId(MisnamedDancerIdx)
+                                OriginalName = SqrotDatabaseX.DancerNameFromDancerId(MisnamedDancerId)
                                 Call EditText(DuplicateNameList(ButtonIdx), "Edit dancer name - " & OriginalName, NewName, -1, NewFlag, EnumEditTextIconIndex.NONE, "", 4108)
                                 If NewFlag Then
                                     NamesEditedFlag = True
