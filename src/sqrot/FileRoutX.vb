@@ -8,7 +8,7 @@ Namespace sqrot
 Module FileRoutX
 
     ''' <summary>
-    ''' Option for FileDelete (frmRotation.12 passes SAVE). No value changes the delete.
+    ''' Option for FileDelete (UploadFromRotationToGlobalDatabase and the dancer table pass SAVE). No value changes the delete.
     ''' </summary>
     Public Enum SYSNCINGOPTION As Integer
         SAVE = 0
