@@ -22,6 +22,8 @@ Public Class ProgramFixture
         If Started Then Return
         Started = True
         Watcher = New Threading.Timer(AddressOf CloseModalBoxes, Nothing, 300, 300)
+        ' Idle web connections are let go after a second, so their timers are gone by the end of the run.
+        Net.ServicePointManager.MaxServicePointIdleTime = 1000
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "sqrot-tests-" & Guid.NewGuid.ToString("N")) & "\"
         Directory.CreateDirectory(Folder)
         RegistryX.RegistryInitialize("SQROT2", "Startup")
@@ -82,8 +84,8 @@ Public Class ProgramFixture
 
     ''' <summary>
     ''' At the end of the run the watcher ticks once more and stops, and the registry's pending
-    ''' flushes are let run, so the timer thread has no re-sort left: Mono aborting it mid-sort as
-    ''' the test domain unloads hangs the run.
+    ''' flushes and idle web connections' timers are let run, so the timer thread has no re-sort
+    ''' left: Mono aborting it mid-sort as the test domain unloads hangs the run.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Watcher.Change(0, Timeout.Infinite)
