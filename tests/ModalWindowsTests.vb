@@ -227,6 +227,9 @@ Public Class ModalWindowsTests
                                                           End Sub),
                          [Step](Function() Shown(Of frmBarcodeIndividual)() IsNot Nothing, Sub()
                                                                                               Label = Shown(Of frmBarcodeIndividual)()
+                                                                                              ' Under Mono the window manager gives the auto-sized window a pixel more
+                                                                                              ' than it asks for, and it asks again without end, starving the timers.
+                                                                                              Label.AutoSize = False
                                                                                               Label.cmdPrint.PerformClick()
                                                                                           End Sub),
                          [Step](Function()
