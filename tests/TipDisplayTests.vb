@@ -356,7 +356,8 @@ Public Class TipDisplayTests
         End Try
         Assert.Equal(1, PreviewPages)
         ' The new PDF of this sheet (other jobs may print meanwhile), once the printer has written it.
-        Dim PdfText = Function(P As String) Process.Start(New ProcessStartInfo("pdftotext", P & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+        ' The PDF's font joins "ff" into one letter, which is split again.
+        Dim PdfText = Function(P As String) Process.Start(New ProcessStartInfo("pdftotext", P & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd.Replace(ChrW(&HFB00), "ff")
         Until = Now.AddSeconds(60)
         Dim Pdf As String = Nothing
         Do While Pdf Is Nothing AndAlso Now < Until
