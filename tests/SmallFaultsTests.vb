@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Small faults that stopped jobs: the rotation window's recent rotations, the most
 ''' recent rotation made current, the registry export, the upgrade check against the web stand-in
-''' and the QR code's image window.
+''' and the QR code's image and its window.
 ''' </summary>
 <Collection("Program")>
 Public Class SmallFaultsTests
@@ -188,5 +188,15 @@ Public Class SmallFaultsTests
             End Function)
         Assert.Equal("Square & round", Painted)
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    ''' <summary>QR images fetched one after another all arrive while the ones before are still shown.</summary>
+    <Fact>
+    Public Sub QrImagesFetchedOneAfterAnotherAllArrive()
+        Dim Images As New List(Of Image)
+        For I As Integer = 1 To 3
+            Images.Add(WebGetImageFromUrlX.WebGetImageFromUrl("https://www.ellavan.net/qrcode.php?text=" & I, 1))
+        Next
+        Assert.Equal({250, 250, 250}, Images.Select(Function(Img) Img.Width))
     End Sub
 End Class

@@ -42,15 +42,16 @@ Module WebGetImageFromUrlX
             'force the program to use Tls 1.2 security protocol
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-            Dim myResponse = myRequest.GetResponse
+            Using myResponse = myRequest.GetResponse
 
-            If myRequest.HaveResponse Then
+                If myRequest.HaveResponse Then
 
-                ' The response stream stays open here; GDI+ needs the source stream for the life
-                ' of an image loaded from it.
-                RtnImage =
-                    System.Drawing.Image.FromStream(myResponse.GetResponseStream())
-            End If
+                    ' Image.FromStream takes in the whole of a stream that cannot seek, as this one,
+                    ' so the image outlives the response, which is closed to free its connection.
+                    RtnImage =
+                        System.Drawing.Image.FromStream(myResponse.GetResponseStream())
+                End If
+            End Using
 
         Catch ex1 As WebException
             ' Bit 1 suppresses the message; Exit Try goes on to return the placeholder image.
