@@ -1,5 +1,5 @@
 ''' <summary>
-''' Rules that the tip display's name order and the dancer lists rest on.
+''' Rules that the tip display's name order, the dancer lists and the HTML pages rest on.
 ''' </summary>
 Public Class RulesTests
 
@@ -39,5 +39,11 @@ Public Class RulesTests
         Finally
             CoupleDelimiter = Saved
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub HtmlNamedEntitiesOfTheWindowsRangeAreTheirUnicodeCharacters()
+        Assert.Equal("5 " & ChrW(&H20AC) & " " & ChrW(&H2013) & " " & ChrW(&H2122), HtmlRoutX.HtmlEntitiesRemove("5 &euro; &ndash; &trade;"))
+        Assert.Equal("&ldquo;A&rdquo; &bull; &eacute;", HtmlRoutX.HtmlEntitiesAdd(ChrW(&H201C) & "A" & ChrW(&H201D) & " " & ChrW(&H2022) & " " & ChrW(&HE9)))
     End Sub
 End Class

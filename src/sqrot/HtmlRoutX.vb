@@ -656,7 +656,9 @@ Module HtmlRoutX
             End If
             ' Pre-increment leaves slot 0 unused. Both converters loop from 1 to NEntity.
             NEntity += 1
-            EntityCode(NEntity) = PassedCode
+            ' A code below 256 is a Windows-1252 byte, stored as the Unicode character it stands
+            ' for: 128 is the euro sign U+20AC, and from 160 up the two are the same.
+            EntityCode(NEntity) = If(PassedCode < 256, CShort(AscW(System.Text.Encoding.GetEncoding(1252).GetString({CByte(PassedCode)}))), PassedCode)
             EntityStr(NEntity) = PassedStr
 
         Catch ex As Exception
