@@ -46,4 +46,11 @@ Public Class RulesTests
         Assert.Equal("5 " & ChrW(&H20AC) & " " & ChrW(&H2013) & " " & ChrW(&H2122), HtmlRoutX.HtmlEntitiesRemove("5 &euro; &ndash; &trade;"))
         Assert.Equal("&ldquo;A&rdquo; &bull; &eacute;", HtmlRoutX.HtmlEntitiesAdd(ChrW(&H201C) & "A" & ChrW(&H201D) & " " & ChrW(&H2022) & " " & ChrW(&HE9)))
     End Sub
+
+    <Fact>
+    Public Sub HtmlRemoveTagRemovesAdjacentBlocks()
+        Dim Html As String = "x<B>a</B><B class=c>b</B>y"
+        HtmlRoutX.HtmlRemoveTag(Html, "B")
+        Assert.Equal("xy", Html)
+    End Sub
 End Class

@@ -321,7 +321,9 @@ Module HtmlRoutX
                         End If
                         ContentsStr = BeforeTagStr + AfterTagStr
                     End If
-                    CurPos = BeginTagPos + 1
+                    ' After a removal the following text has shifted into BeginTagPos, so the
+                    ' search restarts there and an adjacent block is caught.
+                    CurPos = If(EndTagPos > 0, BeginTagPos, BeginTagPos + 1)
                     ' The loop ends when no further begin tag is found from CurPos, or when CurPos
                     ' reaches the end.
                     MoreFlag = CurPos < ContentsStr.Length
