@@ -102,6 +102,19 @@ Public Class PromptTests
         Assert.Equal(MsgBoxResult.Yes, Result)
     End Sub
 
+    ''' <summary>The text viewer (frmMyMsgBox) opens with its loaded text, and nothing to undo back to an empty box.</summary>
+    <Fact>
+    Public Sub TextViewerOpensWithNothingToUndo()
+        MyTextViewerString("Square 1" & vbCrLf & "Square 2", False, "Tips")
+        Dim Box As frmMyMsgBox = Application.OpenForms.OfType(Of frmMyMsgBox).Last(Function(F) F.Text = "Tips")
+        Try
+            Assert.Contains("Square 2", Box.RichTextBox1.Text)
+            Assert.False(Box.RichTextBox1.CanUndo)
+        Finally
+            Box.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BigEditReturnsEditedText()
         Dim Text As String = "before"

@@ -882,7 +882,7 @@ Friend Module RtfRoutX
         'This routine enables the undo list to be totally reset
 
         Try
-            While RichTextBox1.UndoActionName.Equals("Unknown")
+            While RichTextBox1.CanUndo
                 RichTextBox1.ClearUndo()
             End While
 
