@@ -1,8 +1,10 @@
+Imports System.Drawing
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The prompts and message boxes through their module routines, answered as a user would; a
-''' dialog left alone is closed by the fixture's watcher, as a user's Cancel.
+''' The prompts, message boxes and text viewer through their module routines, answered as a user
+''' would; a dialog left alone is closed by the fixture's watcher, as a user's Cancel. Also the
+''' rich-text routines of the program's text windows.
 ''' </summary>
 <Collection("Program")>
 Public Class PromptTests
@@ -113,6 +115,21 @@ Public Class PromptTests
         Finally
             Box.Close()
         End Try
+    End Sub
+
+    ''' <summary>A new font for the whole text of a rich-text box whose text is in two fonts; the user's selection stays.</summary>
+    <Fact>
+    Public Sub RtfFontChangeTakesTextInTwoFonts()
+        Using Box As New RichTextBox With {.Text = "Square 1 Square 2"}
+            Box.Select(0, 8)
+            Box.SelectionFont = New Font("DejaVu Serif", 14, FontStyle.Bold)
+            Box.Select(9, 6)
+            RtfRoutX.RtfFontChange(Box, "DejaVu Sans Mono", 9)
+            Assert.Equal({9, 6}, {Box.SelectionStart, Box.SelectionLength})
+            Box.Select(12, 0)
+            Assert.Equal("DejaVu Sans Mono", Box.SelectionFont.Name)
+            Assert.Equal(9.0F, Box.SelectionFont.Size)
+        End Using
     End Sub
 
     <Fact>

@@ -816,6 +816,7 @@ Friend Module RtfRoutX
         Try
             Dim SaveSelectionStart As Int32
             Dim SaveSelectionLength As Int32
+            Dim StyleFont As Font
 
             With RichTextBox1
                 ' The selection is saved so the whole text can be selected for the font change and
@@ -826,8 +827,11 @@ Friend Module RtfRoutX
                 .SelectionStart = 0
                 .SelectionLength = .TextLength
 
+                ' Text in more than one font has no SelectionFont, so the box's own font gives the
+                ' style then.
+                StyleFont = If(.SelectionFont, .Font)
                 .SelectionFont = New Font(FontName, FontSize, _
-                    .SelectionFont.Style, .SelectionFont.Unit)
+                    StyleFont.Style, StyleFont.Unit)
 
                 .SelectionStart = SaveSelectionStart
                 .SelectionLength = SaveSelectionLength
