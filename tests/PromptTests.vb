@@ -132,6 +132,15 @@ Public Class PromptTests
         End Using
     End Sub
 
+    ''' <summary>Highlighting a range leaves the caret at the range's start, with nothing selected.</summary>
+    <Fact>
+    Public Sub RtfHighlightLeavesTheCaretAtTheRange()
+        Using Box As New RichTextBox With {.Text = "Square 1 Square 2"}
+            RtfRoutX.RtfHighlight(Box, Color.White, Color.Yellow, 9, 6, 1)
+            Assert.Equal({9, 0}, {Box.SelectionStart, Box.SelectionLength})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BigEditReturnsEditedText()
         Dim Text As String = "before"

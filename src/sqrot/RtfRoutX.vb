@@ -941,7 +941,7 @@ Friend Module RtfRoutX
                 .SelectionLength = SelLength
                 .SelectionBackColor = SelectionForeColor
 
-                .SelectionStart = SelLength
+                .SelectionStart = SelStart
                 .SelectionLength = 0
 
             End With
