@@ -311,6 +311,29 @@ Public Class RotationListTests
     End Sub
 
     <Fact>
+    Public Sub ListingARotationWithoutDisplaySettingsStoresTheDefaultsItShows()
+        Dim Id As Integer = RotationAdd("No settings row")
+        Dim Names As String() = {"DynamicDisplayFirstNameFlag", "DynamicDisplayLastNameFlag", "DynamicDisplayVaccinatedFlag"}
+        Dim Kept As Boolean() = {RegistryReadBoolean(Names(0), False), RegistryReadBoolean(Names(1), False), RegistryReadBoolean(Names(2), True)}
+        Try
+            For Each Name As String In Names
+                RegistryWriteBoolean(Name, True)
+            Next
+            ' The list reads each rotation's display settings; a rotation without a row gets one from the defaults.
+            List(-1).Close()
+            Assert.Equal("1", Count("DynamicTable", CStr(Id)))
+            Dim Dynamic As DataStructuresX.DynamicRecord
+            DataStructuresX.DynamicRecRead(Dynamic, Id)
+            Assert.Equal({True, True, True}, {Dynamic.DisplayFirstNameFlag, Dynamic.DisplayLastNameFlag, Dynamic.DisplayVaccinatedFlag})
+        Finally
+            For I As Integer = 0 To 2
+                RegistryWriteBoolean(Names(I), Kept(I))
+            Next
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub ListGridCustomizingIsKeptForTheNextOpening()
         Dim L As frmRotationSelect = List(-1)
         Dim Shown As Boolean = XtraGridRout1X.XtraGridGroupPanelIsVisible(L.GridControl1)

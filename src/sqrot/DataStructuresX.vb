@@ -1009,6 +1009,9 @@ Module DataStructuresX
                 RsUpdate_Boolean(Rst, "DisplayWithSingleFlag", RegistryReadBoolean(REG_DISPLAY_WITH_SINGLE_FLAG, False))
                 RsUpdate_Boolean(Rst, "DisplayCoupleNameFlag", RegistryReadBoolean(REG_DISPLAY_COUPLE_NAME_FLAG, False))
                 RsUpdate_Boolean(Rst, "DisplayShortNameFlag", RegistryReadBoolean(REG_DISPLAY_SHORT_NAME_FLAG, False))
+                RsUpdate_Boolean(Rst, "DisplayFirstNameFlag", RegistryReadBoolean(REG_DISPLAY_FIRST_NAME_FLAG, False))
+                RsUpdate_Boolean(Rst, "DisplayLastNameFlag", RegistryReadBoolean(REG_DISPLAY_LAST_NAME_FLAG, False))
+                RsUpdate_Boolean(Rst, "DisplayVaccinatedFlag", RegistryReadBoolean(REG_DISPLAY_VACCINATED_FLAG, True))
 
                 RsUpdate_Int32(Rst, "StatusBarType", RegistryReadInt32WithRange(REG_DISPLAY_STATUSBAR_TYPE, 1, 2, 1))
                 RsUpdate_Int32(Rst, "GridType", RegistryReadInt32WithRange(REG_DISPLAY_GRID_TYPE, 1, 2, 1))
