@@ -168,4 +168,20 @@ Public Class DatabaseTests
         Assert.True(TableExists(RotationDatabase, TABLE_ROT_DANCER))
         Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
     End Sub
+
+    <Fact>
+    Public Sub TableCreatorInSqlOnlyModeMakesATableWithoutAKey()
+        Dim T As New clsTableCreator()
+        T.TableOpen(RotationDatabase, "NoKeyTable", True)
+        T.AddField("Name", TcDataType.Text, 0, 20)
+        T.AddField("Visits", TcDataType.Long, 0, -1)
+        T.TableClose()
+        Try
+            SqlExecute(RotationDatabase, "INSERT INTO NoKeyTable (Name, Visits) VALUES ('Ada', 3)", 0)
+            Assert.Equal("3", SqlValue("SELECT Visits FROM NoKeyTable WHERE Name = 'Ada'"))
+        Finally
+            SqlExecute(RotationDatabase, "DROP TABLE NoKeyTable", 1)
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
 End Class

@@ -200,7 +200,7 @@ Try
 
     NSql = 1
     ' This holds no columns yet. When a primary key was added, TableClose appends the key column
-    ' to it; otherwise it runs as is.
+    ' to it; otherwise it takes the first field in its place.
     SqlArray(NSql) = "CREATE TABLE " & TableName
 
 
@@ -350,6 +350,10 @@ Try
                 End While
                 If Err <> 0 Then Throw New Exception("Routine = Close" & vbCrLf & "Database = " & dbs.Name & _
                                 vbCrLf & "First SQL = " & SqlStr & vbCrLf & "ErrNumber = " & Err)
+            ElseIf iSql = 1 And Me.NSql > 1 Then
+                ' A table needs a column, so the first field's ALTER TABLE becomes the CREATE
+                ' TABLE that runs next.
+                Me.SqlArray(2) = Replace(Me.SqlArray(2), "ALTER TABLE " & TableName & " ADD ", Me.SqlArray(1) & " (", 1, 1) & ")"
             Else
                 SqlExecute(dbs, Me.SqlArray(iSql), 0)
             End If
