@@ -170,6 +170,27 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub SlaveThatReconnectsToTheSharedDatabaseWritesRotationsAgain()
+        Try
+            SlaveModeFlag = True
+            SharedFolder = NewFolder()
+            SlaveComputerName = "Desk"
+            ' A read that finds no table, as when the master's shared folder drops off the network.
+            Dim Err As Boolean
+            Assert.Null(RecordsetOpenSql(RotationDatabase, "SELECT * FROM NoSuchTable", Err, 1))
+            DancerTableTests.Answering(1, Sub(Box) DancerTableTests.Reply(Box, "Reconnect"), AddressOf SlaveModeTestConnection)
+            DataStructuresX.RotationRecWrite(New DataStructuresX.RotationRecord With {.RotationId = -1, .Description = "After reconnect",
+                .SquareN = 1, .StarTipAText = "A", .StarTipBText = "B", .StarTipCText = "C", .SaveDancerId = -1, .WebRotationId = -1, .WebPassword = ""})
+            Assert.Equal("1", SqlValue("SELECT COUNT(*) FROM RotationTable WHERE Description = 'After reconnect'"))
+        Finally
+            SlaveModeFlag = False
+            SharedFolder = ""
+            SlaveLostCount = 0
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub TableCreatorInSqlOnlyModeMakesATableWithoutAKey()
         Dim T As New clsTableCreator()
         T.TableOpen(RotationDatabase, "NoKeyTable", True)

@@ -15,7 +15,7 @@ Module DataStructuresX
     Public RosOptionMask As Short = 0
     ''' <summary>
     ''' Counts lost-connection detections. Any value above zero blocks RotationRecWrite, and only
-    ''' the first detection shows the reconnect dialog.
+    ''' the first detection since the start or the last reconnect shows the reconnect dialog.
     ''' </summary>
     Public SlaveLostCount As Integer = 0
 
@@ -1239,7 +1239,7 @@ Module DataStructuresX
                 SlaveLostCount += 1
                 ' The dialog appears only on the first detection. Later failed reads still raise
                 ' SlaveLostCount but return quietly, so a run of failing reads gives one prompt,
-                ' not one each. Nothing in this routine lowers the count.
+                ' not one each. Only the reopen after Reconnect sets the count back to zero.
                 If (SlaveLostCount = 1) Then
 
                     Dim iFlag As Boolean
@@ -1325,6 +1325,8 @@ Module DataStructuresX
                                         MdbDatabaseClose(RotationDatabase)
                                         Dim DummyFlag As Boolean
                                         RotationDatabase = MdbDatabaseOpen(RotationDatabasePathname, DummyFlag)
+                                        ' Rotation writes run again, and a later loss prompts again.
+                                        SlaveLostCount = 0
                                         ' FormRotation reloads only when a rotation is loaded, so
                                         ' it picks up data from the new handle.
                                         If RotationLoadedFlag Then
