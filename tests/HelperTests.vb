@@ -2,7 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The rotation window's scanner key hook: which keys it keeps from the focused control and what it stores.
+''' The rotation window's scanner key hook: which keys it keeps from the focused control and what it stores;
+''' the list view's column sort.
 ''' </summary>
 <Collection("Program")>
 Public Class HelperTests
@@ -44,6 +45,36 @@ Public Class HelperTests
             ScannerTerminatorInd = SavedTerminator
             Rotation.Dispose()
             Rotation.KeysHook.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>A click on the second header (1-based, with plus/minus marks) sorts by that column and marks it; the sort init by the first.</summary>
+    <Fact>
+    Public Sub ListViewSortsByTheClickedColumnAndMarksIt()
+        Dim Frm As New Form
+        Dim List As New ListView With {.View = View.Details}
+        Try
+            List.Columns.Add("Name")
+            List.Columns.Add("Age")
+            For Each Row As String() In {({"Bob", "3"}), ({"Ann", "1"}), ({"Cy", "2"})}
+                List.Items.Add(New ListViewItem(Row))
+            Next
+            Frm.Controls.Add(List)
+            Frm.Show()
+            Dim Names = Function() List.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToArray()
+            Dim Headers = Function() List.Columns.Cast(Of ColumnHeader).Select(Function(C) C.Text).ToArray()
+
+            ListViewColumnClick(List, 2, -1, -1, 64)
+            Assert.Equal({"Ann", "Cy", "Bob"}, Names())
+            Assert.Equal({"Name", "+  Age"}, Headers())
+            ListViewColumnClick(List, 2, -1, -1, 64)
+            Assert.Equal({"Bob", "Cy", "Ann"}, Names())
+            Assert.Equal({"Name", "-  Age"}, Headers())
+            ListViewSortInit(List, 0, SortOrder.Ascending, -1, -1, 64)
+            Assert.Equal({"Ann", "Bob", "Cy"}, Names())
+            Assert.Equal({"+  Name", "Age"}, Headers())
+        Finally
+            Frm.Dispose()
         End Try
     End Sub
 End Class

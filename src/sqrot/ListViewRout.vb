@@ -82,11 +82,12 @@ Module ListViewRout
 			With ListView1
 				' A list without columns is left unsorted and its headers untouched.
 				If Not (.Columns.Count > 0) Then Exit Sub
+				.ListViewItemSorter = New MeColumnSorter(ListView1, DesiredKey)
 				.Sorting = SortOrder
 				.Sort()
 			End With
 			
-			MeUpdateSortIcons(ListView1, KeyTransBefore, KeyTransAfter, OptionMask)
+			MeUpdateSortIcons(ListView1, DesiredKey, KeyTransBefore, KeyTransAfter, OptionMask)
 			
 		Catch ex As System.Exception
 			MsgBox("ListViewSortInit Error: Order = " & CStr(SortOrder))
@@ -98,9 +99,9 @@ Module ListViewRout
 		
 		Try
 			
+			Dim Key As Int32
+			
 			With ListView1
-				
-				Dim Key As Int32
 				
 				Key = ColumnHeaderIndex - 1
 				
@@ -115,13 +116,14 @@ Module ListViewRout
 				Else
 					.Sorting = System.Windows.Forms.SortOrder.Ascending
 				End If
+				.ListViewItemSorter = New MeColumnSorter(ListView1, Key)
 				.Sort()
 			End With
 			
 			' Sorting moves rows, so the focused row is scrolled back into view.
 			Call ListViewFocusedItemEnsureVisible(ListView1)
 			
-			MeUpdateSortIcons(ListView1, KeyTransBefore, KeyTransAfter, OptionMask)
+			MeUpdateSortIcons(ListView1, Key, KeyTransBefore, KeyTransAfter, OptionMask)
 			
 		Catch ex As System.Exception
 			ExceptionMessage(ex, "")
@@ -130,12 +132,10 @@ Module ListViewRout
 	End Sub
 	
 	''' <summary>
-	''' The column whose index equals Key gets the direction mark, and every other column is
-	''' cleared.
+	''' Key is the sorted column (after KeyTransBefore/KeyTransAfter); the column it came from
+	''' gets the direction mark, and every other column is cleared.
 	''' </summary>
-	Private Sub MeUpdateSortIcons(ByVal ListView1 As System.Windows.Forms.ListView, ByVal KeyTransBefore As Int16, ByVal KeyTransAfter As Int16, ByVal OptionMask As Int16)
-		
-		Dim Key As Int16
+	Private Sub MeUpdateSortIcons(ByVal ListView1 As System.Windows.Forms.ListView, ByVal Key As Int32, ByVal KeyTransBefore As Int16, ByVal KeyTransAfter As Int16, ByVal OptionMask As Int16)
 		
 		Try
 			
@@ -647,6 +647,36 @@ Err_Renamed:
 		End Try
 		
 	End Sub
+	
+	''' <summary>
+	''' Orders rows by the text of column Key, reversed when the list sorts Descending. A row
+	''' without that column, such as one still being filled, sorts as empty text.
+	''' </summary>
+	Private Class MeColumnSorter
+		Implements System.Collections.IComparer
+		
+		Private ReadOnly MeListView As System.Windows.Forms.ListView
+		Private ReadOnly MeKey As Int32
+		
+		Public Sub New(ByVal ListView1 As System.Windows.Forms.ListView, ByVal Key As Int32)
+			MeListView = ListView1
+			MeKey = Key
+		End Sub
+		
+		Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
+			Dim Result As Int32 = String.Compare(MeKeyText(x), MeKeyText(y))
+			If MeListView.Sorting = System.Windows.Forms.SortOrder.Descending Then Result = -Result
+			Return Result
+		End Function
+		
+		Private Function MeKeyText(ByVal Item As Object) As String
+			With CType(Item, System.Windows.Forms.ListViewItem).SubItems
+				If MeKey < .Count Then Return .Item(MeKey).Text
+			End With
+			Return String.Empty
+		End Function
+		
+	End Class
 	
 	Public Sub ListViewSelectByTag(ByVal ListView1 As System.Windows.Forms.ListView, ByVal TagId As Int32, Optional ByVal IsSelectedFlag As Boolean = True)
 		
