@@ -332,6 +332,24 @@ Public Class DancerTableTests
     End Sub
 
     <Fact>
+    Public Sub FailedTsvImportLeavesTheGlobalTable()
+        GlobalAdd(7501, "Kept", "Entry")
+        Dim Before As String() = Column("GlobalId", "1 = 1", "GlobalTable")
+        Dim Bad As String = FolderAndFilename(AppDataFolder, "bad_global.tsv")
+        File.WriteAllText(Bad, String.Join(vbLf, {"#TABLE#|GlobalTable", "#FIELDS#|GlobalId|FirstName|LastName",
+            "#TYPES#|LONG|VARCHAR NOT NULL|VARCHAR NOT NULL", "#ROW#|7502|Short"}).Replace("|", vbTab))
+        Dim Frm As frmGlobalDatabase = Opened(New frmGlobalDatabase)
+        Try
+            Answering(1, Sub(Box) Reply(Box, "Open", Bad), Sub() Frm.mnuToolsImportTsv.PerformClick())
+            Assert.Equal(Before, Column("GlobalId", "1 = 1", "GlobalTable"))
+            Assert.Equal(Before.Length, XtraGridRout1X.XtraGridDataRowCount(Frm.GridControl1))
+        Finally
+            Frm.Close()
+        End Try
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub UpdateFromWebReplacesTheGlobalTable()
         Dim Www As String = FolderAndFilename(AppDataFolder, "www")
         FolderCreate(Www)

@@ -568,13 +568,20 @@ Public Class frmGlobalDatabase
             If Not PathOkFlag Then Exit Sub
 
             '
-            'Clear existing data 
+            'Clear existing data, keeping a copy until the import has succeeded
             '
+            DatabaseRout2X.TableCopy(RotationDatabase, "GlobalTable", "GlobalTableBeforeImport", 1)
             DatabaseRout2X.TableClearContents(RotationDatabase, "GlobalTable")
             '
             'Import
             '
             TableImport(RotationDatabase, returnPathname, BackupHasBeenMadeFlag)
+            ' A file that fails to import leaves the table as it was before.
+            If Not BackupHasBeenMadeFlag Then
+                DatabaseRout2X.TableClearContents(RotationDatabase, "GlobalTable")
+                DatabaseRout2X.SqlExecute(RotationDatabase, "INSERT INTO GlobalTable SELECT * FROM GlobalTableBeforeImport")
+            End If
+            DatabaseRout2X.TableDelete(RotationDatabase, "GlobalTableBeforeImport")
 
             '
             'refresh grid
