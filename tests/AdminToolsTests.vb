@@ -264,6 +264,22 @@ Public Class AdminToolsTests
     End Sub
 
     <Fact>
+    Public Sub MdbViewerXmlOfATableKeepsAnApostrophe()
+        Dim P As String = ClubDatabase("O'Brien", 4)
+        RegistryWriteString("DbViewerPreviousTable", "Club")
+        Dim Xml As String = ""
+        InViewer(P,
+            Sub(F)
+                F.mnuXmllBackupViewerForTable.PerformClick()
+                Dim Box As frmMyMsgBox = Application.OpenForms.OfType(Of frmMyMsgBox).Single(Function(B) B.Text = "XML - Club")
+                Xml = Box.RichTextBox1.Text
+                Box.Close()
+            End Sub)
+        Assert.Contains("<Name>O'Brien</Name>", Xml)
+        Assert.Equal(LogBefore, ProgramFixture.ErrorLog())
+    End Sub
+
+    <Fact>
     Public Sub QrCodeFromTheToolsMenuReadsBackAsTheTextEntered()
         Dim Decoded As String = Nothing
         Answering(Sub() ProgramFixture.MainWindow().ToolsQrCode.PerformClick(), Typed("Square & round: 8 couples"),

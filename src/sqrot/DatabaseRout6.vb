@@ -313,9 +313,9 @@ Module DatabaseRout6
                         sFld = FieldNames(Index)
                         Select Case FieldTypes(Index)
                             Case DAO.DataTypeEnum.dbMemo, DAO.DataTypeEnum.dbText
-                                ' Only quotes are escaped here. WriteXml escapes XML markup
-                                ' characters itself.
-                                dr(sFld) = DatabaseRoutX.RsGet_TextOrEmpty(rs, sFld).Replace("'", "\'")
+                                ' Written as stored. WriteXml escapes XML markup characters
+                                ' itself.
+                                dr(sFld) = DatabaseRoutX.RsGet_TextOrEmpty(rs, sFld)
 
                             Case DAO.DataTypeEnum.dbInteger, DAO.DataTypeEnum.dbLong
                                 dr(sFld) = DatabaseRoutX.RsGet_Int32OrNegOne(rs, sFld).ToString
