@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class CoolPrintPreviewDialog
     Inherits Form
-    Public _preview As New PrintPreviewControl With {.Dock = DockStyle.Fill}
+    Public _preview As PrintPreviewControl = New PreviewControl With {.Dock = DockStyle.Fill}
     Private ReadOnly lblPage As New ToolStripLabel("Page 1")
     Private DocumentPrintController As PrintController
 
@@ -61,6 +61,33 @@ Public Class CoolPrintPreviewDialog
         Document.PrintController = DocumentPrintController
         Document.Print()
     End Sub
+
+    ''' <summary>
+    ''' Mono's PrintPreviewControl makes its pages in its first paint. A PrintPage handler that pumps messages would
+    ''' paint it again and start a second pass over the same document inside the first, so a paint during a pass is
+    ''' left out and made once the pass is done.
+    ''' </summary>
+    Private Class PreviewControl
+        Inherits PrintPreviewControl
+        Private Painting, PaintLeftOut As Boolean
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If Painting Then
+                PaintLeftOut = True
+                Return
+            End If
+            Painting = True
+            Try
+                MyBase.OnPaint(e)
+            Finally
+                Painting = False
+            End Try
+            If PaintLeftOut Then
+                PaintLeftOut = False
+                Invalidate()
+            End If
+        End Sub
+    End Class
 
     Private Sub PageSetup(ByVal sender As Object, ByVal e As EventArgs)
         Using dlg As New PageSetupDialog With {.Document = Document}
