@@ -195,7 +195,7 @@ Public Class SmallFaultsTests
     Public Sub QrImagesFetchedOneAfterAnotherAllArrive()
         Dim Images As New List(Of Image)
         For I As Integer = 1 To 3
-            Images.Add(WebGetImageFromUrlX.WebGetImageFromUrl("https://www.ellavan.net/qrcode.php?text=" & I, 1))
+            Images.Add(WebGetImageFromUrlX.WebGetImageFromUrl(RegistryReadString("WebStandIn", "") & "/qrcode.php?text=" & I, 1))
         Next
         Assert.Equal({250, 250, 250}, Images.Select(Function(Img) Img.Width))
     End Sub
