@@ -16,7 +16,7 @@ Public Class ProgramFixture
     Public Shared ReadOnly Dialogs As New List(Of String)
     Private Shared Started As Boolean
     Private Shared Watcher As Threading.Timer
-    Private Shared SeenLastTick As New List(Of Form)
+    Private Shared SeenTicks As New Dictionary(Of Form, Integer)
 
     Public Sub New()
         If Started Then Return
@@ -58,12 +58,15 @@ Public Class ProgramFixture
     ''' <summary>Closes each modal box a job opened, keeping its caption and text.</summary>
     Private Shared Sub CloseModalBoxes(State As Object)
         Try
-            Dim Current As New List(Of Form)
+            Dim Current As New Dictionary(Of Form, Integer)
             For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If F.Modal AndAlso F.Visible Then
-                    Current.Add(F)
-                    ' A box is left up for one tick first, so a test's own answer comes before this one.
-                    If Not SeenLastTick.Contains(F) Then Continue For
+                    Dim Ticks As Integer = 0
+                    SeenTicks.TryGetValue(F, Ticks)
+                    Current(F) = Ticks + 1
+                    ' A box is left up for about a second first, so a test's own answer comes before this
+                    ' one, also when that answer loads the box and pumps messages meanwhile.
+                    If Ticks < 3 Then Continue For
                     Dim Text As String = F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text))
                     SyncLock Dialogs
                         Dialogs.Add(Text)
@@ -71,7 +74,7 @@ Public Class ProgramFixture
                     F.BeginInvoke(New MethodInvoker(Sub() F.Close()))
                 End If
             Next
-            SeenLastTick = Current
+            SeenTicks = Current
         Catch
         End Try
     End Sub
